@@ -146,6 +146,8 @@ Module LorleLin
 
 
     Public IM_LRPAC As Boolean
+    ' One client's variant (Golden Age pass, gold cards...); nothing sets it, so the plain path runs.
+    Public IM_PELRADOR As Boolean = False
 
     Public ignoreThis As Boolean
     'this is for SelfHelp
@@ -196,6 +198,15 @@ Module LorleLin
     Public Const HOUSE_SEAT_DB As Integer = -98
     Public Const RESERVED_SEAT_DB As Integer = -97
     Public Const GOLD_SEAT_DB As Integer = -96
+    ''' <summary>
+    ''' Financials.PurchCategory values the Show &amp; Performance Sales Activity report selects by.
+    ''' </summary>
+    Public Enum PURCHCAT
+        WEBSALE = SOLD_DB
+        COMPSELL = COMP_SEAT_DB
+        HOUSESELL = HOUSE_SEAT_DB
+        RESERVE = RESERVED_SEAT_DB
+    End Enum
     Public Const MAXROW As Integer = 36
     Public Const MAXCOL As Integer = 75
     Public Const theCUSTOMERDB As Integer = 0

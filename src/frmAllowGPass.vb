@@ -52,7 +52,7 @@ Public Class frmAllowGPass
 
     MyFiles = System.IO.Directory.GetFiles(driveMap & "\Projects\", "*.mdb")
     For x As Integer = 0 To UBound(MyFiles)
-      LastBackSlash = MyFiles(x).LastIndexOf("\")         'Locate Backslash Position before FileName starts
+      LastBackSlash = MyFiles(x).Replace("/", "\").LastIndexOf("\")         'Locate Backslash Position before FileName starts
       MyFiles(x) = MyFiles(x).Substring(LastBackSlash + 1)    'Get File Name
       ' Drops the four characters of ".mdb", so "Alpha.mdb" becomes "Alpha".
       MyFiles(x) = MyFiles(x).Substring(0, MyFiles(x).Length - 4)     'get rid of ".mdb extension

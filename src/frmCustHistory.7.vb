@@ -346,7 +346,7 @@ Partial Public Class frmCustHistory
                 AdminCmd.ExecuteNonQuery()
             Catch ex2 As Exception
             End Try
-            theresults = Year(Now) & Month(Now) & Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
+            theresults = Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
             szSold = "REFUND"
             szcmdstr = ""
             If RadioButton1.Checked Then
@@ -381,7 +381,7 @@ Partial Public Class frmCustHistory
         ' THEN WRITE THE TOTAL REFUND TRANSACTION TO THE FINANCIALS' TABLE.
 
         If RefText.Text <> "" And Val(RefText.Text) <> 0 Then
-            theresults = Year(Now) & Month(Now) & Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
+            theresults = Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
             If RadioButton1.Checked Then
                 AdminCmd.CommandText = "INSERT INTO [Financials] ([PriceCode], [Internet], [TransactionType], [timestamp],[FullShowName],[Seat],[CustomerID],[CreditCardNumber],[AuthCode],[PNRef],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES (0, False, 'CREDIT', '" + Format(Now, "MM/dd/yy hh:mm:ss tt") + "',' ',''," + CStr(glbCustomerID) + ",'" + CrdtCardNumEncrypted + "','','" + thePNRef + "',?,?,'','','','',''," + theresults + ")"
                 AdminCmd.Parameters.Clear()

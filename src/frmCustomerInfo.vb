@@ -911,7 +911,7 @@ Public Class frmCustomerInfo
                 glbCustomerID = theIDs(1)
             End If
             For x = 0 To UBound(addTOthePath)
-                crr = addTOthePath(x).Substring(addTOthePath(x).LastIndexOf("\"))
+                crr = addTOthePath(x).Substring(addTOthePath(x).Replace("/", "\").LastIndexOf("\"))
                 brr = addTOthePath(x).Substring(addTOthePath(x).LastIndexOf("Projects\"))
 
                 zalviniaDB = New DataSet

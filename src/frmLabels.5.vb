@@ -3,7 +3,7 @@ Option Explicit On
 Partial Public Class frmLabels
     Inherits System.Windows.Forms.Form
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged, CheckBox1.CheckedChanged
         ' Any tab outside these four disables both buttons.
         If TabControl1.SelectedTab Is TabPage1 Or TabControl1.SelectedTab Is TabPage2 Or TabControl1.SelectedTab Is TabPage3 Or TabControl1.SelectedTab Is TabPage4 Then
             Button2.Enabled = True
@@ -20,6 +20,13 @@ Partial Public Class frmLabels
         End If
 
     End Sub
+    ''' <summary>
+    ''' The label text in upper case when "Print as ALL CAPs" is checked, else as it is.
+    ''' </summary>
+    Function myCaps(ByVal s As String) As String
+        If chkBoxALLCAPS.Checked Then Return UCase(s)
+        Return s
+    End Function
     Public Sub TopOfPage(ByVal Title As String)
         ViewPro1.CurrentX = 0
         ViewPro1.CurrentY = 0

@@ -191,7 +191,7 @@ Partial Public Class frmLabels
     theProjectNames = System.IO.Directory.GetFiles(driveMap & "\Projects\", "*.mdb")
     For y = 0 To UBound(theProjectNames)
       'get slash preceding project name
-      theProjNumb = theProjectNames(y).Substring(theProjectNames(y).LastIndexOf("\"))
+      theProjNumb = theProjectNames(y).Substring(theProjectNames(y).Replace("/", "\").LastIndexOf("\"))
       theProjName = theProjectNames(y).Substring(theProjectNames(y).LastIndexOf("Projects\"))
 
       ds10s = New DataSet

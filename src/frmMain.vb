@@ -99,7 +99,7 @@ Public Class frmMain
         For cntr = 0 To UBound(aryTest)
             ' This keeps only the file name and drops the 4-character ".mdb". For example
             ' "...\Projects\Spring.mdb" becomes "Spring".
-            found = aryTest(cntr).LastIndexOf("\")
+            found = aryTest(cntr).Replace("/", "\").LastIndexOf("\")
             aryTest(cntr) = aryTest(cntr).Substring(found + 1)
             aryTest(cntr) = aryTest(cntr).Substring(0, aryTest(cntr).Length - 4)
             If cntr = 0 Then

@@ -230,7 +230,7 @@ Public Class frmMerchandise
                 ' 1) reads in CreditTypes_SelectedIndexChanged.
                 If Len(CIDText.Text) <> 3 Then
                     response = MsgBox("Continue with this Credit Card purchase without a 'Card Security Code' ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Are You Sure?")
-                    If response = MsgVal.vbNo Then
+                    If response = vbNo Then
                         CIDText.Focus()
                         Exit Sub
                     End If
@@ -267,7 +267,7 @@ Public Class frmMerchandise
             If Val(CCAmtText.Text) <> 0 And VB.Mid(CreditTypes.Text, 201, 1) = "Y" Then
                 If CIDText.Text.Length <> 3 Then
                     response = MsgBox("Continue with this Credit Card purchase without a 'Card Security Code' ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Are You Sure?")
-                    If response = MsgVal.vbNo Then
+                    If response = vbNo Then
                         CIDText.Focus()
                         Exit Sub
                     End If
@@ -487,7 +487,7 @@ Public Class frmMerchandise
 
 
             response = MsgBox("Print Receipt?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Gift Card Receipt")
-            If response = MsgVal.vbYes Then
+            If response = vbYes Then
                 PrintReceiptTicket(purchaseAmount, CCAmtText.Text)
             End If
 
@@ -543,7 +543,7 @@ Public Class frmMerchandise
 
 
             response = MsgBox("Print Receipt?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Merchandise Receipt")
-            If response = MsgVal.vbYes Then
+            If response = vbYes Then
 
                 PrintReceiptTicket(purchaseAmount, CCAmtText.Text)
             End If

@@ -86,9 +86,9 @@ Public Class frmOTFPKG
                                 For y = 0 To aQEPLAN.Tables(0).Rows.Count - 1
                                     ' b. NOT yet "performed"
                                     If DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4 >= 24 Then
-                                        asDate = CStr(DateValue(DateSerial(Year(aQEPLAN.Tables(0).Rows(y)("Performances")), Month(aQEPLAN.Tables(0).Rows(y)("Performances")), Day(aQEPLAN.Tables(0).Rows(y)("Performances")) + 1))) & " " & CStr(TimeValue((CInt(DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4) Mod CInt(24)) & ":" & Minute(aQEPLAN.Tables(0).Rows(y)("Performances")) & ":00"))
+                                        asDate = CStr(DateValue(DateSerial(Year(aQEPLAN.Tables(0).Rows(y)("Performances")), Month(aQEPLAN.Tables(0).Rows(y)("Performances")), Microsoft.VisualBasic.Day(aQEPLAN.Tables(0).Rows(y)("Performances")) + 1))) & " " & CStr(TimeValue((CInt(DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4) Mod CInt(24)) & ":" & Minute(aQEPLAN.Tables(0).Rows(y)("Performances")) & ":00"))
                                     Else
-                                        asDate = CStr(DateValue(DateSerial(Year(aQEPLAN.Tables(0).Rows(y)("Performances")), Month(aQEPLAN.Tables(0).Rows(y)("Performances")), Day(aQEPLAN.Tables(0).Rows(y)("Performances"))))) & " " & CStr(TimeValue(CStr((DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4) & ":" & Minute(aQEPLAN.Tables(0).Rows(y)("Performances")) & ":00")))
+                                        asDate = CStr(DateValue(DateSerial(Year(aQEPLAN.Tables(0).Rows(y)("Performances")), Month(aQEPLAN.Tables(0).Rows(y)("Performances")), Microsoft.VisualBasic.Day(aQEPLAN.Tables(0).Rows(y)("Performances"))))) & " " & CStr(TimeValue(CStr((DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4) & ":" & Minute(aQEPLAN.Tables(0).Rows(y)("Performances")) & ":00")))
                                     End If
                                     If asDate > Now() Then
                                         nMean(iVal) = aQEPLAN.Tables(0).Rows(y)("Performances")

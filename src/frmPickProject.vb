@@ -22,7 +22,7 @@ Public Class frmPickProject
         ' An empty folder gives UBound -1, so the loop is skipped. Each full path is cut to the
         ' bare name, e.g. "\Projects\Show.mdb" becomes "Show".
         For I = 0 To UBound(TheProjects)
-            K = TheProjects(I).LastIndexOf("\")
+            K = TheProjects(I).Replace("/", "\").LastIndexOf("\")
             TheProjects(I) = TheProjects(I).Substring(K + 1)
             j = TheProjects(I).Length
             TheProjects(I) = TheProjects(I).Substring(0, j - 4)
@@ -49,16 +49,14 @@ Public Class frmPickProject
             thisProject = ListBox1.Items(ListBox1.SelectedIndex)
         End If
 
-        Try
-            ' Close errors are discarded so the connect below still runs.
-            theDBClass.CloseProjectDB()
-        Catch ex As Exception
-        End Try
-        theDBClass.ProjectDBConnect(thisProject & ".mdb")
+        ' The same reconnect, and the same job menus, as picking the project from the File menu.
+        ignoreThis = True
+        frmMain.Form.mnuProjects_Click(Nothing, Nothing)
+        ignoreThis = False
 
-        ' Project entries start at menu index 8; the one whose text matches thisProject is
+        ' Project entries start at menu index 9; the one whose text matches thisProject is
         ' checked.
-        For i = 0 To MAXMainMenuItems
+        For i = 1 To MAXMainMenuItems + 1
 
             frmMain.Form.MenuItem1.MenuItems(8 + i).Checked = False
 

@@ -141,7 +141,7 @@ Public Class frmRefundGiftCard
 
         ' The date and time parts are joined without zero padding, so the length of this Memo
         ' value varies.
-        Dim fullSaleTime As String = Year(Now) & Month(Now) & Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
+        Dim fullSaleTime As String = Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
         cmdSend = New OleDbCommand
         cmdSend.Connection = theDBClass.CustomerDBConn
         ' The original sale row is relabelled before the REFUND row is added, so the card's sale
@@ -237,7 +237,7 @@ Public Class frmRefundGiftCard
         Try
             cmdSend.ExecuteNonQuery()
 
-            sTransactionNo = Year(Now()) & Month(Now()) & Day(Now()) & Hour(Now()) & Minute(Now()) & Second(Now())
+            sTransactionNo = Year(Now()) & Month(Now()) & Microsoft.VisualBasic.Day(Now()) & Hour(Now()) & Minute(Now()) & Second(Now())
 
             cmdSend.Parameters.Clear()
             cmdSend.CommandText = "INSERT INTO [GCFinancials] ([TotalAmtThisSale],[PurchCategory], [TransactionType], [timestamp],[CustomerID], [creditCardNumber] , " & _

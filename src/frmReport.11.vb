@@ -126,7 +126,7 @@ Partial Public Class frmReport
         Dim ProjectFiles() As String = Directory.GetFiles(driveMap & "\Projects", "*.mdb")
 
         For i = 0 To UBound(ProjectFiles)
-            ProjectFiles(i) = ProjectFiles(i).Substring(ProjectFiles(i).LastIndexOf("\") + 1)
+            ProjectFiles(i) = ProjectFiles(i).Substring(ProjectFiles(i).Replace("/", "\").LastIndexOf("\") + 1)
         Next
 
         For i = 0 To UBound(ProjectFiles)

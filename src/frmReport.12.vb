@@ -54,7 +54,7 @@ Partial Public Class frmReport
         For iCtr = 0 To UBound(SubDirs)
             ' Only the file name is kept. ProjectDBConnect is given names in this form, as the
             ' thisProject & ".mdb" reconnects show.
-            SubDirs(iCtr) = SubDirs(iCtr).Substring(SubDirs(iCtr).LastIndexOf("\") + 1)
+            SubDirs(iCtr) = SubDirs(iCtr).Substring(SubDirs(iCtr).Replace("/", "\").LastIndexOf("\") + 1)
         Next
 
         For x = 0 To UBound(SubDirs)

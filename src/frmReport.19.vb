@@ -151,11 +151,11 @@ Partial Public Class frmReport
                                     ' end into the next month. Example: a performance at 31 Jan
                                     ' 22:30 gives day 32, which becomes 1 Feb, and hour (22 + 4)
                                     ' Mod 24 = 2, so the cut-off is 1 Feb 02:30.
-                                    dStartDate = CDate(CStr(DateValue(CStr(DateSerial(Year(theShowsNow.Tables(0).Rows(j)("Performances")), Month(theShowsNow.Tables(0).Rows(j)("Performances")), Day(theShowsNow.Tables(0).Rows(j)("Performances")) + 1))) & " " & TimeValue(CStr((Hour(theShowsNow.Tables(0).Rows(j)("Performances")) + 4) Mod 24) & ":" & Minute(theShowsNow.Tables(0).Rows(j)("Performances")) & ":00")))
+                                    dStartDate = CDate(CStr(DateValue(CStr(DateSerial(Year(theShowsNow.Tables(0).Rows(j)("Performances")), Month(theShowsNow.Tables(0).Rows(j)("Performances")), Microsoft.VisualBasic.Day(theShowsNow.Tables(0).Rows(j)("Performances")) + 1))) & " " & TimeValue(CStr((Hour(theShowsNow.Tables(0).Rows(j)("Performances")) + 4) Mod 24) & ":" & Minute(theShowsNow.Tables(0).Rows(j)("Performances")) & ":00")))
                                 Else
                                     ' Same cut-off without a day change. For example, 19:15 gives
                                     ' 23:15 on the same date.
-                                    dStartDate = CDate(CStr(DateValue(CStr(DateSerial(Year(theShowsNow.Tables(0).Rows(j)("Performances")), Month(theShowsNow.Tables(0).Rows(j)("Performances")), Day(theShowsNow.Tables(0).Rows(j)("Performances"))))) & " " & TimeValue(CStr(Hour(theShowsNow.Tables(0).Rows(j)("Performances")) + 4) & ":" & Minute(theShowsNow.Tables(0).Rows(j)("Performances")) & ":00")))
+                                    dStartDate = CDate(CStr(DateValue(CStr(DateSerial(Year(theShowsNow.Tables(0).Rows(j)("Performances")), Month(theShowsNow.Tables(0).Rows(j)("Performances")), Microsoft.VisualBasic.Day(theShowsNow.Tables(0).Rows(j)("Performances"))))) & " " & TimeValue(CStr(Hour(theShowsNow.Tables(0).Rows(j)("Performances")) + 4) & ":" & Minute(theShowsNow.Tables(0).Rows(j)("Performances")) & ":00")))
                                 End If
                                 ' A performance counts as current until 4 hours after its start.
                                 ' Rows are ordered by Performances, and the first current one is
@@ -215,7 +215,7 @@ Partial Public Class frmReport
                                             tSales(k, l) = 0
                                             ' Every working array is cleared for each performance,
                                             ' so the sums below hold only what is in them after
-                                            ' getFromChart for this one. The arrays must be sized
+                                            ' getOnePerfsData for this one. The arrays must be sized
                                             ' to at least (30, 9) and (30).
                                             theCounts(k, l) = 0
                                             AmountThisSeat(k, l) = 0
@@ -228,11 +228,11 @@ Partial Public Class frmReport
                                         tSCharge(k) = 0
                                     Next k
                                     Dim tempDataset As New DataSet
-                                    ' theShowsNow is copied before getFromChart and restored
+                                    ' theShowsNow is copied before getOnePerfsData and restored
                                     ' afterwards. That way row j and the loop bound still refer to
                                     ' the same rows, whatever the call leaves in it.
                                     tempDataset = theShowsNow.Copy
-                                    getFromChart(theShows, tempPerformance, theShowsNow.Tables(0).Rows(j)("Perfid"))
+                                    getOnePerfsData(theShows, tempPerformance, theShowsNow.Tables(0).Rows(j)("Perfid"))
                                     theShowsNow = tempDataset.Copy
                                     tempDataset.Clear()
                                     tempDataset.Dispose()

@@ -256,6 +256,24 @@ Partial Public Class frmReport
         End If
         DBC = Nothing
     End Sub
+    ''' <summary>
+    ''' Adds every performance of the show into the arrays through getOnePerfsData. The caller
+    ''' zeroes them first.
+    ''' </summary>
+    Public Sub getReportData(ByVal whichType As String)
+        Dim perfDS As DataSet
+        Dim k As Integer
+        perfDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [" & whichType & "]", "")
+        If theDBClass.DBErrorString <> "" Then
+            MsgBox("There was an error retrieving the PERFORMANCEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
+        End If
+        If Not perfDS Is Nothing Then
+            For k = 0 To perfDS.Tables(0).Rows.Count - 1
+                getOnePerfsData(whichType, perfDS.Tables(0).Rows(k).Item("Performances"), perfDS.Tables(0).Rows(k).Item("PerfID"))
+            Next k
+        End If
+    End Sub
     Private Sub ExitButn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExitButn.Click
         ' Clearing the shared reference stops later code from reaching a disposed form.
         form.Dispose()
@@ -284,5 +302,10 @@ Partial Public Class frmReport
         AxViewPro1.PrintDialog = VIEWPR32Lib.enumPrintDialog.pdShow
         ' Prints pages 1 to PScroll.Maximum after showing the print dialog.
         AxViewPro1.PrintPages(1, PScroll.Maximum)
+    End Sub
+    Private Sub Button1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Button1.Click
+        AxViewPro1.PrintDialog = VIEWPR32Lib.enumPrintDialog.pdShow
+        ' Prints only the page on show.
+        AxViewPro1.PrintPages(PScroll.Value, PScroll.Value)
     End Sub
 End Class

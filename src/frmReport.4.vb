@@ -61,7 +61,7 @@ Partial Public Class frmReport
             For a = 0 To UBound(iFiles)
                 ' Only the bare file name is kept; the archive and demo tests and ProjectDBConnect
                 ' all use it.
-                iFiles(a) = iFiles(a).Substring(iFiles(a).LastIndexOf("\") + 1) ' Remove the path.
+                iFiles(a) = iFiles(a).Substring(iFiles(a).Replace("/", "\").LastIndexOf("\") + 1) ' Remove the path.
             Next a
 
             Dim rptType As String

@@ -222,7 +222,7 @@ Partial Public Class frmReport
                                             tSCharge(j) = 0
                                         Next j
                                         stPerf = theData.Tables(0).Rows(jk).Item("Performances")
-                                        getFromChart(whichType, stPerf, theData.Tables(0).Rows(jk).Item("perfid"))
+                                        getOnePerfsData(whichType, stPerf, theData.Tables(0).Rows(jk).Item("perfid"))
 
                                         AxViewPro1.FontBold = True
                                         AxViewPro1.FontItalic = False
@@ -352,7 +352,7 @@ Partial Public Class frmReport
                                     tSCharge(j) = 0
                                 Next j
                                 stPerf = tfDS.Tables(0).Rows(l).Item("Performances")
-                                getFromChart(showNP(0).Trim, stPerf, tfDS.Tables(0).Rows(l).Item("PerfID"))
+                                getOnePerfsData(showNP(0).Trim, stPerf, tfDS.Tables(0).Rows(l).Item("PerfID"))
                                 AxViewPro1.FontBold = True
                                 AxViewPro1.FontItalic = False
                                 AxViewPro1.FontSize = 12

@@ -40,6 +40,14 @@ Partial Public Class frmReport
     Dim putWarning As Boolean
 
     ''' <summary>
+    ''' One show's tender totals in doSettlementReport, kept in a Hashtable by show. A Structure,
+    ''' so that assigning Nothing clears the fields.
+    ''' </summary>
+    Structure myStruct
+        Dim Cash, check, GCard, CCVisa, CCDisc, CCMC, CCAMEX, CCOther As Decimal
+    End Structure
+
+    ''' <summary>
     ''' Shared, so one reference serves every instance. Setting it from a second form replaces the
     ''' first.
     ''' </summary>

@@ -120,6 +120,41 @@ Partial Public Class frmReport
             ETime.Text = ""
         End If
     End Sub
+    Private Sub Begintext_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Begintext.TextChanged, Endtext.TextChanged
+        ' Typed dates are the report range only under Other, as YTDCheck sets it.
+        TFOption6.Checked = True
+    End Sub
+    ''' <summary>
+    ''' Lists the show's performances as the seating reports read them: the date text, spaces, "|"
+    ''' and the PerfID.
+    ''' </summary>
+    Private Sub ShowNamesList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowNamesList.SelectedIndexChanged
+        Dim ds As DataSet
+        Dim j As Integer
+        cboxPerformances.Items.Clear()
+        ' The discount summary lists coupons, which have no performances.
+        If ShowNamesList.SelectedIndex = -1 Or RptTypeList.Text = " - Summary" Then Exit Sub
+        ds = theDBClass.getDatasetSubset(1, "Select * FROM [" & ShowNamesList.Text.Split("|")(0).Trim & "] ORDER BY [Performances]", "")
+        If theDBClass.DBErrorString <> "" Then
+            MsgBox("There was an error retrieving the PERFORMANCEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
+        End If
+        If Not ds Is Nothing Then
+            For j = 0 To ds.Tables(0).Rows.Count - 1
+                cboxPerformances.Items.Add(Format(CDate(ds.Tables(0).Rows(j).Item("Performances")), "ddd MMM dd, yyyy hh:mmtt") & Space(100) & "|" & ds.Tables(0).Rows(j).Item("PerfID"))
+            Next
+        End If
+    End Sub
+    Private Sub btnLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogo.Click
+        If OFD.ShowDialog() = DialogResult.OK Then
+            txtLogo.Text = OFD.FileName
+            glbRptLogo = OFD.FileName
+            UpdateConfig("reportLogoImage", OFD.FileName)
+        End If
+    End Sub
+    Private Sub chkWithLogo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkWithLogo.CheckedChanged
+        btnLogo.Enabled = chkWithLogo.Checked
+    End Sub
     ''' <summary>
     ''' Use-all disables every date control but leaves the time boxes enabled. Values already typed
     ''' stay in place for when it is unchecked.

@@ -3,10 +3,6 @@ Option Explicit On
 Partial Public Class frmSell
     Inherits System.Windows.Forms.Form
 
-    'Moving from the fixed positions, to a sizeable show image
-    Public Const startingLeftOffset As Int32 = 10
-    Public Const iconWidth As Int32 = 12
-    Public Const iconHeight As Int32 = 14
 
 #Region " Windows Form Designer generated code "
 

@@ -480,11 +480,11 @@ Partial Class frmSell
                                         ' day. DateSerial rolls Day + 1 into the next month or
                                         ' year. Seconds are dropped.
                                         If Hour(rsTemp.Tables(0).Rows(j).Item("Performances")) + 4 >= 24 Then
-                                            theNow = CType(DateValue(DateSerial(Year(tempNow), Month(tempNow), Day(tempNow) + 1)) + _
+                                            theNow = CType(DateValue(DateSerial(Year(tempNow), Month(tempNow), Microsoft.VisualBasic.Day(tempNow) + 1)) + _
                                                 " " & TimeValue((Hour(tempNow) + 4) Mod 24 & ":" & _
                                                 Minute(tempNow) & ":00"), Date)
                                         Else
-                                            theNow = CType(DateValue(DateSerial(Year(tempNow), Month(tempNow), Day(tempNow))) + _
+                                            theNow = CType(DateValue(DateSerial(Year(tempNow), Month(tempNow), Microsoft.VisualBasic.Day(tempNow))) + _
                                                         " " & TimeValue(Hour(tempNow) + 4 & ":" & _
                                                         Minute(tempNow) & ":00"), Date)
                                         End If
@@ -696,11 +696,11 @@ Partial Class frmSell
                     If Not ShowAllChk.Checked Then
                         ' Calculating the cut-off time (keep the original date if the adjustment doesn't cross over the DATE_BOUNDARY):
                         If Hour(rsTemp.Tables(0).Rows(j).Item("Performances")) + 4 >= 24 Then
-                            theNow = CType(DateValue(DateSerial(Year(editTest), Month(editTest), Day(editTest) + 1)) + _
+                            theNow = CType(DateValue(DateSerial(Year(editTest), Month(editTest), Microsoft.VisualBasic.Day(editTest) + 1)) + _
                                 " " & TimeValue((Hour(editTest) + 4) Mod 24 & ":" & _
                                 Minute(editTest) & ":00"), Date)
                         Else
-                            theNow = CType(DateValue(DateSerial(Year(editTest), Month(editTest), Day(editTest))) + _
+                            theNow = CType(DateValue(DateSerial(Year(editTest), Month(editTest), Microsoft.VisualBasic.Day(editTest))) + _
                                         " " & TimeValue(Hour(editTest) + 4 & ":" & _
                                         Minute(editTest) & ":00"), Date)
                         End If
@@ -733,7 +733,7 @@ Partial Class frmSell
                 If Not ignoreThis Then                  'last time we didn't make any changes
                     ' With several performances the drop-down opens for the user to choose,
                     ' and no seats load until one is picked.
-                    SendMessage(PerfList.Handle, CB_SHOWDROPDOWN, True, 0)
+                    PerfList.DroppedDown = True
                     PerfList.Focus()
                 End If
             End If
@@ -802,7 +802,7 @@ Partial Class frmSell
         'then indicate that the performance tonight has STARTED, flagging it with a different OnSale Color:
 
         If hasEdits.Month = Month(Now) Then
-            If hasEdits.Day = Day(Now) Then
+            If hasEdits.Day = Microsoft.VisualBasic.Day(Now) Then
                 If hasEdits.Hour <= Hour(Now) + 1 Then
 
                     mainPicture.BackColor = System.Drawing.Color.Beige

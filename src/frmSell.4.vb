@@ -1,7 +1,6 @@
 Partial Public Class frmSell
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function bitblt Lib "gdi32.dll" Alias "BitBlt" (ByVal hdcDest As IntPtr, ByVal nxDest As Integer, ByVal nyDest As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, ByVal nxSrc As Integer, ByVal nySrc As Integer, ByVal dwRop As Integer) As Long
 
     Private Sub LoadShowSeats()
         Dim repeatseat, i, j As Integer
@@ -482,13 +481,8 @@ Partial Public Class frmSell
         End With
         g2 = Graphics.FromImage(formImage)
 
-        ptrFrom = g1.GetHdc
-        ptrTo = g2.GetHdc
-        ' &HCC0020 is the GDI SRCCOPY code, a straight copy. It reads from the screen, so any
-        ' window covering the form is captured too.
-        bitblt(ptrTo, 0, 0, Me.Size.Width, Me.Size.Height, ptrFrom, 0, 0, &HCC0020)
-        g1.ReleaseHdc(ptrFrom)
-        g2.ReleaseHdc(ptrTo)
+        ' A straight copy that reads from the screen, so any window covering the form is captured too.
+        g2.CopyFromScreen(Me.PointToScreen(New Point(0, 0)), New Point(0, 0), Me.Size)
     End Sub
 
     Private Sub UnSelectAllButn_Click(sender As Object, e As EventArgs) Handles UnSelectAllButn.Click

@@ -1,6 +1,5 @@
 Option Strict Off
 Imports System.Runtime.InteropServices.Marshal
-Imports System.Runtime.InteropServices._Attribute
 Imports System.Windows.Forms.AxHost
 Partial Public Class frmSell
     Inherits System.Windows.Forms.Form

@@ -303,5 +303,49 @@ Partial Public Class frmSellPKG
     Public Sub endPaint()
         mainPicture.Image = lBitmap
     End Sub
+    ''' <summary>
+    ''' Handles all four buttons. Each button's Tag holds its quadrant as 0 to 3, shown 1-based in
+    ''' QLbl; that quadrant's seats are drawn with the images frmSell's QuadButn1_Click picks.
+    ''' </summary>
+    Private Sub QuadButn1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles QuadButn4.Click, QuadButn3.Click, QuadButn2.Click, QuadButn1.Click
+        Dim i As Integer
+        Dim imgCtl As PictureBox
+        thisQuad = Val(CType(sender, Button).Tag)
+        QLbl.Text = thisQuad + 1
+        Cursor = Cursors.WaitCursor
+        startPaint()
+        For i = 1 To ctlImageCount
+            If InThisQuad(thisQuad, i) Then
+                If ctlImage(i).Tag.StartsWith("Y") Then
+                    imgCtl = SelectedImg
+                ElseIf ctlImage(i).Tag = "N9" Then
+                    Select Case ctlImage(i).PriceQuote
+                        Case "G"
+                            imgCtl = GImg
+                        Case "C"
+                            imgCtl = CompIMG
+                        Case "R"
+                            imgCtl = RImg
+                        Case "H"
+                            imgCtl = HouseImg
+                        Case Else
+                            imgCtl = lSoldIMG(Val(ctlImage(i).PriceQuote))
+                    End Select
+                ElseIf ctlImage(i).KnownAs.IndexOf("$ADA$") <> -1 Then
+                    imgCtl = ADAImg
+                ElseIf ctlImage(i).KnownAs.IndexOf("$OBS$") <> -1 Then
+                    imgCtl = AOImg
+                ElseIf ctlImage(i).CustomerID <> 0 Then
+                    imgCtl = UAImg
+                Else
+                    imgCtl = lPrLegendImg(ctlImage(i).PrModel)
+                End If
+                PaintSeat(i, imgCtl)
+            End If
+        Next
+        endPaint()
+        Cursor = Cursors.Default
+        PRList.Focus()
+    End Sub
 
 End Class

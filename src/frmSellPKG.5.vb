@@ -562,7 +562,7 @@ Partial Public Class frmSellPKG
         HoldAmountPaid4 += Val(Units(2))
 
 
-        TheMemo = Year(Now) & Month(Now) & Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
+        TheMemo = Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
 
         If (Val(ServiceChargeValue) > 0) Then
             ServiceChargeValue = CDbl(ServiceChargeValue) / CInt(List1.Items.Count * theChartMAX)

@@ -1,0 +1,116 @@
+'The tests' helpers: a fresh data folder for each test, and a user who answers the program's dialogs.
+Public Module Harness
+    'every message box shown, as "caption: text", in order
+    Public Shown As New List(Of String)
+
+    Private ReadOnly answers As New List(Of Func(Of Form, Boolean))
+    Private ReadOnly seen As New HashSet(Of Form)
+    <ThreadStatic> Private watcher As Timer
+
+    'Builds a fresh data folder from the shipped scripts, points ZALVINIA.config at it and runs the program's Init.
+    Public Function FreshData() As String
+        Dim exeDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim dataDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "lorlelin-" & Guid.NewGuid().ToString("N"))
+        Dim p As Process = Process.Start(New ProcessStartInfo("bash", """" & exeDir & "Data/build-data.sh"" """ & dataDir & """ """ & exeDir & """") With {.UseShellExecute = False})
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+        Shown.Clear()
+        answers.Clear()
+        Watch()
+        LorleLin.Init()
+        Return dataDir
+    End Function
+
+    'The next message box whose caption or text holds `match` is answered with the button `button`.
+    Public Sub Answer(ByVal match As String, ByVal button As String)
+        Watch()
+        answers.Add(Function(f As Form)
+                        Dim text As String = MessageText(f)
+                        If text Is Nothing OrElse Not (f.Text & ": " & text).Contains(match) Then Return False
+                        Return Press(f, button)
+                    End Function)
+    End Sub
+
+    'The next input box whose prompt holds `match` gets `typed` and OK.
+    Public Sub Type(ByVal match As String, ByVal typed As String)
+        Watch()
+        answers.Add(Function(f As Form)
+                        If f.GetType() IsNot GetType(Form) Then Return False
+                        Dim prompt As Label = f.Controls.OfType(Of Label)().FirstOrDefault()
+                        If prompt Is Nothing OrElse Not (f.Text & prompt.Text).Contains(match) Then Return False
+                        f.Controls.OfType(Of TextBox)().First().Text = typed
+                        Return Press(f, "OK")
+                    End Function)
+    End Sub
+
+    'The next open form of type T is handed to `act` (set its fields, click its buttons) while it is modal.
+    Public Sub OnForm(Of T As Form)(ByVal act As Action(Of T))
+        Watch()
+        answers.Add(Function(f As Form)
+                        If Not TypeOf f Is T OrElse Not f.Visible Then Return False
+                        act(DirectCast(f, T))
+                        Return True
+                    End Function)
+    End Sub
+
+    'Clicks the button whose text, without its access-key mark, is `text`.
+    Public Function Press(ByVal f As Control, ByVal text As String) As Boolean
+        For Each b As Button In AllControls(f).OfType(Of Button)()
+            If b.Text.Replace("&", "").Trim().Equals(text, StringComparison.OrdinalIgnoreCase) Then
+                b.PerformClick()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    Public Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each c As Control In parent.Controls
+            all.Add(c)
+            all.AddRange(AllControls(c))
+        Next
+        Return all
+    End Function
+
+    'Lets the program's timers, paints and queued events run.
+    Public Sub Pump(Optional ByVal times As Integer = 5)
+        For i As Integer = 1 To times
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
+    Private Function MessageText(ByVal f As Form) As String
+        Dim field As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        If field Is Nothing Then Return Nothing
+        Return CStr(field.GetValue(f))
+    End Function
+
+    Private Sub Watch()
+        If watcher IsNot Nothing Then Return
+        watcher = New Timer With {.Interval = 100}
+        AddHandler watcher.Tick, AddressOf Look
+        watcher.Start()
+    End Sub
+
+    'A message box that nothing waits for is read and closed with its first button, as a user presses OK.
+    Private Sub Look(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In New ArrayList(Application.OpenForms)
+            Dim text As String = MessageText(f)
+            If text IsNot Nothing AndAlso Not f.Visible Then Continue For
+            If text IsNot Nothing AndAlso seen.Add(f) Then Shown.Add(f.Text & ": " & text)
+            Dim handled As Boolean = False
+            For Each a As Func(Of Form, Boolean) In answers.ToArray()
+                If a(f) Then
+                    answers.Remove(a)
+                    handled = True
+                    Exit For
+                End If
+            Next
+            If Not handled AndAlso text IsNot Nothing Then
+                f.Controls.OfType(Of Button)().First().PerformClick()
+            End If
+        Next
+    End Sub
+End Module
