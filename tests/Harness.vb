@@ -21,6 +21,37 @@ Public Module Harness
         Return dataDir
     End Function
 
+    'A fresh data folder and the program's main window as it starts (the splash clicked away).
+    Public Function OpenMain() As frmMain
+        Global.LorleLin.My.MyProject.Forms.frmMain = Nothing
+        FreshData()
+        OnForm(Of FrmSplash)(Sub(f) f.JustLeave())
+        Global.LorleLin.My.MyProject.Forms.frmMain.Show()
+        Pump()
+        Return frmMain.Form
+    End Function
+
+    'File > Login as that user.
+    Public Sub LogIn(ByVal main As frmMain, Optional ByVal name As String = "admin", Optional ByVal password As String = "admin")
+        OnForm(Of frmLogin)(Sub(f)
+                                f.AdminName.Text = name
+                                f.AdminPWord.Text = password
+                                f.OKButn.PerformClick()
+                            End Sub)
+        main.MenuItem2.PerformClick()
+        Pump()
+    End Sub
+
+    'The main window, logged in as admin, with the demo project picked from the File menu.
+    Public Function OpenProject() As frmMain
+        Dim main As frmMain = OpenMain()
+        LogIn(main)
+        Answer("leave the current project", "Yes")
+        main.mnuProjects.PerformClick()
+        Pump()
+        Return main
+    End Function
+
     'The next message box whose caption or text holds `match` is answered with the button `button`.
     Public Sub Answer(ByVal match As String, ByVal button As String)
         Watch()
