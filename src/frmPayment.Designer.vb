@@ -53,7 +53,7 @@ Partial Class frmPayment
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents DonorAmtText As System.Windows.Forms.TextBox
     Friend WithEvents Label11 As System.Windows.Forms.Label
-    Friend WithEvents DonorCampList As System.Windows.Forms.ComboBox
+    Friend WithEvents DonorCampText As System.Windows.Forms.TextBox
     Friend WithEvents Label20 As System.Windows.Forms.Label
     Friend WithEvents OKButn As System.Windows.Forms.Button
     Friend WithEvents CancelButn As System.Windows.Forms.Button
@@ -109,7 +109,7 @@ Partial Class frmPayment
         Me.Label10 = New System.Windows.Forms.Label()
         Me.DonorAmtText = New System.Windows.Forms.TextBox()
         Me.Label11 = New System.Windows.Forms.Label()
-        Me.DonorCampList = New System.Windows.Forms.ComboBox()
+        Me.DonorCampText = New System.Windows.Forms.TextBox()
         Me.Label20 = New System.Windows.Forms.Label()
         Me.OKButn = New System.Windows.Forms.Button()
         Me.CancelButn = New System.Windows.Forms.Button()
@@ -460,7 +460,7 @@ Partial Class frmPayment
         Me.DonorFrame.Controls.Add(Me.Label10)
         Me.DonorFrame.Controls.Add(Me.DonorAmtText)
         Me.DonorFrame.Controls.Add(Me.Label11)
-        Me.DonorFrame.Controls.Add(Me.DonorCampList)
+        Me.DonorFrame.Controls.Add(Me.DonorCampText)
         Me.DonorFrame.Location = New System.Drawing.Point(310, 275)
         Me.DonorFrame.Name = "DonorFrame"
         Me.DonorFrame.Size = New System.Drawing.Size(280, 52)
@@ -489,16 +489,15 @@ Partial Class frmPayment
         Me.Label11.Name = "Label11"
         Me.Label11.Size = New System.Drawing.Size(110, 18)
         Me.Label11.TabIndex = 3
-        Me.Label11.Text = "Campaign"
+        Me.Label11.Text = "Campaign #"
         Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'DonorCampList
+        'DonorCampText
         '
-        Me.DonorCampList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.DonorCampList.Location = New System.Drawing.Point(115, 26)
-        Me.DonorCampList.Name = "DonorCampList"
-        Me.DonorCampList.Size = New System.Drawing.Size(160, 21)
-        Me.DonorCampList.TabIndex = 1
+        Me.DonorCampText.Location = New System.Drawing.Point(115, 26)
+        Me.DonorCampText.Name = "DonorCampText"
+        Me.DonorCampText.Size = New System.Drawing.Size(75, 20)
+        Me.DonorCampText.TabIndex = 1
         '
         'Label20
         '

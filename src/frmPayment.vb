@@ -180,7 +180,7 @@ Public Class frmPayment
 
             If CreditTypes.Text.Substring(200, 1) = "Y" And Len(CIDText.Text) <> 3 Then
                 response = MsgBox("Continue with this Credit Card purchase without a 'Card Security Code' ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Are You Sure?")
-                If response = MsgVal.vbNo Then
+                If response = vbNo Then
                     CIDText.Focus()
                     Exit Sub
                 End If
@@ -265,7 +265,8 @@ Public Class frmPayment
         glbDonorCampID = -1
         If CanDoDonor Then
             glbDonorAmt = CDec(Val(DonorAmtText.Text))
-            If DonorCampList.SelectedIndex <> -1 Then glbDonorCampID = CInt(DonorCampList.Text.Substring(DonorCampList.Text.LastIndexOf("|") + 1))
+            ' The sale records a donation only with a campaign other than -1; blank is campaign 0.
+            If glbDonorAmt <> 0 Then glbDonorCampID = CInt(Val(DonorCampText.Text))
         End If
 
         Dispose()
@@ -413,7 +414,7 @@ Public Class frmPayment
     ''' <summary>
     ''' Amount boxes take digits, Backspace and "." (Keys.Delete is 46); Enter moves on.
     ''' </summary>
-    Private Sub CashAmtText_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CashAmtText.KeyPress, CheckAmttext.KeyPress, CreditAmtText.KeyPress, GCAmtText.KeyPress, DiscText.KeyPress, DonorAmtText.KeyPress
+    Private Sub CashAmtText_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CashAmtText.KeyPress, CheckAmttext.KeyPress, CreditAmtText.KeyPress, GCAmtText.KeyPress, DiscText.KeyPress, DonorAmtText.KeyPress, DonorCampText.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
             SelectNextControl(sender, True, True, True, True)
@@ -537,17 +538,6 @@ Public Class frmPayment
         glbDonorAmt = 0
         glbDonorCampID = -1
         DonorFrame.Visible = CanDoDonor
-
-        ' The donation campaigns of ZALVINIADonor.mdb, laid out "name   |ID" like the report lists.
-        If CanDoDonor Then
-            ds = theDBClass.getGlbDataset("MT_DBases\ZALVINIADonor.mdb", "SELECT * FROM [Campaigns]")
-            If theDBClass.DBErrorString = "" AndAlso Not ds Is Nothing AndAlso ds.Tables(0).Rows.Count <> 0 Then
-                For i = 0 To ds.Tables(0).Rows.Count - 1
-                    DonorCampList.Items.Add(ds.Tables(0).Rows(i)("CampaignName") & Space(100) & "|" & ds.Tables(0).Rows(i)("CampaignID"))
-                Next
-                ds.Dispose()
-            End If
-        End If
 
         CouponList.Items.Add(My.Resources.myLabels.MANUAL)
         CouponList.SelectedIndex = 0
