@@ -115,6 +115,8 @@ Partial Public Class frmCustHistory
                     GoTo ExitTheSub
                 End If
             End If
+        End If
+        If RadioButton1.Checked Then
             If CardNumText.Text.Substring(0, 4) <> "XXXX" Then
                 If CardNumText.Text.Length <> 19 And CardNumText.Text.Length <> 18 Then
                     dataresult = MsgBox("The credit card number appears malformed...", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Continue as a Cash Refund?")

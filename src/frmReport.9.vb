@@ -541,8 +541,8 @@ Partial Public Class frmReport
                         numShow = ds3.Tables(0).Rows(ctr).Item("theShows")
                         ' Keeps the text before the first underscore, so "Hamlet_A" gives
                         ' "Hamlet". An entry with no underscore makes IndexOf return -1, and
-                        ' Substring then throws ArgumentOutOfRangeException. Only ALL_ALL trims
-                        ' the name this way; ALL_EACH uses the full entry as the table name.
+                        ' Substring then throws ArgumentOutOfRangeException. ALL_EACH trims the
+                        ' name the same way.
                         numShow = numShow.Substring(0, numShow.IndexOf("_"))
 
                         'blank line before the next performance header
@@ -746,10 +746,11 @@ Partial Public Class frmReport
                     ds3 = ds.Copy
 
                     For ctr = 0 To ds3.Tables(0).Rows.Count - 1
-                        ' The full entry, with any "]" removed, is used as the table name for this
-                        ' show's performances. A null value throws InvalidCastException on this
-                        ' String assignment.
+                        ' The text before the first "_" names this show's performance table, as in
+                        ' ALL_ALL. A null value throws InvalidCastException on this String
+                        ' assignment.
                         numShow = ds3.Tables(0).Rows(ctr).Item("theShows")
+                        numShow = numShow.Substring(0, numShow.IndexOf("_"))
 
                         'get the performances of this show
                         ds = getDatasetSubset(1, "SELECT * FROM " & "[" & numShow.Replace("]", "") & "]", "")

@@ -346,6 +346,7 @@ Partial Public Class frmReport
                     Else
                         ' No redeemed GC found; use this seat's amount
                         lServiceCharge = CDec(theSubDataSet.Tables(0).Rows(i).Item("AmountThisSeat"))
+                        lSeatPrice = CDec(theSubDataSet.Tables(0).Rows(i).Item("AmountThisSeat"))
                     End If
 
                     lPerformance = lPerformance & Format(lServiceCharge, "currency")

@@ -50,9 +50,9 @@ Partial Public Class frmSellPKG
 
         If doingXCHG Then
 
-            ' In exchange mode, only seats whose KnownAs contains "$PKG$" respond; other clicks
-            ' are ignored without a message.
-            If ctlImage(whichSeat).KnownAs.IndexOf("$PKG$") = -1 Then
+            ' In exchange mode, only sold seats whose KnownAs contains "$PKG$" respond; other sold
+            ' seats are ignored without a message. Unsold seats are the targets.
+            If ctlImage(whichSeat).KnownAs.IndexOf("$PKG$") = -1 And ImgMagnify.Tag.substring(1, 1) = "9" Then
                 Exit Sub
             End If
 

@@ -104,10 +104,11 @@ Public Module Harness
         Return all
     End Function
 
-    'Lets the program's timers, paints and queued events run.
+    'Lets the program's timers, paints and queued events run, and the message loop go idle as Application.Run does.
     Public Sub Pump(Optional ByVal times As Integer = 5)
         For i As Integer = 1 To times
             Application.DoEvents()
+            Application.RaiseIdle(EventArgs.Empty)
             Threading.Thread.Sleep(20)
         Next
     End Sub

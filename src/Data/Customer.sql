@@ -36,9 +36,9 @@ INSERT INTO theCustomers (CustomerID, LastName, FirstName, Salutation, AddLine1,
   MAddLine1, MAddLine2, MCity, MState, MZip, Telephone, WorkPhone, Email, MemoData, Group1Chk, DateAdded, LastSaleDate,
   CreditCardNumber, CardExpires, CardType) VALUES
   (1, 'Smith', 'John', 'Mr.', '12 Main St', '', 'Springfield', 'IL', '62701', '12 Main St', '', 'Springfield', 'IL', '62701',
-   '217-555-0101', '', 'john.smith@example.com', '', 1, datetime('now', 'localtime', '-60 days'), date('now', 'localtime') || ' 00:00:00', '', '', ''),
+   '217-555-0101', '', 'john.smith@example.com', '', 1, datetime('now', 'localtime', '-60 days'), date('now', 'localtime') || ' 00:00:00', NULL, NULL, NULL),
   (2, 'Jones', 'Mary', 'Ms.', '45 Oak Ave', 'Apt 2', 'Springfield', 'IL', '62702', '45 Oak Ave', 'Apt 2', 'Springfield', 'IL', '62702',
-   '217-555-0102', '217-555-0199', 'mary.jones@example.com', '', 0, datetime('now', 'localtime', '-30 days'), date('now', 'localtime') || ' 00:00:00', '', '', '');
+   '217-555-0102', '217-555-0199', 'mary.jones@example.com', '', 0, datetime('now', 'localtime', '-30 days'), date('now', 'localtime') || ' 00:00:00', NULL, NULL, NULL);
 INSERT INTO GiftCardsTbl SELECT c, g, a, datetime('now', 'localtime'), 0, 'Spring.mdb', m FROM (SELECT
   strftime('%Y', 'now', 'localtime') || (strftime('%m', 'now', 'localtime') + 0) || (strftime('%d', 'now', 'localtime') + 0) ||
   (strftime('%H', 'now', 'localtime') + 0) || (strftime('%M', 'now', 'localtime') + 0) || (strftime('%S', 'now', 'localtime') + 0) AS m),
