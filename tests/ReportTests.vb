@@ -7,8 +7,6 @@ Public Class ReportTests
     'The demo project open and Reports clicked.
     Private Function OpenReports() As frmReport
         Dim main As frmMain = OpenProject()
-        'Mono leaves the window disabled after the splash and login dialogs dispose themselves (.NET enables it again)
-        main.Enabled = True
         Global.LorleLin.My.MyProject.Forms.frmReport = Nothing
         main.MenuItem32.PerformClick()
         Pump()

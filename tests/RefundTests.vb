@@ -1,0 +1,127 @@
+'Refunds: a customer's seats (Refunds > Customer) and fast sales (Refunds > Fast Sale).
+Public Class RefundTests
+    <Fact>
+    Public Sub CustomerRefundWithoutACardGoesOnInCashAndRecordsTheExtra()
+        Dim main As frmMain = OpenProject()
+        UseDialog(Of frmCustomerInfo)(
+            Sub(c)
+                c.SearchText.Text = "SMITH"
+                UseDialog(Of frmCustHistory)(
+                    Sub(h)
+                        Assert.Equal("Customer Refund", h.Text)
+                        h.completeHistChk.Checked = True
+                        h.List1.SelectedIndex = 0
+                        h.RefText.Text = "5"
+                        Answer("No credit card number was found", "Yes")
+                        Answer("You are about to REFUND: $35.00", "Yes")
+                        Answer("REFUND RECEIPT?", "No")
+                        ClickIdle(h.GOButn)
+                        ClickIdle(h.EXITButn)
+                    End Sub)
+                ClickIdle(c.HistoryButn)
+                ClickIdle(c.ExitButn)
+            End Sub)
+        OpenMenu(main.MenuItem34)
+        Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND: $35.00 (and return seats to 'Available'.)" & vbCrLf & vbCrLf & "as 'CASH'."))
+        Assert.Contains("Thanks: The REFUND operation is complete.", Shown)
+        Dim seat As DataRow = DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A1'")(0)
+        Assert.Equal(0L, CLng(seat("Owner")))
+        Assert.Equal(0, CInt(seat("PurchCategory")))
+        Dim fin As DataRowCollection = DbRows(1, "SELECT * FROM [Financials] WHERE [CustomerID]=1 AND [TransactionType]<>'SALEWIDE' ORDER BY [theID]")
+        Assert.Equal({"SOLD/REFUND", "REFUND", "CREDIT"}, fin.Cast(Of DataRow).Select(Function(r) CStr(r("TransactionType"))).ToArray())
+        Assert.Equal("A1", fin(1)("Seat"))
+        Assert.Equal("30|0|0", fin(1)("TotalForSale"))
+        Assert.Equal(30D, fin(1)("AmountThisSeat"))
+        Assert.Equal("5|0|0", fin(2)("TotalForSale"))
+        Assert.Equal(2, DbRows(2, "SELECT * FROM [Transactions] WHERE [TransType]='REFUND' AND [CustomerID]=1").Count)
+    End Sub
+
+    <Fact>
+    Public Sub RefundToANewGiftCardAsAUserNeedsTheAdminPassword()
+        Dim main As frmMain = OpenMain()
+        LogIn(main, "user", "user")
+        Answer("leave the current project", "Yes")
+        main.mnuProjects.PerformClick()
+        UseDialog(Of frmCustomerInfo)(
+            Sub(c)
+                c.SearchText.Text = "SMITH"
+                UseDialog(Of frmCustHistory)(
+                    Sub(h)
+                        h.completeHistChk.Checked = True
+                        h.List1.SelectedIndex = 0
+                        h.RadioButton3.Checked = True
+                        h.GCNumber.Text = "3001"
+                        h.GCAmount.Text = "30"
+                        Answer("CREATE A NEW CARD?", "Yes")
+                        AdminPassword("admin", "wrong")
+                        ClickIdle(h.GOButn)
+                        AdminPassword("admin", "admin")
+                        Answer("REFUND RECEIPT?", "No")
+                        ClickIdle(h.GOButn)
+                        ClickIdle(h.EXITButn)
+                    End Sub)
+                ClickIdle(c.HistoryButn)
+                ClickIdle(c.ExitButn)
+            End Sub)
+        OpenMenu(main.MenuItem34)
+        Assert.Contains("Card Added: Gift Card: 3001 was added.", Shown)
+        Assert.Contains("Sorry: The password is incorrect.", Shown)
+        Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND and return seats to 'Available'."))
+        Dim card As DataRow = DbRows(0, "SELECT * FROM [GiftCardsTbl] WHERE [GiftCardID]='3001'")(0)
+        Assert.Equal("1_2", card("CustomerID"))
+        Assert.Equal(30D, card("GiftCardAmount"))
+        Assert.Equal(58, CInt(card("LastTransactionType")))
+        Dim refund As DataRow = DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]='REFUND'")(0)
+        Assert.Equal("0|0|0", refund("TotalForSale"))
+        Assert.Equal(0L, CLng(DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A1'")(0)("Owner")))
+    End Sub
+
+    <Fact>
+    Public Sub FastSaleRefundCreditsTheCardThroughTheGateway()
+        Dim main As frmMain = OpenProject()
+        UseDialog(Of frmRefundFastSale)(
+            Sub(f)
+                ClickIdle(f.RefreshButn)
+                Assert.Equal(1, f.List1.Items.Count)
+                f.List1.SelectedIndex = 0
+                f.VoidCardChk.Checked = True
+                f.CardNumberText0.Text = "4111"
+                f.CardNumberText1.Text = "1111"
+                f.CardNumberText2.Text = "1111"
+                f.CardNumberText3.Text = "1111"
+                f.ExpMonthText.Text = "12"
+                f.ExpYearText.Text = "30"
+                Answer("You are about to REFUND: $25.00", "Yes")
+                ClickIdle(f.GoButn)
+                ClickIdle(f.EXITButn)
+            End Sub)
+        OpenMenu(main.MenuItem35)
+        Assert.Contains(Shown, Function(m) m.EndsWith("as a 'CREDIT' to a CREDIT CARD."))
+        Assert.Contains("Thanks: The REFUND operation is complete.", Shown)
+        Assert.Equal(0L, CLng(DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A2'")(0)("Owner")))
+        Assert.Equal("SOLD/REFUND", DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='A2' AND [CustomerID]=-1 AND [PurchCategory]=9")(0)("TransactionType"))
+        Dim refund As DataRow = DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]='REFUND'")(0)
+        Assert.Equal("0|0|25", refund("TotalForSale"))
+        Assert.Equal("NO_AUTH", refund("PNRef"))
+        Assert.Equal(0L, CLng(refund("CustomerID")))
+        Assert.Equal("0|0|25", DbRows(2, "SELECT * FROM [Transactions] WHERE [TransType]='REFUND'")(0)("Amount"))
+    End Sub
+
+    <Fact>
+    Public Sub FastSaleRefundToAnIncompleteCardStopsUntouched()
+        Dim main As frmMain = OpenProject()
+        UseDialog(Of frmRefundFastSale)(
+            Sub(f)
+                ClickIdle(f.RefreshButn)
+                f.List1.SelectedIndex = 0
+                f.VoidCardChk.Checked = True
+                f.CardNumberText0.Text = "4111"
+                Answer("No credit card number was found", "No")
+                ClickIdle(f.GoButn)
+                ClickIdle(f.EXITButn)
+            End Sub)
+        OpenMenu(main.MenuItem35)
+        Assert.Equal(-1L, CLng(DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A2'")(0)("Owner")))
+        Assert.Equal(0, DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]<>'SOLD' AND [TransactionType]<>'SALEWIDE'").Count)
+    End Sub
+End Class
