@@ -124,7 +124,7 @@ Partial Public Class frmSell
                 End If
             End If
             If TickOrEnv0.Checked Or TickOrEnv2.Checked Then
-                theDS = theDBClass.getDatasetSubset(1, "Select * FROM [financials] WHERE [TransactionType]='SOLD' and [PurchCategory]=9 and [Internet]=True " & whereStr, "")
+                theDS = theDBClass.getDatasetSubset(1, "Select * FROM [financials] WHERE [TransactionType]='SOLD' and [PurchCategory]=9 and [Internet]=False " & whereStr, "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving Sales: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Me.Cursor = Cursors.Default

@@ -482,7 +482,10 @@ Partial Public Class frmSell
         g2 = Graphics.FromImage(formImage)
 
         ' A straight copy that reads from the screen, so any window covering the form is captured too.
-        g2.CopyFromScreen(Me.PointToScreen(New Point(0, 0)), New Point(0, 0), Me.Size)
+        ' Only the part of the form that lies on the screen can be read from it.
+        Dim origin As Point = Me.PointToScreen(New Point(0, 0))
+        Dim part As Rectangle = Rectangle.Intersect(New Rectangle(origin, Me.Size), Screen.FromControl(Me).Bounds)
+        g2.CopyFromScreen(part.Location, New Point(part.X - origin.X, part.Y - origin.Y), part.Size)
     End Sub
 
     Private Sub UnSelectAllButn_Click(sender As Object, e As EventArgs) Handles UnSelectAllButn.Click
