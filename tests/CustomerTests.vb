@@ -117,7 +117,7 @@ Public Class CustomerTests
                                   End Sub)
         main.MenuItem40.PerformClick()
         Pump()
-        Dim label As String = Printed(since, "Ms. Mary Jones")
+        Dim label As String = PdfText(since, "Ms. Mary Jones")
         Assert.Matches("Ms\. Mary Jones\s+45 Oak Ave\s+Apt 2\s+Spring.+, IL\s+62702", label)
     End Sub
 
@@ -343,19 +343,4 @@ Public MustInherit Class FormDriver
         Return texts
     End Function
 
-    'The text of the first PDF the printer stand-in writes after `since` that holds `expected`.
-    Protected Shared Function Printed(ByVal since As Date, ByVal expected As String) As String
-        Dim dir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        For i As Integer = 1 To 60
-            Threading.Thread.Sleep(250)
-            If Not IO.Directory.Exists(dir) Then Continue For
-            For Each pdf As String In IO.Directory.GetFiles(dir, "*.pdf").Where(Function(p) IO.File.GetLastWriteTime(p) >= since)
-                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim text As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If text.Contains(expected) Then Return text
-            Next
-        Next
-        Return ""
-    End Function
 End Class

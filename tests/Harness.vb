@@ -113,6 +113,22 @@ Public Module Harness
         Next
     End Sub
 
+    'The text of the PDF printed since `since` that holds `marker` (the printer writes it a few seconds later).
+    Public Function PdfText(ByVal since As Date, ByVal marker As String) As String
+        Dim dir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        For i As Integer = 1 To 150
+            For Each pdf As String In If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), New String() {})
+                If IO.File.GetLastWriteTime(pdf) < since Then Continue For
+                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim text As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If text.Contains(marker) Then Return text
+            Next
+            Threading.Thread.Sleep(200)
+        Next
+        Throw New TimeoutException("no PDF holds " & marker)
+    End Function
+
     Private Function MessageText(ByVal f As Form) As String
         Dim field As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         If field Is Nothing Then Return Nothing

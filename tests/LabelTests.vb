@@ -81,7 +81,7 @@ Public Class LabelTests
                End Sub)
         Assert.Equal({"Ms. Mary Jones", "Mr. John Smith"}, names)
         Assert.Equal({"MS. MARY JONES", "45 OAK AVE", "APT 2", "SPRINGFIELD, IL    62702", "MR. JOHN SMITH", "12 MAIN ST", "SPRINGFIELD, IL    62701"}, preview)
-        Assert.Matches("MS\. MARY JONES +MR\. JOHN SMITH", Printed(since, "MR. JOHN SMITH"))
+        Assert.Matches("MS\. MARY JONES +MR\. JOHN SMITH", PdfText(since, "MR. JOHN SMITH"))
     End Sub
 
     <Fact>

@@ -290,26 +290,10 @@ Public Class ReportTests
         f.PScroll.Value = 2
         Dim since As Date = Now.AddSeconds(-1)
         f.Button1.PerformClick()
-        Dim text As String = PrintedPdf(since, "Sale-Wide Fee Total")
+        Dim text As String = PdfText(since, "Sale-Wide Fee Total")
         Assert.Equal(1, text.Count(Function(c) c = ControlChars.FormFeed))
         Assert.DoesNotContain("Fast Sale", text)
     End Sub
-
-    'The text of the PDF printed since `since` that holds `marker` (the printer writes it a few seconds later).
-    Private Function PrintedPdf(ByVal since As Date, ByVal marker As String) As String
-        Dim dir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        For i As Integer = 1 To 150
-            For Each pdf As String In If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), New String() {})
-                If IO.File.GetLastWriteTime(pdf) < since Then Continue For
-                Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim text As String = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If text.Contains(marker) Then Return text
-            Next
-            Threading.Thread.Sleep(200)
-        Next
-        Throw New TimeoutException("no PDF holds " & marker)
-    End Function
 
     <Fact>
     Public Sub LogoPickedWithItsButtonIsKeptAndPrinted()
