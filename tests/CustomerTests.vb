@@ -297,24 +297,9 @@ Public Class CustomerTests
     End Sub
 End Class
 
-'What the customer and label tests share: driving modal forms, reading the print preview and the printed PDFs.
+'What the customer and label tests share: driving modal forms and reading the print preview.
 Public MustInherit Class FormDriver
-    Implements IDisposable
-
-    Protected ReadOnly thrown As New List(Of Exception)
-
-    Public Sub New()
-        AddHandler Application.ThreadException, AddressOf Record
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        RemoveHandler Application.ThreadException, AddressOf Record
-        Assert.Empty(thrown)
-    End Sub
-
-    Private Sub Record(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
-        thrown.Add(e.Exception)
-    End Sub
+    Inherits GuardedTests
 
     'While form T is modal, runs act from the form's own message loop, so the dialogs act opens get answered.
     Protected Sub Drive(Of T As Form)(ByVal act As Action(Of T))

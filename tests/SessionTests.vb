@@ -2,7 +2,7 @@
 Public MustInherit Class GuardedTests
     Implements IDisposable
 
-    Private ReadOnly thrown As New List(Of Exception)
+    Protected ReadOnly thrown As New List(Of Exception)
 
     Protected Sub New()
         AddHandler Application.ThreadException, AddressOf Record
