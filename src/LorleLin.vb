@@ -468,10 +468,10 @@ Module LorleLin
         glbRptLogo = "NONE"
         Try
             'This should be a full path setting pointing to the root path of MT_DBases in the \\server\ptCard directory. 
-            glbRptLogo = myAppSettingsCollection.Item("reportLogoImage").Value.ToUpper
+            glbRptLogo = myAppSettingsCollection.Item("reportLogoImage").Value
 
-            ' "NONE" marks no logo for both a missing and an empty setting. The value is
-            ' upper-cased.
+            ' "NONE" marks no logo for both a missing and an empty setting. The path keeps its case,
+            ' which a case-sensitive file system needs.
             If glbRptLogo = "" Then glbRptLogo = "NONE"
         Catch ex As Exception
 

@@ -312,6 +312,10 @@ Public Class ReportTests
             Assert.Contains("""reportLogoImage"" value=""" & logo & """", IO.File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "ZALVINIA.config"))
             Run(f, " - Customer Receipts")
             Assert.Empty(Shown)
+            'the next start reads the logo back from the config
+            LorleLin.Init()
+            Run(f, " - Customer Receipts")
+            Assert.Empty(Shown)
         Finally
             UpdateConfig("reportLogoImage", "NONE")
         End Try
