@@ -33,9 +33,11 @@ Public Class frmLogin
         glbLoginName = AdminName.Text
         If LoginLevel = 1 Then aUsr = "ADMIN"
         If LoginLevel = 0 Then aUsr = "USER"
-        theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginLevel], [LoginName] ) VALUES ('" _
-         & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'LogIn', '" & aUsr & "','" _
-         & Replace(glbLoginName, "'", "''") & "');")
+        Dim logCmd As New OleDb.OleDbCommand("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginLevel], [LoginName] ) VALUES (?, 'LogIn', ?, ?);", theDBClass.TransDBConn)
+        logCmd.Parameters.AddWithValue("@Timestamp", Format(Now, "MM/dd/yy hh:mm:ss tt"))
+        logCmd.Parameters.AddWithValue("@LoginLevel", aUsr)
+        logCmd.Parameters.AddWithValue("@LoginName", glbLoginName)
+        logCmd.ExecuteNonQuery()
 
         With frmMain.Form
             .MenuItem2.Text = "LogOut!"

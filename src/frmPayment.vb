@@ -30,8 +30,9 @@ Public Class frmPayment
     Dim alwaysFeeType As String = ""
 
     ''' <summary>
-    ''' Amount due = origAmount less the discount, plus the mailing fee (unless waived), the ALWAYS
-    ''' fee (a percent is charged once a sale, "PERSALE"; a flat amount once a seat), the service
+    ''' Amount due = origAmount less the discount, plus the mailing fee (unless waived) and the ALWAYS
+    ''' fee (a percent is charged once a sale, "PERSALE"; a flat amount once a seat), which only the
+    ''' regular sale records (it hands over its seats) and only on a sale that costs something, the service
     ''' charge of the selected card type (waived for a swiped card when CardSwipeFEEWaive is set)
     ''' and the donation. The amount goes into the tender box the caller chose while the others
     ''' are empty.
@@ -47,11 +48,11 @@ Public Class frmPayment
         alwaysFee = 0
         cardFee = 0
 
-        If hasMail And Not MailFeeCheck.Checked Then
+        If hasMail And Not MailFeeCheck.Checked And HiddenList.Items.Count <> 0 And origAmount <> 0 Then
             mailFee = IIf(mailType = 1, Math.Round(subTotal * mailAmt / 100, 2), mailAmt)
         End If
 
-        If hasAlways Then
+        If hasAlways And HiddenList.Items.Count <> 0 And origAmount <> 0 Then
             If alwaysType = 1 Then
                 alwaysFee = Math.Round(subTotal * alwaysAmt / 100, 2)
                 alwaysFeeType = "PERSALE"
@@ -84,7 +85,8 @@ Public Class frmPayment
     End Sub
 
     ''' <summary>
-    ''' A percent gives each seat of HiddenList its own discData entry "SC_show_perf_::_amount";
+    ''' A percent gives each seat of HiddenList its own discData entry "SC_show_perf_::_amount", last
+    ''' seat first, as the sale reads them back;
     ''' a fixed amount (or a percent with no seat list, the package sale) one
     ''' "ACROSS_THE_SALE_::_amount" entry that the sale spreads over the seats. The coupon is
     ''' "MANUAL" or the chosen couponNumber. An empty or zero value removes the discount.
@@ -107,7 +109,7 @@ Public Class frmPayment
                 For i = 0 To HiddenList.Items.Count - 1
                     p = HiddenList.Items(i).ToString.IndexOf("_::_")
                     d = Math.Round(CDec(Val(HiddenList.Items(i).ToString.Substring(p + 4))) * theValue / 100, 2)
-                    newData(i) = HiddenList.Items(i).ToString.Substring(0, p) & "_::_" & Format(d, "0.00")
+                    newData(HiddenList.Items.Count - 1 - i) = HiddenList.Items(i).ToString.Substring(0, p) & "_::_" & Format(d, "0.00")
                     newTotal += d
                 Next i
             Else
@@ -580,11 +582,16 @@ Public Class frmPayment
             Next
             ds.Dispose()
         End If
-        MailFeeCheck.Visible = hasMail
+        MailFeeCheck.Visible = hasMail And HiddenList.Items.Count <> 0
 
         If CStr(Tag) = "CREDIT" And glbAutoFillCreditCard And Not (glbCustomerID = -1) And Not (glbCustomerID = 0) Then
-            ds = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] WHERE [CustomerID]=" & glbCustomerID, "")
-            If theDBClass.DBErrorString = "" AndAlso Not ds Is Nothing AndAlso ds.Tables(0).Rows.Count <> 0 Then
+            Dim custCmd As New OleDb.OleDbCommand("SELECT * FROM [theCustomers] WHERE [CustomerID]=?", theDBClass.CustomerDBConn)
+            custCmd.Parameters.AddWithValue("@CustomerID", glbCustomerID)
+            ds = New DataSet
+            Using adapter As New OleDb.OleDbDataAdapter(custCmd)
+                adapter.Fill(ds)
+            End Using
+            If ds.Tables(0).Rows.Count <> 0 Then
                 If Not IsDBNull(ds.Tables(0).Rows(0)("CreditCardNumber")) AndAlso ds.Tables(0).Rows(0)("CreditCardNumber") <> "" Then
                     Dim enc As New cypher
                     Dim sCC As String = enc.DecryptString(ds.Tables(0).Rows(0)("CreditCardNumber"), "<ENCRYPTION_KEY>", "<ENCRYPTION_IV>")

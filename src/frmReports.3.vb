@@ -177,7 +177,7 @@ Partial Public Class frmReport
                             If Not IsDBNull(fields.Tables(0).Rows(idx).Item("CreditCardNumber")) Then
                                 If fields.Tables(0).Rows(idx).Item("CreditCardNumber") <> "" Then
                                     tempCCard = cryptor.DecryptString(fields.Tables(0).Rows(idx).Item("CreditCardNumber"), "CYPHER_KEY_PLACEHOLDER", "CYPHER_SALT_PLACEHOLDER")
-                                    plainStr = cryptor.DecryptString(tempCCard, "CYPHER_KEY_PLACEHOLDER", "CYPHER_SALT_PLACEHOLDER")
+                                    plainStr = tempCCard
                                     For Pos = 0 To 3
                                         ' plainStr must hold at least one character, because
                                         ' Substring(0, 1) throws on an empty string and nothing

@@ -53,7 +53,6 @@ Namespace Global.AxVIEWPR32Lib
         Implements System.ComponentModel.ISupportInitialize
 
         Private pages As New System.Collections.Generic.List(Of System.Collections.Generic.List(Of Action(Of Graphics)))
-        Private texts As New System.Collections.Generic.List(Of System.Collections.Generic.List(Of String))
         Private cur, shown As Integer
         Private customFont As String = "Arial"
         Private paperW, paperH As Double
@@ -114,12 +113,6 @@ Namespace Global.AxVIEWPR32Lib
                 paperH = value
             End Set
         End Property
-        ' What Text, Table and Footer set on a page (1-based), in order, for reading the page back.
-        Friend ReadOnly Property PageTexts(ByVal page As Integer) As System.Collections.Generic.List(Of String)
-            Get
-                Return texts(page - 1)
-            End Get
-        End Property
         Public ReadOnly Property TotalPages As Integer
             Get
                 Return pages.Count
@@ -128,13 +121,11 @@ Namespace Global.AxVIEWPR32Lib
 
         Public Sub StartDoc()
             pages.Clear()
-            texts.Clear()
             paperW = 0 : paperH = 0
             NewPage()
         End Sub
         Public Sub NewPage()
             pages.Add(New System.Collections.Generic.List(Of Action(Of Graphics)))
-            texts.Add(New System.Collections.Generic.List(Of String))
             cur = pages.Count - 1
             CurrentX = 0 : CurrentY = 0
         End Sub
@@ -181,14 +172,12 @@ Namespace Global.AxVIEWPR32Lib
         End Property
         Public Shadows WriteOnly Property Text As String
             Set(ByVal value As String)
-                texts(cur).Add(value)
                 DrawAt(value, MakeFont(), MarginLeft + CurrentX, MarginTop + CurrentY, TextAngle)
             End Set
         End Property
         ' One row: cells split at "|" into the TableFormat widths, each aligned by ObjectAlign.
         Public WriteOnly Property Table As String
             Set(ByVal value As String)
-                texts(cur).Add(value)
                 Dim f As Font = MakeFont(), w() As String = TableFormat.Split("|"c), cells() As String = value.Split("|"c)
                 Dim x As Double = MarginLeft + CurrentX
                 For i As Integer = 0 To Math.Min(cells.Length, w.Length) - 1
@@ -202,7 +191,6 @@ Namespace Global.AxVIEWPR32Lib
         ' "left|centre|right" at the foot of the page, in the bottom margin.
         Public WriteOnly Property Footer As String
             Set(ByVal value As String)
-                texts(cur).Add(value)
                 Dim f As Font = MakeFont(), p() As String = value.Split("|"c), sz As SizeF = PageSz()
                 Dim y As Double = sz.Height - (MarginBottom + FontSize * 20) / 2
                 DrawAt(p(0), f, MarginLeft, y)

@@ -28,6 +28,8 @@ Public Module Harness
         OnForm(Of FrmSplash)(Sub(f) f.JustLeave())
         Global.LorleLin.My.MyProject.Forms.frmMain.Show()
         Pump()
+        'the demo data holds no licence key: each start says so (DataTests reads it) and runs FREE
+        Shown.RemoveAll(Function(m) m.StartsWith("Renewal Key Not Found!: "))
         Return frmMain.Form
     End Function
 
@@ -113,7 +115,7 @@ Public Module Harness
         Next
     End Sub
 
-    'The text of the PDF printed since `since` that holds `marker` (the printer writes it a few seconds later).
+    'The text of the PDF printed since `since` that holds `marker` (the printer writes it a few seconds later); the file is then removed.
     Public Function PdfText(ByVal since As Date, ByVal marker As String) As String
         Dim dir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         For i As Integer = 1 To 150
@@ -122,7 +124,10 @@ Public Module Harness
                 Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 Dim text As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
-                If text.Contains(marker) Then Return text
+                If text.Contains(marker) Then
+                    IO.File.Delete(pdf)
+                    Return text
+                End If
             Next
             Threading.Thread.Sleep(200)
         Next

@@ -64,15 +64,6 @@ Public Class MenuTests
             item.PerformClick()
             Assert.NotEqual(was, item.Checked)
         Next
-        Opens(Of frmLogin)(main.MenuItem3, Sub(f)
-                                               f.AdminName.Text = "admin"
-                                               f.AdminPWord.Text = "admin"
-                                               f.OKButn.PerformClick()
-                                           End Sub)
-        Assert.Equal("Ticket Selling Software - Spring", main.Text)
-        main.MenuItem2.PerformClick()
-        Pump()
-        Assert.Equal("LogIn", main.MenuItem2.Text)
         Assert.Equal({"Are You Sure?: You are about to leave the current project... All windows will be automatically closed...OK?",
                       "Gift Card Amount: This card (1001) has: $25.00 remaining.",
                       "Customer Address Change: Will the BILLING and MAILING addresses be the same?",

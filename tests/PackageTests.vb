@@ -19,7 +19,7 @@ Public Class PackageTests
             Assert.Equal("SOLD", r("TransactionType"))
             Assert.Equal(1L, CLng(r("CustomerID")))
             Assert.Equal(25D, r("AmountThisSeat"))
-            Assert.Equal("52|0|0", r("TotalForSale"))
+            Assert.Equal("50|0|0", r("TotalForSale"))
         Next
         Assert.True(CBool(DbRows(0, "SELECT * FROM [theCustomers] WHERE [CustomerID]=1")(0)("Subscriber")))
     End Sub
@@ -118,7 +118,7 @@ Public Class PackageTests
         For Each r As DataRow In fin
             Assert.Equal("SOLD", r("TransactionType"))
             Assert.Equal(9, CInt(r("PurchCategory")))
-            Assert.Equal("52|0|0", r("TotalForSale"))
+            Assert.Equal("50|0|0", r("TotalForSale"))
         Next
     End Sub
 

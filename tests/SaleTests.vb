@@ -79,7 +79,7 @@ Public Class SaleTests
         Price(f, "R"c, "C2")
         Assert.False(f.paymentButn1.Enabled)
         Pay(f, f.paymentButn0, Sub(p) p.OKButn.PerformClick())
-        Assert.Equal("-97|2|0", String.Join("|", Rows("SELECT [PurchCategory], [CustomerID], [AmountThisSeat] FROM [Financials] WHERE [Seat]='C2'").Rows(0).ItemArray))
+        Assert.Equal("-97|2|0|0|0|0", String.Join("|", Rows("SELECT [PurchCategory], [CustomerID], [AmountThisSeat], [TotalForSale] FROM [Financials] WHERE [Seat]='C2'").Rows(0).ItemArray))
         Assert.Equal("R|2", String.Join("|", Rows("SELECT [PriceNumQuoted], [Owner] FROM [SC_Tempest_1] WHERE [KnownAs]='C2'").Rows(0).ItemArray))
         Assert.Equal("Seat SOLD; PrCode: R", Trans("SELECT [MEMO] FROM [Transactions] WHERE [TransType]='SALE' AND [Seats]='C2'").Rows(0)(0))
         Price(f, "H"c, "C1")
@@ -230,10 +230,11 @@ Public Class SaleTests
     End Sub
 
     <Fact>
-    Public Sub CouponDiscountIsSpreadOverTheSeats()
+    Public Sub PercentCouponDiscountsEachSeatByItsPrice()
         Dim f As frmSell = OpenSell(0)
         PickCustomer(f, "SMITH", "JOHN")
-        Price(f, "1"c, "A4", "A5")
+        Price(f, "1"c, "A4")
+        Price(f, "2"c, "A5")
         Dim seen As String = ""
         Pay(f, f.paymentButn0, Boxed(Sub(p)
                                         p.PercentRadio.Checked = True
@@ -246,9 +247,8 @@ Public Class SaleTests
                                         p.OKButn.PerformClick()
                                     End Sub))
         Assert.Contains("Sorry: A percent discount can not be more than 100...", Shown)
-        Assert.Equal("Discount: $6.00 (SPRING10) Amount Due $58.00", seen)
-        Assert.Equal({"3.00|SPRING10", "3.00|SPRING10"}, Rows("SELECT [DiscountAmt] FROM [Financials] WHERE [TransactionType]='SOLD' AND [FullShowName]='SC_Tempest_1'").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
-        Assert.Equal(2, Trans("SELECT * FROM [Transactions] WHERE [TransType]='DISCOUNT' AND [Amount]='3.00'").Rows.Count)
+        Assert.Equal("Discount: $5.50 (SPRING10) Amount Due $53.50", seen)
+        Assert.Equal({"A4 3.00|SPRING10", "A5 2.50|SPRING10"}, Rows("SELECT [Seat], [DiscountAmt] FROM [Financials] WHERE [TransactionType]='SOLD' AND [FullShowName]='SC_Tempest_1' ORDER BY [Seat]").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)))
     End Sub
 
     <Fact>

@@ -272,6 +272,7 @@ Public Class SessionTests
         OnForm(Of FrmSplash)(Sub(f) f.JustLeave())
         Global.LorleLin.My.MyProject.Forms.frmMain.Show()
         Pump()
+        Shown.Clear()
         LogIn(frmMain.Form)
         frmMain.Form.MenuItem7.PerformClick()
         Answer("EXIT", "Yes")

@@ -29,7 +29,6 @@ CREATE TABLE GCFinancials (TransactionType TEXT COLLATE NOCASE, PurchCategory IN
 INSERT INTO ZALVINIA_Users (userName, password, userLevel, printReceipt, printMail, useMatrix, lastProject) VALUES
   ('admin', 'admin', 1, 'YES', 'NO', 'NO', ''), ('user', 'user', 0, 'YES', 'NO', 'NO', ''),
   ('report', 'report', 2, 'YES', 'NO', 'NO', '');
-INSERT INTO TheKey VALUES ('I5kDXncMzig=', 'I5kDXncMzig=');
 INSERT INTO Verisign VALUES ('', '', '', '', '');
 INSERT INTO GroupText VALUES ('Volunteers', 'Donors', 'Teachers', '', '', '');
 INSERT INTO theCustomers (CustomerID, LastName, FirstName, Salutation, AddLine1, AddLine2, City, State, Zip,
