@@ -162,6 +162,8 @@ Partial Public Class frmReport
                     If foundnew Then
                         AxViewPro1.NewPage()
                         TopOfPage("Reservations Report")
+                        PScroll.Maximum = PScroll.Maximum + 1
+                        PScroll.Visible = True
                     End If
                     foundnew = True
 
@@ -370,7 +372,7 @@ Partial Public Class frmReport
         PageNumbering()
         AxViewPro1.ShowPage(1)
         AxViewPro1.Action = 0
-        ' The page count shown is PScroll.Maximum: 1 plus one for each overflow page.
+        ' The page count shown is PScroll.Maximum: 1 plus one for each further page.
         PageLbl.Text = "Page 1 of " & PScroll.Maximum
     End Sub
 End Class

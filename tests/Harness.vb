@@ -115,8 +115,9 @@ Public Module Harness
         Next
     End Sub
 
-    'The text of the PDF printed since `since` that holds `marker` (the printer writes it a few seconds later); the file is then removed.
-    Public Function PdfText(ByVal since As Date, ByVal marker As String) As String
+    'The text of the PDF printed since `since` that holds `marker` on at least `pages` pages (the printer writes it a few
+    'seconds later).
+    Public Function PdfText(ByVal since As Date, ByVal marker As String, Optional ByVal pages As Integer = 0) As String
         Dim dir As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         For i As Integer = 1 To 150
             For Each pdf As String In If(IO.Directory.Exists(dir), IO.Directory.GetFiles(dir, "*.pdf"), New String() {})
@@ -124,10 +125,7 @@ Public Module Harness
                 Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 Dim text As String = p.StandardOutput.ReadToEnd()
                 p.WaitForExit()
-                If text.Contains(marker) Then
-                    IO.File.Delete(pdf)
-                    Return text
-                End If
+                If text.Contains(marker) AndAlso text.Count(Function(c) c = ControlChars.FormFeed) >= pages Then Return text
             Next
             Threading.Thread.Sleep(200)
         Next

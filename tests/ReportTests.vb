@@ -24,14 +24,15 @@ Public Class ReportTests
         Return Texts(f)
     End Function
 
-    'What the report drew on one page (0: every page), with today's date-times read as "TODAY".
+    'The report as printed, one line of the PDF a string with its spaces run together and today's date-times read as
+    '"TODAY": every page with Print All Pages, or one page paged to and printed with Print This Page.
     Private Function Texts(ByVal f As frmReport, Optional ByVal page As Integer = 0) As List(Of String)
+        Dim since As Date = Now
+        If page <> 0 Then f.PScroll.Value = page
+        If page = 0 Then f.PrintButn.PerformClick() Else f.Button1.PerformClick()
+        Dim text As String = PdfText(since, "Page: ", If(page = 0, f.PScroll.Maximum, 1))
         Dim stamp As New Text.RegularExpressions.Regex(Format(Now, "M/d/yyyy") & " \d+:\d\d:\d\d [AP]M")
-        Dim all As New List(Of String)
-        For p As Integer = If(page = 0, 1, page) To If(page = 0, f.AxViewPro1.TotalPages, page)
-            all.AddRange(f.AxViewPro1.PageTexts(p).Select(Function(s) stamp.Replace(s, "TODAY")))
-        Next
-        Return all
+        Return text.Split(ControlChars.Lf).Select(Function(s) stamp.Replace(String.Join(" ", s.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)), "TODAY")).ToList()
     End Function
 
     'Changes the demo project's rows as the program's own sales and refunds write them.
@@ -42,9 +43,9 @@ Public Class ReportTests
     <Fact>
     Public Sub PromoterInformationCountsEachPerformancesSales()
         Dim rows As List(Of String) = Run(OpenReports(), " - One Show")
-        Assert.Contains("Tempest|" & Format(perf1, "MM/dd/yy hh:mm tt") & "|0|$0.00 - $0.00 => $0.00|0 / 0 / 0|$0.00|$0.00", rows)
-        Assert.Contains("Tempest|" & Format(perf2, "MM/dd/yy hh:mm tt") & "|2|$55.00 - $0.00 => $55.00|1 / 0 / 1|$0.00|$55.00", rows)
-        Assert.Contains("||2|$55.00 - $0.00 => $55.00|1 / 0 / 1| $0.00|$55.00", rows)
+        Assert.Contains(Format(perf1, "MM/dd/yy hh:mm tt") & " 0 $0.00 - $0.00 => $0.00 0/0/0 $0.00 $0.00", rows)
+        Assert.Contains(Format(perf2, "MM/dd/yy hh:mm tt") & " 2 $55.00 - $0.00 => $55.00 1/0/1 $0.00 $55.00", rows)
+        Assert.Contains("2 $55.00 - $0.00 => $55.00 1/0/1 $0.00 $55.00", rows)
     End Sub
 
     <Fact>
@@ -52,24 +53,25 @@ Public Class ReportTests
         Dim f As frmReport = OpenReports()
         Run(f, " - Reserved ... One Show - Each Performance")
         Assert.Equal(2, f.AxViewPro1.TotalPages)
-        Assert.DoesNotContain(Texts(f, 1), Function(s) s.EndsWith("|A3"))
-        Assert.Contains(Format(perf2, "M/d/yyyy h:mm:ss tt"), Texts(f, 2))
-        Assert.Contains("Jones, Mary|TODAY|A3", Texts(f, 2))
+        Assert.DoesNotContain(Texts(f, 1), Function(s) s.EndsWith(" A3"))
+        Dim page2 As List(Of String) = Texts(f, 2)
+        Assert.Contains(Format(perf2, "M/d/yyyy h:mm:ss tt"), page2)
+        Assert.Contains("Jones, Mary TODAY A3", page2)
     End Sub
 
     <Fact>
     Public Sub CompSummaryCountsEachOwnersCompSeats()
         Dim rows As List(Of String) = Run(OpenReports(), " - Summary ... One Show - All Performances")
-        Assert.Contains("Jones, Mary|1", rows)
-        Assert.Contains("Total|1", rows)
+        Assert.Contains("Jones, Mary 1", rows)
+        Assert.Contains("Total 1", rows)
     End Sub
 
     <Fact>
     Public Sub CompsByCategoryListEachCategorysComps()
         Dim rows As List(Of String) = Run(OpenReports(), " - Summary ... By Category")
-        Assert.Contains("Jones, Mary|TODAY|1", rows)
-        Assert.Contains("Press|1", rows)
-        Assert.Contains("Sponsor|0", rows)
+        Assert.Contains("Jones, Mary TODAY 1", rows)
+        Assert.Contains("Press 1", rows)
+        Assert.Contains("Sponsor 0", rows)
     End Sub
 
     <Fact>
@@ -78,8 +80,8 @@ Public Class ReportTests
         Project("UPDATE [Financials] SET [DiscountAmt]='5|SPRING10' WHERE [CustomerID]=1")
         Project("UPDATE [Financials] SET [DiscountAmt]='2|MANUAL' WHERE [Seat]='A2'")
         Dim rows As List(Of String) = Run(f, " - Summary", "ALL")
-        Assert.Contains("SPRING10|1|5.00|30.00", rows)
-        Assert.Contains("<< MANUAL >>|1|2.00|25.00", rows)
+        Assert.Contains("SPRING10 1 5.00 30.00", rows)
+        Assert.Contains("<< MANUAL >> 1 2.00 25.00", rows)
     End Sub
 
     <Fact>
@@ -96,23 +98,26 @@ Public Class ReportTests
         f.GOButn.PerformClick()
         Dim rows As List(Of String) = Texts(f, 1)
         Assert.Contains("Performance: " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt"), rows)
-        Assert.Equal({"Jones, Mary|A3", "Jones, Mary|B1", "Smith, John|A1"}, rows.SkipWhile(Function(s) s <> "Last, First name|Seat").Skip(1).Take(3))
-        Assert.DoesNotContain(rows, Function(s) s.EndsWith("|A2"))
+        Assert.Equal({"Jones, Mary A3", "Jones, Mary B1", "Smith, John A1"}, rows.SkipWhile(Function(s) s <> "Last, First name Seat").Skip(1).Take(3))
+        Assert.DoesNotContain(rows, Function(s) s.EndsWith(" A2"))
     End Sub
 
     <Fact>
-    Public Sub GiftCardSalesSummaryTotalsTheCardsSold()
-        Dim rows As List(Of String) = Run(OpenReports(), " - Sales Summary")
-        Assert.Contains("Jones, Mary (1002)|TODAY|10.00|0.00|0.00|10.00", rows)
-        Assert.Contains("Smith, John (1001)|TODAY|25.00|0.00|0.00|25.00", rows)
-        Assert.Contains("||$35.00|$0.00|$0.00|$35.00", rows)
+    Public Sub GiftCardSalesSummaryTotalsTheCardsSoldAndTheCardBrands()
+        Dim f As frmReport = OpenReports()
+        GiftCardSold("0|0|20", "4111111111111111")
+        Dim rows As List(Of String) = Run(f, " - Sales Summary")
+        Assert.Contains("Jones, Mary (1002) TODAY 10.00 0.00 0.00 10.00", rows)
+        Assert.Contains("Smith, John (1001) TODAY 25.00 0.00 0.00 25.00", rows)
+        Assert.Contains("$35.00 $0.00 $20.00 $55.00", rows)
+        Assert.Contains("VISA/MASTERCARD: $20.00", rows)
     End Sub
 
     <Fact>
     Public Sub GiftCardBalancesInCardOrderAndOnlyTheZeroBalances()
         Dim f As frmReport = OpenReports()
         Dim rows As List(Of String) = Run(f, " - Report by Card Number Order")
-        Assert.InRange(rows.IndexOf("1001|Smith, John|$25.00|TODAY"), 0, rows.IndexOf("1002|Jones, Mary|$10.00|TODAY") - 1)
+        Assert.InRange(rows.IndexOf("1001 Smith, John $25.00 TODAY"), 0, rows.IndexOf("1002 Jones, Mary $10.00 TODAY") - 1)
         f.GCOption2.Checked = True
         Assert.DoesNotContain(Run(f, " - Report by Card Number Order"), Function(s) s.StartsWith("100"))
     End Sub
@@ -123,16 +128,17 @@ Public Class ReportTests
         Dim card As New cypher
         Project("UPDATE [Financials] SET [TotalForSale]='0|0|31', [Internet]=True, [PNRef]='NO_AUTH', [CreditCardNumber]='" & card.EncryptString("4111111111111111", "", "") & "' WHERE [CustomerID]=1")
         Project("UPDATE [Financials] SET [TotalForSale]='0|0|26', [PNRef]='NO_AUTH', [CreditCardNumber]='" & card.EncryptString("6011000000000004", "", "") & "' WHERE [CustomerID]=-1")
+        GiftCardSold("20|0|0", "")
         Dim rows As List(Of String) = Run(f, " - Credit Card Receipts")
-        Assert.Contains("Smith, John(I)|TODAY|(V)4111111111111111|NO_AUTH|31.00", rows)
-        Assert.Contains("Fast Sale|TODAY|(D)6011000000000004|NO_AUTH|26.00", rows)
-        Assert.Contains("||||TOTAL: $57.00", rows)
-        Assert.Contains("DISCOVER: |$26.00", rows)
+        Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31.00", rows)
+        Assert.Contains("Fast Sale TODAY (D)6011000000000004 NO_AUTH 26.00", rows)
+        Assert.Contains("TOTAL: $57.00", rows)
+        Assert.Contains("DISCOVER: $26.00", rows)
 
         rows = Run(f, " - Internet Ticket Sales")
-        Assert.Contains("Smith, John(I)|TODAY|(V)4111111111111111|NO_AUTH|31.00", rows)
+        Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31.00", rows)
         Assert.DoesNotContain(rows, Function(s) s.StartsWith("Fast Sale"))
-        Assert.Contains("VISA/MASTERCARD: |$31.00", rows)
+        Assert.Contains("VISA/MASTERCARD:$31.00", rows)
     End Sub
 
     <Fact>
@@ -141,7 +147,7 @@ Public Class ReportTests
         Project("UPDATE [Financials] SET [AuthCode]='10' WHERE [CustomerID] IN (1, -1)")
         Dim rows As List(Of String) = Run(f, " - Media Sources")
         Assert.Contains("Media Sources - Tempest", rows)
-        Assert.Contains(rows, Function(s) s.StartsWith("Newspaper: 2|WSPR FM|Website|"))
+        Assert.Contains("Newspaper: 2 WSPR FM Website", rows)
     End Sub
 
     <Fact>
@@ -150,52 +156,56 @@ Public Class ReportTests
         Project("INSERT INTO [Financials] ([TransactionType], [timestamp], [CheckNumber], [TotalForSale], [Memo], [PurchCategory], [CustomerID], [AmountThisSeat]) " &
                 "SELECT 'MERCH', [timestamp], '1234', '10|5|0', 'JONES, MARY purchased 2 Posters', 9, 2, 15 FROM [Financials] WHERE [Seat]='A1'")
         Dim rows As List(Of String) = Run(f, " - Merchandise")
-        Assert.Contains("Jones, Mary|TODAY|$10.00|$5.00{1234}|$0.00|$15.00|", rows)
-        Assert.Contains("Merchandise... 2 Posters   :", rows)
-        Assert.Contains("Grand Totals||$10.00|$5.00|$0.00|$15.00", rows)
+        Assert.Contains("Jones, Mary TODAY $10.00 $5.00{1234} $0.00 $15.00", rows)
+        Assert.Contains("Merchandise... 2 Posters :", rows)
+        Assert.Contains("Grand Totals $10.00 $5.00 $0.00 $15.00", rows)
     End Sub
 
     <Fact>
     Public Sub CustomerReceiptsSplitEverySaleAndGiftCardByTender()
         Dim rows As List(Of String) = Run(OpenReports(), " - Customer Receipts")
-        Assert.Contains("Fast Sale|TODAY|$26.00|$0.00|$0.00|{$0.00}|$26.00", rows)
-        Assert.Contains("Smith, John|TODAY|$31.00|$0.00|$0.00|{$0.00}|$31.00", rows)
-        Assert.Contains("Tempest " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt") & " -- A3, B1, ", rows)
-        Assert.Contains("Jones, Mary|TODAY|$10.00|0.00|0.00||$10.00", rows)
-        Assert.Contains("||$92.00|$0.00|$0.00|{$0.00}|$92.00", rows)
+        Assert.Contains("Fast Sale TODAY $26.00 $0.00 $0.00 {$0.00} $26.00", rows)
+        Assert.Contains("Smith, John TODAY $31.00 $0.00 $0.00 {$0.00} $31.00", rows)
+        Assert.Contains("Tempest " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt") & " -- A3, B1,", rows)
+        Assert.Contains("Jones, Mary TODAY $10.00 0.00 0.00 $10.00", rows)
+        Assert.Contains("$92.00 $0.00 $0.00 {$0.00} $92.00", rows)
     End Sub
 
     <Fact>
     Public Sub NamesAndTicketsCountEachBuyersSeats()
         Dim rows As List(Of String) = Run(OpenReports(), " - One Show - Names and # Tickets, All Perfs")
-        Assert.Contains("Jones, Mary|217-555-0102|2", rows)
-        Assert.Contains("Smith, John|217-555-0101|1", rows)
+        Assert.Contains("Jones, Mary 217-555-0102 2", rows)
+        Assert.Contains("Smith, John 217-555-0101 1", rows)
     End Sub
 
     <Fact>
     Public Sub SalesSummaryTotalsEachPriceForTheShowAndForEachPerformance()
         Dim f As frmReport = OpenReports()
         Dim rows As List(Of String) = Run(f, " - One Show - All Performances")
-        Assert.Contains("Orchestra Seating -- Adult|$30.00|1|$30.00|$0.00|$30.00", rows)
-        Assert.Contains("Orchestra Seating -- Senior|$25.00|1|$25.00|$0.00|$25.00", rows)
-        Assert.Contains("Comp Seats||1|", rows)
-        Assert.Contains("Reserved Seats||1|", rows)
-        Assert.Contains("|Total Tickets Sold: |2||55.00", rows)
+        Assert.Contains("Orchestra Seating -- Adult $30.00 1 $30.00 $0.00 $30.00", rows)
+        Assert.Contains("Orchestra Seating -- Senior $25.00 1 $25.00 $0.00 $25.00", rows)
+        Assert.Contains("Comp Seats 1", rows)
+        Assert.Contains("Reserved Seats 1", rows)
+        Assert.Contains("2 Tickets Sold: 55.00", rows)
         Assert.Contains("Grand Total(minus Gift Cards): $55.00", rows)
 
         rows = Run(f, " - One Show - Each Performance")
-        Assert.Equal({"|Total Tickets Sold: |0||0.00", "|Total Tickets Sold: |2||55.00"}, rows.Where(Function(s) s.StartsWith("|Total Tickets Sold")))
+        Assert.Equal({"0 Tickets Sold: 0.00", "2 Tickets Sold: 55.00"}, rows.Where(Function(s) s.EndsWith(" Tickets Sold: 0.00") Or s.EndsWith(" Tickets Sold: 55.00")))
     End Sub
 
     <Fact>
     Public Sub SalesActivityListsEachSoldSeatWithItsTotal()
         Dim rows As List(Of String) = Run(OpenReports(), " - Show & Performance Sales Activity")
         Dim perf As String = Format(perf2, "ddd MMM dd, yyyy hh:mmtt")
-        Assert.Contains("Smith, John|TODAY|" & perf & "|A1|$30.00|$0.00|$30.00", rows)
-        Assert.Contains("Fast Sale|TODAY|" & perf & "|A2|$25.00|$0.00|$25.00", rows)
-        Assert.Contains("||||||$55.00", rows)
+        Assert.Equal({"Smith, John TODAY " & perf, "A1 $30.00 $0.00 $30.00", "Fast Sale TODAY " & perf, "A2 $25.00 $0.00 $25.00", "$55.00"}, rows.SkipWhile(Function(s) Not s.StartsWith("Smith")).Where(Function(s) s <> "").Take(5))
         Assert.Contains("Complimentary Seats: 1", rows)
         Assert.Contains("Reserved Seats: 1", rows)
+    End Sub
+
+    'A gift card sold to Smith as frmMerchandise records it, paid with `tender` ("cash|check|credit") and the card `number`.
+    Private Sub GiftCardSold(ByVal tender As String, ByVal number As String)
+        Assert.True(theDBClass.doCustomerExecute("INSERT INTO [GCFinancials] ([TransactionType], [PurchCategory], [timestamp], [CustomerID], [GiftCardID], [AmountThisSeat], [TotalAmtThisSale], [TotalForSale], [Memo], [CreditCardNumber], [PNRef], [AuthCode]) " &
+            "SELECT 'SOLD_GC', 50, [timestamp], 1, '1003', 20, 20, '" & tender & "', [Memo], '" & New cypher().EncryptString(number, "", "") & "', 'NO_AUTH', '' FROM [GCFinancials] WHERE [GiftCardID]='1001'"), theDBClass.DBErrorString)
     End Sub
 
     'Smith holds seat C1 of the Season package, whose first performance is Tempest 1.
@@ -207,31 +217,31 @@ Public Class ReportTests
     Public Sub SubscriptionSummaryCountsPackageSeatsAtThePackagePrice()
         Dim f As frmReport = OpenReports()
         SellSeasonSeat()
-        Assert.Contains("Package Name: Season ... SOLD SEATS: 1 ...  $50.00", Run(f, " - Subscription Sales Summary"))
+        Assert.Contains("Package Name: Season ... SOLD SEATS: 1 ... $50.00", Run(f, " - Subscription Sales Summary"))
     End Sub
 
     <Fact>
     Public Sub SubscribersListNamesEachPackageHolder()
         Dim f As frmReport = OpenReports()
         SellSeasonSeat()
-        Assert.Contains("Smith, John|$PKG$C1|Season", Run(f, " - Subscribers List Detail"))
+        Assert.Contains("Smith, John $PKG$C1 Season", Run(f, " - Subscribers List Detail"))
     End Sub
 
     <Fact>
     Public Sub SettlementAddsDonationsAndGiftCardsToTheSales()
         Dim rows As List(Of String) = Run(OpenReports(), " - Settlement Report ... Full")
-        Assert.Contains("Smith, John|TODAY|$50.00|$0.00|$0.00||||$50.00", rows)
-        Assert.Contains("Jones, Mary|TODAY|$10.00|$0.00|$0.00||$10.00", rows)
-        Assert.Contains("Grand Totals||$142.00|$0.00|$0.00|$0.00|$142.00", rows)
-        Assert.Contains("Tempest|57.00|0.00|0.00|0.00|0.00|0.00|0.00|0.00|0.00", rows)
+        Assert.Contains("Smith, John TODAY $50.00 $0.00 $0.00 $50.00", rows)
+        Assert.Contains("Jones, Mary TODAY $10.00 $0.00 $0.00 $10.00", rows)
+        Assert.Contains("Grand Totals $142.00 $0.00 $0.00 $0.00 $142.00", rows)
+        Assert.Contains("Tempest 57.00 0.00 0.00 0.00 0.00 0.00 0.00 0.00 0.00", rows)
     End Sub
 
     <Fact>
     Public Sub CustomerReceiptsTotalsAddEveryProjectAndTheGiftCards()
         Dim rows As List(Of String) = Run(OpenReports(), " - Customer Receipts Totals")
-        Assert.Contains("Spring|$57.00|$0.00|$0.00|$57.00", rows)
-        Assert.Contains("GIFT CARDS SOLD|$35.00|$0.00|$0.00|$35.00", rows)
-        Assert.Contains("Grand Totals|$92.00|$0.00|$0.00|$92.00", rows)
+        Assert.Contains("Spring $57.00 $0.00 $0.00 $57.00", rows)
+        Assert.Contains("GIFT CARDS SOLD $35.00 $0.00 $0.00 $35.00", rows)
+        Assert.Contains("Grand Totals $92.00 $0.00 $0.00 $92.00", rows)
     End Sub
 
     <Fact>
@@ -239,7 +249,7 @@ Public Class ReportTests
         Dim rows As List(Of String) = Run(OpenReports(), " - Sales Concentration Detail")
         Dim hours As List(Of String) = rows.Where(Function(s) s.Contains(" - ") AndAlso s.Contains(":59 ")).ToList()
         Assert.Equal(24, hours.Count)
-        Assert.EndsWith("|3|0", Assert.Single(hours, Function(s) Not s.EndsWith("|0|0")))
+        Assert.EndsWith(" 3 0", Assert.Single(hours, Function(s) Not s.EndsWith(" 0 0")))
     End Sub
 
     <Fact>
@@ -249,8 +259,8 @@ Public Class ReportTests
         f.VerisignChk.Checked = False
         f.TFOption5.Checked = True
         Dim rows As List(Of String) = Run(f, " - Customers with NO SALES", "", False)
-        Assert.Contains(rows, Function(s) s.StartsWith("Jones, Mary|217-555-0102|"))
-        Assert.Contains(rows, Function(s) s.StartsWith("Smith, John|217-555-0101|"))
+        Assert.Contains(rows, Function(s) s.StartsWith("Jones, Mary 217-555-0102 "))
+        Assert.Contains(rows, Function(s) s.StartsWith("Smith, John 217-555-0101 "))
         Assert.Contains("Total Customer Count without Sales: 2", rows)
     End Sub
 
@@ -261,7 +271,7 @@ Public Class ReportTests
                 "SELECT 'REFUND', [timestamp], [FullShowName], [Seat], [CustomerID], '30|0|0', 30, [Show], [Performance], [Memo] FROM [Financials] WHERE [Seat]='A1'")
         For Each type As String In {" - One Show - Each Performance REFUNDs", " - All Shows - Each Performance REFUNDs"}
             Dim rows As List(Of String) = Run(f, type)
-            Assert.Contains("Smith, John|TODAY|A1|$30.00", rows)
+            Assert.Contains("Smith, John TODAY A1 $30.00", rows)
             Assert.Contains("Grand Total Refunds for this report: $30.00", rows)
         Next
         Assert.Empty(Shown)
@@ -276,11 +286,11 @@ Public Class ReportTests
         Assert.True(f.TFOption6.Checked)
         Dim rows As List(Of String) = Run(f, " - Customer Receipts", "", False)
         Assert.Contains(rows, Function(s) s.StartsWith("Beginning: 01/01/20 "))
-        Assert.Contains("||$0.00|$0.00|$0.00|{$0.00}|$0.00", rows)
+        Assert.Contains("$0.00 $0.00 $0.00 {$0.00} $0.00", rows)
 
         f.TFOption0.Checked = True
         f.Endtext.Text = Format(Today, "MM/dd/yy")
-        Assert.Contains("||$92.00|$0.00|$0.00|{$0.00}|$92.00", Run(f, " - Customer Receipts", "", False))
+        Assert.Contains("$92.00 $0.00 $0.00 {$0.00} $92.00", Run(f, " - Customer Receipts", "", False))
     End Sub
 
     <Fact>
@@ -288,7 +298,7 @@ Public Class ReportTests
         Dim f As frmReport = OpenReports()
         Run(f, " - Customer Receipts")
         f.PScroll.Value = 2
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         f.Button1.PerformClick()
         Dim text As String = PdfText(since, "Sale-Wide Fee Total")
         Assert.Equal(1, text.Count(Function(c) c = ControlChars.FormFeed))
@@ -303,6 +313,7 @@ Public Class ReportTests
         Assert.True(f.btnLogo.Enabled)
         Dim logo As String = IO.Path.Combine(driveMap, "logo.png")
         Using b As New Drawing.Bitmap(30, 20)
+            Drawing.Graphics.FromImage(b).Clear(Drawing.Color.Navy)
             b.Save(logo, Drawing.Imaging.ImageFormat.Png)
         End Using
         Try
@@ -311,10 +322,11 @@ Public Class ReportTests
             Assert.Equal(logo, f.txtLogo.Text)
             Assert.Contains("""reportLogoImage"" value=""" & logo & """", IO.File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "ZALVINIA.config"))
             Run(f, " - Customer Receipts")
-            Assert.Empty(Shown)
+            Assert.Equal(2, PrintedImages())
             'the next start reads the logo back from the config
             LorleLin.Init()
             Run(f, " - Customer Receipts")
+            Assert.Equal(2, PrintedImages())
             Assert.Empty(Shown)
         Finally
             UpdateConfig("reportLogoImage", "NONE")
@@ -322,6 +334,15 @@ Public Class ReportTests
         f.chkWithLogo.Checked = False
         Assert.False(f.btnLogo.Enabled)
     End Sub
+
+    'The images of the PDF printed last (pdfimages lists two heading lines, then one line an image).
+    Private Function PrintedImages() As Integer
+        Dim pdf As String = IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderBy(Function(x) IO.File.GetLastWriteTime(x)).Last()
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim lines As String() = p.StandardOutput.ReadToEnd().Split(ControlChars.Lf).Where(Function(l) l.Trim() <> "").ToArray()
+        p.WaitForExit()
+        Return lines.Length - 2
+    End Function
 
     'The next file dialog gets `path` typed as its file name and Open.
     Private Sub PickFile(ByVal path As String)
