@@ -118,8 +118,7 @@ Partial Public Class frmCustHistory
 
                     If CompleteHistChk.Checked = False Then
                         If tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "CREDIT" Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "RSRV/AVAIL" Or tmpDS.Tables(0).Rows(finLoop).Item("PurchCategory") = -97 Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "SOLD/CANCEL" Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "SOLD/EXCHANGE" Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "SOLD/EXCHG2" Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "SOLD/REFUND" Or tmpDS.Tables(0).Rows(finLoop).Item("TransactionType") = "REF_2_GC" Then
-                            'DO NOTHING, BUT CONTINUE IN CASE LATER WE DETERMINE WE WANT THESE ROWS FOR SOME REASON
-                        Else
+                            'THESE ROWS ARE LISTED ONLY IN THE COMPLETE HISTORY
                             Continue For
                         End If
                     End If

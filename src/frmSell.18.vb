@@ -105,14 +105,14 @@ Partial Public Class frmSell
                             ' ORDER BY here, rows for customer 12, then 15, then 12 again give
                             ' three receipts, not two.
                             If lastCheck <> theDS2.Tables(0).Rows(b).Item("CustomerID") OrElse lastMemo <> theDS2.Tables(0).Rows(b).Item("memo") Then
-                                ' TotalForSale is a pipe-separated value. Its third field (index
-                                ' 2) is used, so it must hold at least three fields or the index
-                                ' throws.
+                                ' TotalForSale is a pipe-separated value "cash|check|credit". Its
+                                ' three fields are added, so it must hold at least three fields or
+                                ' the index throws.
                                 theArr = theDS2.Tables(0).Rows(b).Item("TotalForSale").ToString.Split("|")
                                 ' Receipt entries begin with the literal RCPT and have four
-                                ' fields: RCPT, the TotalForSale field, CustomerID and theID.
+                                ' fields: RCPT, the sale's total, CustomerID and theID.
                                 ' Ticket entries begin with ServiceCharge instead.
-                                TheBigList.Items.Add("RCPT|" & theArr(2) & "|" & theDS2.Tables(0).Rows(b).Item("CustomerID") & "|" & theDS2.Tables(0).Rows(b).Item("theID"))
+                                TheBigList.Items.Add("RCPT|" & Val(theArr(0)) + Val(theArr(1)) + Val(theArr(2)) & "|" & theDS2.Tables(0).Rows(b).Item("CustomerID") & "|" & theDS2.Tables(0).Rows(b).Item("theID"))
                                 lastCheck = theDS2.Tables(0).Rows(b).Item("CustomerID")
                                 lastMemo = theDS2.Tables(0).Rows(b).Item("memo")
                             End If
@@ -256,7 +256,7 @@ Partial Public Class frmSell
                                 ' Field1 holds the sort key (customer name) and Field3 holds the
                                 ' print entry, in the same format the direct list uses. Both are
                                 ' escaped for the string literal.
-                                sqlStr = "INSERT INTO [Fields] ([Field1],  [Field3]) VALUES ('" & thisName.Replace("'", "''") & "', '" & CStr("RCPT|" & theArr(2) & "|" & CStr(lastCheck) & "|" & theDS2.Tables(0).Rows(b).Item("theID")).Replace("'", "''") & "')"
+                                sqlStr = "INSERT INTO [Fields] ([Field1],  [Field3]) VALUES ('" & thisName.Replace("'", "''") & "', '" & CStr("RCPT|" & Val(theArr(0)) + Val(theArr(1)) + Val(theArr(2)) & "|" & CStr(lastCheck) & "|" & theDS2.Tables(0).Rows(b).Item("theID")).Replace("'", "''") & "')"
                                 tmpQuery.CommandText = sqlStr
                                 tmpQuery.Connection = theDBClass.RPTDBConn
                                 ' A failed insert is ignored, so that entry is simply absent from

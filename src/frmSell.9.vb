@@ -1101,27 +1101,27 @@ Partial Public Class frmSell
                                     End If
                                 End If
                             End If
-                        End If
-                    End If
-                    isSubscriber = CBool(oneTransactionDT.Tables(0).Rows(0).Item("Subscriber"))
-                    If IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")) Then
-                        CCNumber = ""
-                        ccExpireDate = ""
-                    Else
-                        Dim cccy As cypher
-                        cccy = New cypher
+                            isSubscriber = CBool(oneTransactionDT.Tables(0).Rows(0).Item("Subscriber"))
+                            If IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")) Then
+                                CCNumber = ""
+                                ccExpireDate = ""
+                            Else
+                                Dim cccy As cypher
+                                cccy = New cypher
 
-                        ' These are the defaults when a card column exists but is empty.
-                        CCNumber = "xxxx-xxxx-xxxx-xxxx"
-                        ccExpireDate = "xx/xx"
-                        If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")) Then
-                            If oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber") <> "" Then
-                                SCName = cccy.DecryptString(CStr(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")), "YOUR-CARD-KEY", "YOUR-IV8")
-                                CCNumber = "xxxx-xxxx-xxxx-" & SCName.Substring(SCName.Length - 4)
-                                ccExpireDate = CStr(oneTransactionDT.Tables(0).Rows(0).Item("CardExpires"))
+                                ' These are the defaults when a card column exists but is empty.
+                                CCNumber = "xxxx-xxxx-xxxx-xxxx"
+                                ccExpireDate = "xx/xx"
+                                If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")) Then
+                                    If oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber") <> "" Then
+                                        SCName = cccy.DecryptString(CStr(oneTransactionDT.Tables(0).Rows(0).Item("CreditCardNumber")), "YOUR-CARD-KEY", "YOUR-IV8")
+                                        CCNumber = "xxxx-xxxx-xxxx-" & SCName.Substring(SCName.Length - 4)
+                                        ccExpireDate = CStr(oneTransactionDT.Tables(0).Rows(0).Item("CardExpires"))
+                                    End If
+                                End If
+
                             End If
                         End If
-
                     End If
 
                     oneTransactionDT.Clear()

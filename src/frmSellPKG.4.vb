@@ -280,9 +280,9 @@ Partial Public Class frmSellPKG
 
 
                 scrTMP = New DataSet
-                ' gMyCArray(1) is the PerfID in both branches: the HList2 field or the OTFList
-                ' field.
-                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [GeneralAdmission] FROM [" & gAGuess & "] WHERE [PerfID]=" & gMyCArray(1), "")
+                ' The PerfID is the HList2 field gMyCArray(1), or the OTFList field gMyCArray(2)
+                ' of "SC_<Show>_<PerfID>".
+                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [GeneralAdmission] FROM [" & gAGuess & "] WHERE [PerfID]=" & gMyCArray(IIf(isOTFPKG, 2, 1)), "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the GENERAL_ADM: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Exit Sub
@@ -374,7 +374,7 @@ Partial Public Class frmSellPKG
 
 
                 ' Each performance has its own seating table, SC_{show}_{PerfID}.
-                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [SectionID], [AisleIndicator] FROM [SC_" & gAGuess & "_" & gMyCArray(1) & "] WHERE [KnownAs]='" & SqlLiteral(gCDescSAVE) & "'", "")
+                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [SectionID], [AisleIndicator] FROM [SC_" & gAGuess & "_" & gMyCArray(IIf(isOTFPKG, 2, 1)) & "] WHERE [KnownAs]='" & SqlLiteral(gCDescSAVE) & "'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the SECTIONs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Exit Sub
@@ -535,7 +535,7 @@ Partial Public Class frmSellPKG
 
                                     ' getScanID returns -1 when no scan number could be
                                     ' registered. In that case nothing is drawn for the bar code,
-                                    ' and the jump has the same reach as the one at 490.
+                                    ' and the jump goes on with the next performance.
                                     If theLEN = -1 Then GoTo NextPerf
                                     ' Bar code text is seat id, performance id and scan number,
                                     ' zero padded. For example, i=3, eRToke=12 and theLEN=457 give
@@ -563,11 +563,10 @@ Partial Public Class frmSellPKG
                                         End If
                                         AxViewPro1.Text = GFieldString
                                     Next k
-                                    ' GoTo NextPerf leaves both the template row loop and the seat
-                                    ' loop and continues with the next performance. No template
-                                    ' row after the bar code row is laid out on this page, and no
-                                    ' further List1 seat is printed for this performance.
-                                    GoTo NextPerf
+                                    ' GoTo NextSeat leaves the template row loop and goes on with
+                                    ' the next seat. No template row after the bar code row is
+                                    ' laid out on this page.
+                                    GoTo NextSeat
 
                                 Case 12
                                     GFieldString = wholeG.Tables(0).Rows(j).Item("objObjectText")
@@ -858,6 +857,8 @@ Partial Public Class frmSellPKG
                         wholeG = Nothing
                     End If
                 End If
+' Target of the GoTo after the bar code. Control resumes with the next seat.
+NextSeat:
             Next c
 ' Target of the GoTo jumps from the bar code case. Control resumes with the next performance.
 NextPerf:

@@ -126,7 +126,6 @@ Public Class CustomerTests
         Dim main As frmMain = OpenProject()
         Dim lines As List(Of String) = Nothing
         History(main, "SMITH", Sub(f)
-                                   f.completeHistChk.Checked = True
                                    lines = Items(f.List1)
                                    For Each sortBy As RadioButton In {f.SortByOpt4, f.SortByOpt3, f.SortByOpt2, f.SortByOpt1}
                                        sortBy.Checked = True
@@ -136,6 +135,19 @@ Public Class CustomerTests
         Assert.Equal(2, lines.Count)
         Assert.Matches("^\d\d/\d\d/\d\d Sold {7}Orchestra {5}A1 \(\$30\.00\) {11}Tempest {13}\w{3} \w{3} \d\d, \d{4} 07:30PM {4}31\|0\|0 +30 +0$", lines(0))
         Assert.Matches("Orig Sale +1001 +Gift Card - Card Sold +25\|0\|0 +25$", lines(1))
+    End Sub
+
+    <Fact>
+    Public Sub ReservedSeatsAreListedOnlyInTheCompleteHistory()
+        Dim main As frmMain = OpenProject()
+        Dim seats As New List(Of String)
+        Dim listed As Func(Of ListBox, String) = Function(l) String.Join(",", Items(l).Where(Function(x) x.Contains("Tempest")).Select(Function(x) x.Substring(34, 2)))
+        History(main, "JONES", Sub(f)
+                                   seats.Add(listed(f.List1))
+                                   f.completeHistChk.Checked = True
+                                   seats.Add(listed(f.List1))
+                               End Sub)
+        Assert.Equal({"B1", "A3,B1"}, seats)
     End Sub
 
     <Fact>

@@ -46,7 +46,7 @@ Public Class PackageTests
     End Sub
 
     <Fact>
-    Public Sub OtfPackageAddsUpItsPerformancesAndSellsTheSeatInEach()
+    Public Sub OtfPackageAddsUpItsPerformancesAndSellsAndPrintsTheSeatInEach()
         Dim main As frmMain = OpenProject()
         UseDialog(Of frmOTFPKG)(
             Sub(o)
@@ -63,7 +63,8 @@ Public Class PackageTests
         Dim f As frmSellPKG = frmSellPKG.Form
         Assert.Equal(2, f.PerfList.Items.Count)
         ClickSeat(f, 1, 4)
-        Assert.Equal("Amount Due: $60.00", Sell(f, "1"c, "SMITH"))
+        Assert.Equal("Amount Due: $60.00", Sell(f, "1"c, "SMITH", "Yes"))
+        Assert.Equal({"A4", "A4"}, Printed())
         For Each seat As DataRow In Charts("$OTF$A4")
             Assert.Equal(1L, CLng(seat("Owner")))
             Assert.Equal(30D, seat("AmountPaid"))
@@ -71,6 +72,17 @@ Public Class PackageTests
         Dim sold As DataRowCollection = DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$OTF$A4' AND [TransactionType]='SOLD'")
         Assert.Equal(2, sold.Count)
         Assert.Equal(30D, sold(0)("AmountThisSeat"))
+    End Sub
+
+    <Fact>
+    Public Sub PackageTicketsPrintForEverySeatInEveryPerformance()
+        Dim main As frmMain = OpenProject()
+        Dim f As frmSellPKG = OpenPackage(main.MenuItem15)
+        ClickSeat(f, 1, 4)
+        ClickSeat(f, 1, 5)
+        PressKey(f.PRList, "1"c)
+        Sell(f, "1"c, "SMITH", "Yes")
+        Assert.Equal({"$PKG$A4", "$PKG$A4", "$PKG$A5", "$PKG$A5"}, Printed())
     End Sub
 
     <Fact>
@@ -146,8 +158,8 @@ Public Class PackageTests
         ClickIdle(f.ExitButn)
     End Sub
 
-    'Prices the selected seat with `code`, sells it to the customer found by `lastName` for cash and prints no tickets; gives the amount due before paying.
-    Private Function Sell(ByVal f As frmSellPKG, ByVal code As Char, ByVal lastName As String) As String
+    'Prices the selected seat with `code`, sells it to the customer found by `lastName` for cash and answers `print` to "Print tickets?"; gives the amount due before paying.
+    Private Function Sell(ByVal f As frmSellPKG, ByVal code As Char, ByVal lastName As String, Optional ByVal print As String = "No") As String
         PressKey(f.PRList, code)
         Sell = f.AmountDueLbl.Text
         f.LNameText.Text = lastName
@@ -155,7 +167,7 @@ Public Class PackageTests
         ClickIdle(f.SearchButn)
         OnForm(Of frmPayment)(Sub(p) p.OKButn.PerformClick())
         OnForm(Of frmCompleteTheSale)(Sub(c) c.CompleteSaleButn.PerformClick())
-        Answer("Print tickets?", "No")
+        Answer("Print tickets?", print)
         ClickIdle(f.paymentButn0)
     End Function
 
@@ -185,6 +197,11 @@ Public Class PackageTests
     Private Sub Raise(ByVal c As Control, ByVal handler As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, New Object() {e})
     End Sub
+
+    'The seats of the tickets printed, in order.
+    Private Function Printed() As String()
+        Return DbRows(2, "SELECT [Seats] FROM [Transactions] WHERE [TransType]='TICKET_PRINT' ORDER BY [Seats]").Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
+    End Function
 
     'The seat's row in the charts of performances 1 and 2.
     Private Function Charts(ByVal knownAs As String) As DataRow()

@@ -66,6 +66,27 @@ Public Class PrintTicketTests
     End Sub
 
     <Fact>
+    Public Sub RegularSalesReceiptsShowWhatWasPaidInCash()
+        Dim f As frmSell = Other(1, Function(s) s.TabPage6)
+        f.OrderOpt0.Checked = True
+        f.TickOrEnv1.Checked = True
+        Dim since As Date = Now.AddSeconds(-1)
+        Answer("ALL Purchase RECEIPTS", "OK")
+        Click(f.Button4)
+        Assert.Matches("(?s)John Smith.*\$31\.00", PdfText(since, "John Smith"))
+    End Sub
+
+    <Fact>
+    Public Sub FastSaleReceiptsPrint()
+        Dim f As frmSell = Other(1, Function(s) s.TabPage3)
+        f.TickOrEnv1.Checked = True
+        Dim since As Date = Now.AddSeconds(-1)
+        Answer("FAST-SALE Purchase RECEIPTS", "OK")
+        Click(f.Button3)
+        Assert.Contains("$26.00", PdfText(since, "This Is Your Receipt"))
+    End Sub
+
+    <Fact>
     Public Sub SoldSeatsOfThePeriodAreReprinted()
         Dim f As frmSell = Other(1, Function(s) s.TabPage2)
         Answer("re-print ALL TICKET PURCHASES", "OK")

@@ -9,7 +9,6 @@ Public Class RefundTests
                 UseDialog(Of frmCustHistory)(
                     Sub(h)
                         Assert.Equal("Customer Refund", h.Text)
-                        h.completeHistChk.Checked = True
                         h.List1.SelectedIndex = 0
                         h.RefText.Text = "5"
                         Answer("No credit card number was found", "Yes")
@@ -47,7 +46,6 @@ Public Class RefundTests
                 c.SearchText.Text = "SMITH"
                 UseDialog(Of frmCustHistory)(
                     Sub(h)
-                        h.completeHistChk.Checked = True
                         h.List1.SelectedIndex = 0
                         h.RadioButton3.Checked = True
                         h.GCNumber.Text = "3001"
