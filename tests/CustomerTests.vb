@@ -108,7 +108,7 @@ Public Class CustomerTests
     <Fact>
     Public Sub TheStampButtonPrintsTheMailingLabel()
         Dim main As frmMain = OpenProject()
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         Drive(Of frmCustomerInfo)(Sub(f)
                                       f.SearchText.Text = "JONES"
                                       Answer("print a 'mailing label'", "Yes")

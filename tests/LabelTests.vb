@@ -70,7 +70,7 @@ Public Class LabelTests
     <Fact>
     Public Sub LabelsForAShowsAudiencePreviewThreeAcrossAndPrintThePage()
         Dim names As String() = Nothing, preview As List(Of String) = Nothing
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         Labels(Sub(f)
                    f.TabControl1.SelectTab(0)
                    f.showList.SetSelected(Items(f.showList).FindIndex(Function(x) x.EndsWith("} - Tempest")), True)

@@ -80,7 +80,7 @@ Public Class MoneyTests
     <Fact>
     Public Sub MerchandiseSaleWithABuyerAndAGiftCardPrintsAReceipt()
         Dim main As frmMain = OpenProject()
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         UseDialog(Of frmMerchandise)(
             Sub(f)
                 OnForm(Of frmCustomerInfo)(

@@ -70,7 +70,7 @@ Public Class PrintTicketTests
         Dim f As frmSell = Other(1, Function(s) s.TabPage6)
         f.OrderOpt0.Checked = True
         f.TickOrEnv1.Checked = True
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         Answer("ALL Purchase RECEIPTS", "OK")
         Click(f.Button4)
         Assert.Matches("(?s)John Smith.*\$31\.00", PdfText(since, "John Smith"))
@@ -80,7 +80,7 @@ Public Class PrintTicketTests
     Public Sub FastSaleReceiptsPrint()
         Dim f As frmSell = Other(1, Function(s) s.TabPage3)
         f.TickOrEnv1.Checked = True
-        Dim since As Date = Now.AddSeconds(-1)
+        Dim since As Date = Now
         Answer("FAST-SALE Purchase RECEIPTS", "OK")
         Click(f.Button3)
         Assert.Contains("$26.00", PdfText(since, "This Is Your Receipt"))
