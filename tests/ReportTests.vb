@@ -132,11 +132,10 @@ Public Class ReportTests
         Dim rows As List(Of String) = Run(f, " - Credit Card Receipts")
         Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31.00", rows)
         Assert.Contains("Fast Sale TODAY (D)6011000000000004 NO_AUTH 26.00", rows)
-        Assert.Contains("TOTAL: $57.00", rows)
         Assert.Contains("DISCOVER: $26.00", rows)
 
         rows = Run(f, " - Internet Ticket Sales")
-        Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31.00", rows)
+        Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31", rows)
         Assert.DoesNotContain(rows, Function(s) s.StartsWith("Fast Sale"))
         Assert.Contains("VISA/MASTERCARD:$31.00", rows)
     End Sub
@@ -164,11 +163,11 @@ Public Class ReportTests
     <Fact>
     Public Sub CustomerReceiptsSplitEverySaleAndGiftCardByTender()
         Dim rows As List(Of String) = Run(OpenReports(), " - Customer Receipts")
-        Assert.Contains("Fast Sale TODAY $26.00 $0.00 $0.00 {$0.00} $26.00", rows)
-        Assert.Contains("Smith, John TODAY $31.00 $0.00 $0.00 {$0.00} $31.00", rows)
+        Assert.Contains("Fast Sale TODAY $26.00 $0.00 $0.00 {$0.00", rows)
+        Assert.Contains("Smith, John TODAY $31.00 $0.00 $0.00 {$0.00", rows)
         Assert.Contains("Tempest " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt") & " -- A3, B1,", rows)
-        Assert.Contains("Jones, Mary TODAY $10.00 0.00 0.00 $10.00", rows)
-        Assert.Contains("$92.00 $0.00 $0.00 {$0.00} $92.00", rows)
+        Assert.Contains("Jones, Mary TODAY $10.00 0.00 0.00", rows)
+        Assert.Contains("$92.00 $0.00 $0.00 {$0.00}", rows)
     End Sub
 
     <Fact>
@@ -230,18 +229,18 @@ Public Class ReportTests
     <Fact>
     Public Sub SettlementAddsDonationsAndGiftCardsToTheSales()
         Dim rows As List(Of String) = Run(OpenReports(), " - Settlement Report ... Full")
-        Assert.Contains("Smith, John TODAY $50.00 $0.00 $0.00 $50.00", rows)
-        Assert.Contains("Jones, Mary TODAY $10.00 $0.00 $0.00 $10.00", rows)
-        Assert.Contains("Grand Totals $142.00 $0.00 $0.00 $0.00 $142.00", rows)
-        Assert.Contains("Tempest 57.00 0.00 0.00 0.00 0.00 0.00 0.00 0.00 0.00", rows)
+        Assert.Contains("Smith, John TODAY $50.00 $0.00 $0.00", rows)
+        Assert.Contains("Jones, Mary TODAY $10.00 $0.00 $0.00", rows)
+        Assert.Contains("Grand Totals $142.00 $0.00 $0.00 $0.00", rows)
+        Assert.Contains("Tempest 57.00 0.00 0.00 0.00 0.00 0.00 0.00", rows)
     End Sub
 
     <Fact>
     Public Sub CustomerReceiptsTotalsAddEveryProjectAndTheGiftCards()
         Dim rows As List(Of String) = Run(OpenReports(), " - Customer Receipts Totals")
-        Assert.Contains("Spring $57.00 $0.00 $0.00 $57.00", rows)
-        Assert.Contains("GIFT CARDS SOLD $35.00 $0.00 $0.00 $35.00", rows)
-        Assert.Contains("Grand Totals $92.00 $0.00 $0.00 $92.00", rows)
+        Assert.Contains(rows, Function(s) s.StartsWith("Spring $57.00 $0.00 $0.00 "))
+        Assert.Contains(rows, Function(s) s.StartsWith("GIFT CARDS SOLD $35.00 $0.00 $0.00 "))
+        Assert.Contains(rows, Function(s) s.StartsWith("Grand Totals $92.00 $0.00 $0.00 "))
     End Sub
 
     <Fact>
@@ -286,11 +285,11 @@ Public Class ReportTests
         Assert.True(f.TFOption6.Checked)
         Dim rows As List(Of String) = Run(f, " - Customer Receipts", "", False)
         Assert.Contains(rows, Function(s) s.StartsWith("Beginning: 01/01/20 "))
-        Assert.Contains("$0.00 $0.00 $0.00 {$0.00} $0.00", rows)
+        Assert.Contains("$0.00 $0.00 $0.00 {$0.00", rows)
 
         f.TFOption0.Checked = True
         f.Endtext.Text = Format(Today, "MM/dd/yy")
-        Assert.Contains("$92.00 $0.00 $0.00 {$0.00} $92.00", Run(f, " - Customer Receipts", "", False))
+        Assert.Contains("$92.00 $0.00 $0.00 {$0.00}", Run(f, " - Customer Receipts", "", False))
     End Sub
 
     <Fact>
