@@ -251,16 +251,24 @@ Namespace Global.AxVIEWPR32Lib
             Replay(g, shown)
         End Sub
 
-        ' Prints pages first..last on the default printer, on paper of the page's size (Letter
-        ' unless PageWidth/PageHeight set it), landscape given as wide paper: turned pages come out
-        ' mixed after the first otherwise.
+        ' Prints pages first..last on the default printer, on upright paper of the page's size (Letter
+        ' unless PageWidth/PageHeight set it). A landscape page is turned onto it as a printer turns
+        ' it, its top along the paper's left edge: with Mono's Landscape, the printer turns the pages
+        ' after a job's first without their drawing.
         Public Sub PrintPages(ByVal first As Integer, ByVal last As Integer)
             If first > last Then Exit Sub
-            Dim p As Integer = first, sz As SizeF = PageSz()
+            Dim p As Integer = first, sz As SizeF = PageSz(), turned As Boolean = Orientation = 1
             Dim doc As New System.Drawing.Printing.PrintDocument
-            doc.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("Custom", CInt(sz.Width / 14.4), CInt(sz.Height / 14.4))
+            doc.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("Custom", CInt(If(turned, sz.Height, sz.Width) / 14.4), CInt(If(turned, sz.Width, sz.Height) / 14.4))
             AddHandler doc.PrintPage, Sub(s As Object, e As System.Drawing.Printing.PrintPageEventArgs)
+                                          Dim gs As Drawing2D.GraphicsState = e.Graphics.Save()
+                                          e.Graphics.PageUnit = GraphicsUnit.Point
+                                          If turned Then
+                                              e.Graphics.TranslateTransform(0, sz.Width / 20)
+                                              e.Graphics.RotateTransform(-90)
+                                          End If
                                           Replay(e.Graphics, p)
+                                          e.Graphics.Restore(gs)
                                           p += 1
                                           e.HasMorePages = p <= last
                                       End Sub
