@@ -743,6 +743,8 @@ Module LorleLin
         Dim RunWin As New Process
 
         RunWin.StartInfo.UseShellExecute = True
-        Process.Start(DocName)
+        ' Mono's shell execute of a document stops at "Access denied" before it tries the desktop's
+        ' opener, so the opener is started itself, given the path with the file system's separators.
+        Process.Start("xdg-open", """" & DocName.Replace("\", "/") & """")
     End Sub
 End Module

@@ -54,6 +54,7 @@ Public Class MenuTests
 
         Opens(Of FrmSplash)(main.MenuItem45, Sub(f) f.JustLeave())
         main.MenuItem48.PerformClick()
+        Assert.True(ViewerShowed(Application.StartupPath & "/Documents/ZALVINIA_Client.pdf"))
         WhenShown(Function(f) f.GetType().Name = "DialogForm", Sub(f) Press(f, "Cancel"))
         main.MenuItem52.PerformClick()
         Opens(Of frmMyPassword)(main.MenuItem20, Sub(f) f.CancelButn.PerformClick())
@@ -75,7 +76,6 @@ Public Class MenuTests
         Assert.Equal("LogIn", main.MenuItem2.Text)
         Assert.Equal({"Are You Sure?: You are about to leave the current project... All windows will be automatically closed...OK?",
                       "Gift Card Amount: This card (1001) has: $25.00 remaining.",
-                      "Customer Address Change: Will the BILLING and MAILING addresses be the same?",
-                      "Sorry: The file (" & Application.StartupPath & "\Documents\ZALVINIA_Client.pdf) could not be found"}, Shown.ToArray())
+                      "Customer Address Change: Will the BILLING and MAILING addresses be the same?"}, Shown.ToArray())
     End Sub
 End Class

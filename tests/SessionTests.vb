@@ -42,6 +42,31 @@ Public MustInherit Class GuardedTests
                            End Sub
         t.Start()
     End Sub
+
+    'The PDF viewer that the desktop's opener starts for `doc` is waited for; then it and the opener are closed.
+    Protected Shared Function ViewerShowed(ByVal doc As String) As Boolean
+        For i As Integer = 1 To 100
+            Dim showing As New Dictionary(Of Integer, String)
+            For Each dir As String In IO.Directory.GetDirectories("/proc")
+                Try
+                    Dim line As String = IO.File.ReadAllText(dir & "/cmdline")
+                    If line.Contains(doc) Then showing(CInt(IO.Path.GetFileName(dir))) = line
+                Catch ex As Exception
+                End Try
+            Next
+            If showing.Values.Any(Function(line) line.Contains("mupdf")) Then
+                For Each id As Integer In showing.Keys
+                    Try
+                        Process.GetProcessById(id).Kill()
+                    Catch ex As Exception
+                    End Try
+                Next
+                Return True
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Return False
+    End Function
 End Class
 
 'The session jobs of the File, About and Help menus: start, login, logout, change user and password, projects, toggles, exit.
@@ -229,7 +254,7 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub AboutShowsTheVersionAndTheMissingUsersGuideIsReported()
+    Public Sub AboutShowsTheVersionAndTheUsersGuideOpensInTheViewer()
         Dim main As frmMain = OpenMain()
         Dim version As String = ""
         OnForm(Of FrmSplash)(Sub(f)
@@ -239,9 +264,9 @@ Public Class SessionTests
         main.MenuItem45.PerformClick()
         Assert.Equal("Version " & Application.ProductVersion, version)
         main.MenuItem48.PerformClick()
+        Assert.True(ViewerShowed(Application.StartupPath & "/Documents/ZALVINIA_Client.pdf"))
         Pump()
-        Assert.Single(Shown)
-        Assert.Contains("ZALVINIA_Client.pdf) could not be found", Shown(0))
+        Assert.Empty(Shown)
     End Sub
 
     <Fact>
