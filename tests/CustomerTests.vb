@@ -120,7 +120,7 @@ Public Class CustomerTests
         Dim label As String = PdfText(since, "Ms. Mary Jones")
         Assert.Matches("Ms\. Mary Jones\s+45 Oak Ave\s+Apt 2\s+Spring.+, IL\s+62702", label)
         'The landscape label is turned onto upright Letter paper, as a printer turns it.
-        Dim pdf As String = IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
+        Dim pdf As String = NewestPdf()
         Dim info As Process = Process.Start(New ProcessStartInfo("pdfinfo", """" & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.Matches("Page size: +612 x 792 pts", info.StandardOutput.ReadToEnd())
     End Sub

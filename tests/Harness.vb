@@ -132,6 +132,11 @@ Public Module Harness
         Throw New TimeoutException("no PDF holds " & marker)
     End Function
 
+    'The PDF the printer wrote last.
+    Public Function NewestPdf() As String
+        Return IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
+    End Function
+
     Private Function MessageText(ByVal f As Form) As String
         Dim field As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         If field Is Nothing Then Return Nothing

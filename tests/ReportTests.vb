@@ -1,5 +1,5 @@
 'The Reports window (frmReport) run as a user runs it on the demo project Spring: pick the report type, the show and
-'performance, the timeframe, then Run Report, and read what the preview drew. The demo sales are on performance 2.
+'performance, the timeframe, then Run Report, and read the report as it prints. The demo sales are on performance 2.
 Public Class ReportTests
     Private ReadOnly perf1 As Date = Today.AddDays(7).AddHours(19.5)
     Private ReadOnly perf2 As Date = Today.AddDays(14).AddHours(19.5)
@@ -336,8 +336,7 @@ Public Class ReportTests
 
     'The images of the PDF printed last (pdfimages lists two heading lines, then one line an image).
     Private Function PrintedImages() As Integer
-        Dim pdf As String = IO.Directory.GetFiles(IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderBy(Function(x) IO.File.GetLastWriteTime(x)).Last()
-        Dim p As Process = Process.Start(New ProcessStartInfo("pdfimages", "-list """ & pdf & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdfimages", "-list """ & NewestPdf() & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim lines As String() = p.StandardOutput.ReadToEnd().Split(ControlChars.Lf).Where(Function(l) l.Trim() <> "").ToArray()
         p.WaitForExit()
         Return lines.Length - 2
