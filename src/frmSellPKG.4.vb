@@ -142,8 +142,10 @@ Partial Public Class frmSellPKG
             gMyCArray = PerfList.Items.Item(q).ToString.Split("~"c)
             gAllocShow = gMyCArray(0).Trim
 
+            ' Each seat is priced by its own allocation: its List1 row gives the model and quantity.
+            For c = 0 To (List1.Items.Count - 1)
             '/////////////////////
-            gMyCArray = List1.Items.Item(0).ToString.Split("|"c)
+            gMyCArray = List1.Items.Item(c).ToString.Split("|"c)
             gAMid = Val(gMyCArray(1))
             gQty = Val(gMyCArray(2))
 
@@ -159,7 +161,7 @@ Partial Public Class frmSellPKG
             End If
 
             ' An unknown model falls back to ModelID 1. If that is also missing, gAllocAmount
-            ' keeps the value from the previous performance, or 0 on the first.
+            ' keeps the value from the previous seat, or 0 on the first.
             If scrTMP Is Nothing OrElse scrTMP.Tables(0).Rows.Count = 0 Then
                 '/////////////////////
                 scrTMP = New DataSet
@@ -187,7 +189,6 @@ Partial Public Class frmSellPKG
                 scrTMP = Nothing
             End If
 
-            For c = 0 To (List1.Items.Count - 1)
                 gMyCArray = List1.Items.Item(c).ToString.Split("|"c)
                 i = gMyCArray(1)
                 gCDesc = ctlImage(gMyCArray(3)).KnownAs
@@ -237,7 +238,7 @@ Partial Public Class frmSellPKG
                     If Not (scrTMP Is Nothing) Then
                         If scrTMP.Tables(0).Rows.Count <> 0 Then
                             ' If the chart has no row for this seat, gAMid keeps the model read
-                            ' from the first List1 row.
+                            ' from its List1 row.
                             gAMid = scrTMP.Tables(0).Rows(0).Item("PriceModel")
                             scrTMP.Clear()
                             scrTMP.Dispose()
@@ -374,7 +375,7 @@ Partial Public Class frmSellPKG
 
 
                 ' Each performance has its own seating table, SC_{show}_{PerfID}.
-                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [SectionID], [AisleIndicator] FROM [SC_" & gAGuess & "_" & gMyCArray(IIf(isOTFPKG, 2, 1)) & "] WHERE [KnownAs]='" & SqlLiteral(gCDescSAVE) & "'", "")
+                scrTMP = theDBClass.getDatasetSubset(1, "SELECT [SectionID], [AisleIndicator] FROM [SC_" & gAGuess & "_" & gMyCArray(IIf(isOTFPKG, 2, 1)) & "] WHERE [KnownAs]='" & SqlLiteral(IIf(isOTFPKG, "$OTF$", "") & gCDescSAVE) & "'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the SECTIONs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Exit Sub
@@ -666,8 +667,7 @@ Partial Public Class frmSellPKG
                                     GFieldString = VB.Format(CDec(gPrice), "currency")
 
                                 Case 28 'INDIV ALLOC
-                                    ' gAMid is the model read for this seat in OTF sales, and the
-                                    ' first List1 row's model otherwise. The amount prints
+                                    ' gAMid is the model read for this seat. The amount prints
                                     ' unformatted, unlike field 6.
                                     scrTMP = theDBClass.getDatasetSubset(1, "SELECT [AllocAmount" & IIf(gQty = 0, 1, gQty) & "] FROM [PriceModels_" & gAGuess & "] WHERE [ModelID]=" & gAMid, "")
                                     If theDBClass.DBErrorString <> "" Then

@@ -54,6 +54,7 @@ Namespace Global.AxVIEWPR32Lib
 
         Private pages As New System.Collections.Generic.List(Of System.Collections.Generic.List(Of Action(Of Graphics)))
         Private cur, shown As Integer
+        Private printing As Boolean
         Private customFont As String = "Arial"
         Private paperW, paperH As Double
         Private Shared measure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
@@ -149,18 +150,25 @@ Namespace Global.AxVIEWPR32Lib
             If FontName = 15 Then fam = customFont
             Return New Font(fam, FontSize, st, GraphicsUnit.Point)
         End Function
+        ' libgdiplus draws a GraphicsUnit.Point font at its size on the screen, but 96/72 too large on a
+        ' bitmap or a printer page. There the same font in World units, which count in the page unit
+        ' (points), comes out at its size.
+        Private Shared Function InPageUnits(ByVal f As Font) As Font
+            Return New Font(f.FontFamily, f.Size, f.Style, GraphicsUnit.World)
+        End Function
         Private Shared Function TextW(ByVal s As String, ByVal f As Font) As Single
             ' Width in twips (the measuring Graphics counts in points).
             measure.PageUnit = GraphicsUnit.Point
-            Return measure.MeasureString(s, f, PointF.Empty, StringFormat.GenericTypographic).Width * 20
+            Return measure.MeasureString(s, InPageUnits(f), PointF.Empty, StringFormat.GenericTypographic).Width * 20
         End Function
         ' Drawing steps take twips from the page's top left corner.
         Private Sub DrawAt(ByVal s As String, ByVal f As Font, ByVal x As Double, ByVal y As Double, Optional ByVal angle As Integer = 0)
+            Dim onPaper As Font = InPageUnits(f)
             pages(cur).Add(Sub(g As Graphics)
                                Dim gs As Drawing2D.GraphicsState = g.Save()
                                g.TranslateTransform(CSng(x / 20), CSng(y / 20))
                                g.RotateTransform(-angle / 10.0F)
-                               g.DrawString(s, f, Brushes.Black, 0, 0, StringFormat.GenericTypographic)
+                               g.DrawString(s, If(printing, onPaper, f), Brushes.Black, 0, 0, StringFormat.GenericTypographic)
                                g.Restore(gs)
                            End Sub)
         End Sub
@@ -260,7 +268,9 @@ Namespace Global.AxVIEWPR32Lib
                                           p += 1
                                           e.HasMorePages = p <= last
                                       End Sub
+            printing = True
             doc.Print()
+            printing = False
         End Sub
     End Class
 End Namespace

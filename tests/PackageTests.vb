@@ -62,16 +62,18 @@ Public Class PackageTests
         Assert.Contains("Sorry: This Show/Performance is already listed on the package...", Shown)
         Dim f As frmSellPKG = frmSellPKG.Form
         Assert.Equal(2, f.PerfList.Items.Count)
-        ClickSeat(f, 1, 4)
-        Assert.Equal("Amount Due: $60.00", Sell(f, "1"c, "SMITH", "Yes"))
-        Assert.Equal({"A4", "A4"}, Printed())
-        For Each seat As DataRow In Charts("$OTF$A4")
+        ClickSeat(f, 3, 4)
+        Dim since As Date = Now
+        Assert.Equal("Amount Due: $40.00", Sell(f, "1"c, "SMITH", "Yes"))
+        Assert.Equal({"C4", "C4"}, Printed())
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(PdfText(since, "C4"), "Balcony +C4").Count)
+        For Each seat As DataRow In Charts("$OTF$C4")
             Assert.Equal(1L, CLng(seat("Owner")))
-            Assert.Equal(30D, seat("AmountPaid"))
+            Assert.Equal(20D, seat("AmountPaid"))
         Next
-        Dim sold As DataRowCollection = DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$OTF$A4' AND [TransactionType]='SOLD'")
+        Dim sold As DataRowCollection = DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$OTF$C4' AND [TransactionType]='SOLD'")
         Assert.Equal(2, sold.Count)
-        Assert.Equal(30D, sold(0)("AmountThisSeat"))
+        Assert.Equal(20D, sold(0)("AmountThisSeat"))
     End Sub
 
     <Fact>
@@ -80,9 +82,15 @@ Public Class PackageTests
         Dim f As frmSellPKG = OpenPackage(main.MenuItem15)
         ClickSeat(f, 1, 4)
         ClickSeat(f, 1, 5)
-        PressKey(f.PRList, "1"c)
+        PressKey(f.PRList, "2"c)
+        Dim since As Date = Now
         Sell(f, "1"c, "SMITH", "Yes")
         Assert.Equal({"$PKG$A4", "$PKG$A4", "$PKG$A5", "$PKG$A5"}, Printed())
+        'each seat prints its own allocation and category, and the receipt adds them up
+        Dim tickets As String = PdfText(since, "Senior")
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tickets, "Senior +\$20\.00").Count)
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(tickets, "Adult +\$25\.00").Count)
+        Assert.Contains("$90.00", PdfText(since, "This Is Your Receipt"))
     End Sub
 
     <Fact>

@@ -43,8 +43,8 @@ Public Class ReportTests
     <Fact>
     Public Sub PromoterInformationCountsEachPerformancesSales()
         Dim rows As List(Of String) = Run(OpenReports(), " - One Show")
-        Assert.Contains(Format(perf1, "MM/dd/yy hh:mm tt") & " 0 $0.00 - $0.00 => $0.00 0/0/0 $0.00 $0.00", rows)
-        Assert.Contains(Format(perf2, "MM/dd/yy hh:mm tt") & " 2 $55.00 - $0.00 => $55.00 1/0/1 $0.00 $55.00", rows)
+        Assert.Contains("Tempest " & Format(perf1, "MM/dd/yy hh:mm tt") & " 0 $0.00 - $0.00 => $0.00 0/0/0 $0.00 $0.00", rows)
+        Assert.Contains("Tempest " & Format(perf2, "MM/dd/yy hh:mm tt") & " 2 $55.00 - $0.00 => $55.00 1/0/1 $0.00 $55.00", rows)
         Assert.Contains("2 $55.00 - $0.00 => $55.00 1/0/1 $0.00 $55.00", rows)
     End Sub
 
@@ -98,7 +98,7 @@ Public Class ReportTests
         f.GOButn.PerformClick()
         Dim rows As List(Of String) = Texts(f, 1)
         Assert.Contains("Performance: " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt"), rows)
-        Assert.Equal({"Jones, Mary A3", "Jones, Mary B1", "Smith, John A1"}, rows.SkipWhile(Function(s) s <> "Last, First name Seat").Skip(1).Take(3))
+        Assert.Equal({"Jones, Mary A3", "Jones, Mary B1", "Smith, John A1"}, rows.SkipWhile(Function(s) s <> "Last, First name Seat").Skip(1).Where(Function(s) s <> "").Take(3))
         Assert.DoesNotContain(rows, Function(s) s.EndsWith(" A2"))
     End Sub
 
@@ -137,7 +137,7 @@ Public Class ReportTests
         rows = Run(f, " - Internet Ticket Sales")
         Assert.Contains("Smith, John(I) TODAY (V)4111111111111111 NO_AUTH 31", rows)
         Assert.DoesNotContain(rows, Function(s) s.StartsWith("Fast Sale"))
-        Assert.Contains("VISA/MASTERCARD:$31.00", rows)
+        Assert.Contains("VISA/MASTERCARD: $31.00", rows)
     End Sub
 
     <Fact>
@@ -163,8 +163,8 @@ Public Class ReportTests
     <Fact>
     Public Sub CustomerReceiptsSplitEverySaleAndGiftCardByTender()
         Dim rows As List(Of String) = Run(OpenReports(), " - Customer Receipts")
-        Assert.Contains("Fast Sale TODAY $26.00 $0.00 $0.00 {$0.00", rows)
-        Assert.Contains("Smith, John TODAY $31.00 $0.00 $0.00 {$0.00", rows)
+        Assert.Contains("Fast Sale TODAY $26.00 $0.00 $0.00 {$0.00}", rows)
+        Assert.Contains("Smith, John TODAY $31.00 $0.00 $0.00 {$0.00}", rows)
         Assert.Contains("Tempest " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt") & " -- A3, B1,", rows)
         Assert.Contains("Jones, Mary TODAY $10.00 0.00 0.00", rows)
         Assert.Contains("$92.00 $0.00 $0.00 {$0.00}", rows)
@@ -196,7 +196,7 @@ Public Class ReportTests
     Public Sub SalesActivityListsEachSoldSeatWithItsTotal()
         Dim rows As List(Of String) = Run(OpenReports(), " - Show & Performance Sales Activity")
         Dim perf As String = Format(perf2, "ddd MMM dd, yyyy hh:mmtt")
-        Assert.Equal({"Smith, John TODAY " & perf, "A1 $30.00 $0.00 $30.00", "Fast Sale TODAY " & perf, "A2 $25.00 $0.00 $25.00", "$55.00"}, rows.SkipWhile(Function(s) Not s.StartsWith("Smith")).Where(Function(s) s <> "").Take(5))
+        Assert.Equal({"Smith, John TODAY " & perf & " A1 $30.00 $0.00 $30.00", "Fast Sale TODAY " & perf & " A2 $25.00 $0.00 $25.00", "$55.00"}, rows.SkipWhile(Function(s) Not s.StartsWith("Smith")).Where(Function(s) s <> "").Take(3))
         Assert.Contains("Complimentary Seats: 1", rows)
         Assert.Contains("Reserved Seats: 1", rows)
     End Sub
@@ -285,7 +285,7 @@ Public Class ReportTests
         Assert.True(f.TFOption6.Checked)
         Dim rows As List(Of String) = Run(f, " - Customer Receipts", "", False)
         Assert.Contains(rows, Function(s) s.StartsWith("Beginning: 01/01/20 "))
-        Assert.Contains("$0.00 $0.00 $0.00 {$0.00", rows)
+        Assert.Contains("$0.00 $0.00 $0.00 {$0.00}", rows)
 
         f.TFOption0.Checked = True
         f.Endtext.Text = Format(Today, "MM/dd/yy")

@@ -263,6 +263,8 @@ Public Class SessionTests
                              End Sub)
         main.MenuItem45.PerformClick()
         Assert.Equal("Version " & Application.ProductVersion, version)
+        'the program's own version is a plain number, which the one-line label holds whole
+        Assert.Equal("1.0.0", GetType(FrmSplash).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyInformationalVersionAttribute), False).Cast(Of Reflection.AssemblyInformationalVersionAttribute)().Single().InformationalVersion)
         main.MenuItem48.PerformClick()
         Assert.True(ViewerShowed(Application.StartupPath & "/Documents/ZALVINIA_Client.pdf"))
         Pump()
