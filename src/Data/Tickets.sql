@@ -6,7 +6,7 @@ CREATE TABLE Tickets (TicketTemplateID LONG NOT NULL DEFAULT 0, objTypeID INTEGE
   objLocationX LONG NOT NULL DEFAULT 0, objLocationY LONG NOT NULL DEFAULT 0, objSizeWidth LONG NOT NULL DEFAULT 0,
   objSizeHeight LONG NOT NULL DEFAULT 0, objJustify INTEGER NOT NULL DEFAULT 0, objObjectText TEXT COLLATE NOCASE, objImage OLEOBJECT);
 INSERT INTO TTemplateIDs (TicketTemplateName, Height, Width, TopMargin, LeftMargin) VALUES
-  ('Envelope Ticket', 2.35, 5.5, 0.1, 0.25), ('Standard Ticket', 2, 5.5, 0.1, 0.25);
+  ('Envelope Ticket', 2.35, 5.5, 0.1, 0.25), ('Standard Ticket', 2.35, 5.5, 0.1, 0.25);
 -- the barcode (26) ends a ticket's object walk, so it comes last
 INSERT INTO Tickets (TicketTemplateID, objTypeID, objFontFace, objFontSize, objFontBold, objFontItalic,
   objLocationX, objLocationY, objSizeWidth, objJustify, objObjectText) VALUES
@@ -17,4 +17,4 @@ INSERT INTO Tickets (TicketTemplateID, objTypeID, objFontFace, objFontSize, objF
   (2, 4, 'Arial', 10, 0, 0, 3600, 650, 1500, 0, NULL), (2, 5, 'Arial', 10, 0, 0, 200, 1050, 3000, 0, NULL),
   (2, 3, 'Arial', 14, 1, 0, 3600, 1000, 1500, 0, NULL), (2, 25, 'Arial', 10, 0, 0, 200, 1450, 3000, 0, NULL),
   (2, 6, 'Arial', 10, 1, 0, 3600, 1450, 1500, 0, NULL), (2, 7, 'Arial', 10, 0, 0, 200, 1850, 3000, 0, NULL),
-  (2, 18, 'Arial', 8, 0, 1, 200, 2300, 5200, 0, NULL), (2, 26, 'Arial', 20, 0, 0, 6200, 2700, 1500, 0, NULL);
+  (2, 18, 'Arial', 8, 0, 1, 200, 2300, 5200, 0, NULL), (2, 26, 'Arial', 20, 0, 0, 6200, 3580, 1500, 0, NULL);
