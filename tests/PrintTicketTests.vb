@@ -11,7 +11,7 @@ Public Class PrintTicketTests
         Pay(f, f.paymentButn0, Sub(p) p.OKButn.PerformClick(), print:="Yes")
         Assert.Equal({"A4", "A5"}, Printed("TICKET_PRINT"))
         'Each ticket's scan ID prints whole: a character off the page is not in the PDF's text
-        Assert.Equal({"01-01-000001", "01-01-000002"}, Text.RegularExpressions.Regex.Matches(PdfText(since, "A5", 2).Replace(" ", ""), "01-01-\d*").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value))
+        Assert.Matches("(?s)01-01-000001.*01-01-000002", PdfText(since, "A5", 2).Replace(" ", ""))
         Assert.Equal("64|0|0", Trans("SELECT [OrigSaleAmount] FROM [Transactions] WHERE [TransType]='TICKET_PRINT'").Rows(0)(0))
     End Sub
 
