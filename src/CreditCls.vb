@@ -243,7 +243,7 @@ Public Class CreditCls
                     ' ONLY DO THIS IF A REFUND ADD TRANSACTION ID
                     sToSend = sToSend & "&x_trans_id=" & Me.m_PNRef
                 End If
-                sToSend = sToSend & "&x_method=CC&x_type=CREDIT"
+                sToSend = sToSend & "&x_method=CC&x_type=" & IIf(transactionType = "C", "CREDIT", "VOID")
                 sToSend = sToSend & "&x_amount=" & Me.m_Amount
 
                 sToSend = sToSend & "&x_delim_data=TRUE&x_delim_char=|&x_relay_response=FALSE"
@@ -273,10 +273,12 @@ Public Class CreditCls
                 parseResponse(theResponse)
 
             ElseIf InStr(UCase(theHost), "BEANSTREAM") Then
-                sToSend = "&merchant_id=" & theMerchantID
+                sToSend = "requestType=BACKEND"
+                sToSend = sToSend & "&merchant_id=" & theMerchantID
                 sToSend = sToSend & "&username=" & theUser
                 sToSend = sToSend & "&password=" & thePassword
                 sToSend = sToSend & "&trnType=VP"
+                sToSend = sToSend & "&adjId=" & Me.m_PNRef
                 sToSend = sToSend & "&trnAmount=" & Me.m_Amount
 
                 m_whichWay = "BEANSTREAM"
@@ -381,6 +383,8 @@ Public Class CreditCls
                     CreditAuthDetail.ErrDescr = "A connection to the Authorization facility failed. (It is likely that your Internet Connection is down.)"
                     CreditAuthDetail.PNRef = "NO_AUTH"
                     CreditAuthDetail.authNumber = "NO_AUTH"
+                    doVoid = ""
+                    Exit Function
                 End Try
 
                 objHTTP = Nothing
@@ -508,7 +512,7 @@ Public Class CreditCls
                 End If
 
                 If useTRACK2 AndAlso TRACK_2 <> "" Then
-                    theHost.Replace("SECURE.AUTHORIZE.NET", "CARDPRESENT.AUTHORIZE.NET")
+                    theHost = theHost.Replace("SECURE.AUTHORIZE.NET", "CARDPRESENT.AUTHORIZE.NET")
                     sToSend = sToSend & "&x_track2=" & TRACK_2
                 Else
                     sToSend = sToSend & "&x_card_num=" & Me.m_CreditCardNumber
@@ -547,12 +551,14 @@ Public Class CreditCls
                     CreditAuthDetail.ErrDescr = "A connection to the Authorization facility failed. (It is likely that your Internet Connection is down.)"
                     CreditAuthDetail.PNRef = "NO_AUTH"
                     CreditAuthDetail.authNumber = "NO_AUTH"
+                    getAuth = ""
+                    Exit Function
                 End Try
                 objHTTP = Nothing
 
                 parseResponse(theResponse)
                 If CreditAuthDetail.ErrNumber = -1 Then
-                    CreditAuthDetail.authNumber = sToSend
+                    CreditAuthDetail.authNumber = "NO_AUTH"
                 End If
             ElseIf InStr(UCase(theHost), "BEANSTREAM") Then
                 sToSend = "requestType=BACKEND"
@@ -665,6 +671,8 @@ Public Class CreditCls
                     CreditAuthDetail.ErrDescr = "A connection to the Authorization facility failed. (It may be that your Internet Connection has gone down.)"
                     CreditAuthDetail.PNRef = "NO_AUTH"
                     CreditAuthDetail.authNumber = "NO_AUTH"
+                    getAuth = ""
+                    Exit Function
                 End Try
 
                 objHTTP = Nothing
