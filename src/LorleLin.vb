@@ -514,6 +514,7 @@ Module LorleLin
             MsgBox("There was an error connecting to the Transaction Database: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
             Return False
         End If
+        Return True
 
 
     End Function
@@ -747,4 +748,7 @@ Module LorleLin
         ' opener, so the opener is started itself, given the path with the file system's separators.
         Process.Start("xdg-open", """" & DocName.Replace("\", "/") & """")
     End Sub
+    Public Function JetDate(ByVal d As Date) As String
+        Return d.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
 End Module
