@@ -49,7 +49,7 @@ Public Class frmAddChange
                 result = MsgBox(msg, MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Address Change")
                 If result = vbYes Then
                     InfoText9.Focus()
-                    ignoreThis = True
+                    ignoreThis = False
                     Exit Sub
                 End If
             End If
@@ -117,6 +117,7 @@ Public Class frmAddChange
 
         ' if we have everything then update the reccord
 
+        If List1.SelectedItem Is Nothing Then Exit Sub
         custInfo = List1.SelectedItem.ToString().Split("|"c)
         cmd = New OleDb.OleDbCommand
 
@@ -250,36 +251,36 @@ Public Class frmAddChange
         ' group's text is not empty.
         If dstemp Is Nothing = False Then
             If dstemp.Tables(0).Rows.Count <> 0 Then
-                If dstemp.Tables(0).Rows(0)("Group1Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group1Text")) AndAlso dstemp.Tables(0).Rows(0)("Group1Text") <> "" Then
                     GrpChk1.Text = dstemp.Tables(0).Rows(0)("Group1Text")
                     GrpChk1.Visible = True
                     GrpChk1.Checked = False
                 End If
-                If dstemp.Tables(0).Rows(0)("Group2Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group2Text")) AndAlso dstemp.Tables(0).Rows(0)("Group2Text") <> "" Then
                     GrpChk2.Text = dstemp.Tables(0).Rows(0)("Group2Text")
                     GrpChk2.Visible = True
                     GrpChk2.Checked = False
 
                 End If
-                If dstemp.Tables(0).Rows(0)("Group3Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group3Text")) AndAlso dstemp.Tables(0).Rows(0)("Group3Text") <> "" Then
                     GrpChk3.Text = dstemp.Tables(0).Rows(0)("Group3Text")
                     GrpChk3.Visible = True
                     GrpChk3.Checked = False
 
                 End If
-                If dstemp.Tables(0).Rows(0)("Group4Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group4Text")) AndAlso dstemp.Tables(0).Rows(0)("Group4Text") <> "" Then
                     GrpChk4.Text = dstemp.Tables(0).Rows(0)("Group4Text")
                     GrpChk4.Visible = True
                     GrpChk4.Checked = False
 
                 End If
-                If dstemp.Tables(0).Rows(0)("Group5Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group5Text")) AndAlso dstemp.Tables(0).Rows(0)("Group5Text") <> "" Then
                     GrpChk5.Text = dstemp.Tables(0).Rows(0)("Group5Text")
                     GrpChk5.Visible = True
                     GrpChk5.Checked = False
 
                 End If
-                If dstemp.Tables(0).Rows(0)("Group6Text") <> "" Then
+                If Not IsDBNull(dstemp.Tables(0).Rows(0)("Group6Text")) AndAlso dstemp.Tables(0).Rows(0)("Group6Text") <> "" Then
                     GrpChk6.Text = dstemp.Tables(0).Rows(0)("Group6Text")
                     GrpChk6.Visible = True
                     GrpChk6.Checked = False
@@ -448,6 +449,7 @@ Public Class frmAddChange
 
         didIt = False
 
+        If List1.SelectedIndex < 0 Then Exit Sub
         tempArray = List1.Items(List1.SelectedIndex).ToString.Split("|"c)
 
         ' This is replaced by the stored CustomerID once the row is read.
