@@ -62,32 +62,32 @@ Public Class frmCompleteTheSale
         If Not dsGT Is Nothing Then
             If dsGT.Tables(0).Rows.Count <> 0 Then
                 'Set the Labels
-                If dsGT.Tables(0).Rows(0)("Group1Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group1Text")) AndAlso dsGT.Tables(0).Rows(0)("Group1Text") <> "" Then
                     GrpChk1.Text = dsGT.Tables(0).Rows(0)("Group1Text")
                     GrpChk1.Visible = True
                     GrpChk1.Checked = False
                 End If
-                If dsGT.Tables(0).Rows(0)("Group2Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group2Text")) AndAlso dsGT.Tables(0).Rows(0)("Group2Text") <> "" Then
                     GrpChk2.Text = dsGT.Tables(0).Rows(0)("Group2Text")
                     GrpChk2.Visible = True
                     GrpChk2.Checked = False
                 End If
-                If dsGT.Tables(0).Rows(0)("Group3Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group3Text")) AndAlso dsGT.Tables(0).Rows(0)("Group3Text") <> "" Then
                     GrpChk3.Text = dsGT.Tables(0).Rows(0)("Group3Text")
                     GrpChk3.Visible = True
                     GrpChk3.Checked = False
                 End If
-                If dsGT.Tables(0).Rows(0)("Group4Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group4Text")) AndAlso dsGT.Tables(0).Rows(0)("Group4Text") <> "" Then
                     GrpChk4.Text = dsGT.Tables(0).Rows(0)("Group4Text")
                     GrpChk4.Visible = True
                     GrpChk4.Checked = False
                 End If
-                If dsGT.Tables(0).Rows(0)("Group5Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group5Text")) AndAlso dsGT.Tables(0).Rows(0)("Group5Text") <> "" Then
                     GrpChk5.Text = dsGT.Tables(0).Rows(0)("Group5Text")
                     GrpChk5.Visible = True
                     GrpChk5.Checked = False
                 End If
-                If dsGT.Tables(0).Rows(0)("Group6Text") <> "" Then
+                If Not IsDBNull(dsGT.Tables(0).Rows(0)("Group6Text")) AndAlso dsGT.Tables(0).Rows(0)("Group6Text") <> "" Then
                     GrpChk6.Text = dsGT.Tables(0).Rows(0)("Group6Text")
                     GrpChk6.Visible = True
                     GrpChk6.Checked = False
@@ -121,7 +121,7 @@ Public Class frmCompleteTheSale
 
         Me.Cursor = Cursors.WaitCursor
 
-        If ctrl.SelectedTab.Text = "History" Then
+        If ctrl.SelectedTab Is TabControl1.TabPages(2) Then
             Dim theDataFile As String
             Dim projName As String
 
