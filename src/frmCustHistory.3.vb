@@ -82,7 +82,7 @@ Partial Public Class frmCustHistory
                             custCC = theDBClass.getDatasetSubset(1, "SELECT [PerfID] FROM [" & tmpShowStr & "] WHERE [Performances]=#" & CStr(CDate(tmpDS.Tables(0).Rows(finLoop).Item("Performance").ToString.Substring(3))) & "#", "")
                             tmpPerfDStr = tmpDS.Tables(0).Rows(finLoop).Item("Seat").ToString
 
-                            If Not custCC Is Nothing Then
+                            If Not custCC Is Nothing AndAlso custCC.Tables(0).Rows.Count <> 0 Then
                                 'IF SILVER SEAT, SELECT SILVER SEATING FROM THIS SHOW
                                 If tmpPerfDStr.IndexOf("$PKG$") <> -1 OrElse tmpPerfDStr.IndexOf("$OTF$") <> -1 Then
                                     perfSectionDS = theDBClass.getDatasetSubset(1, "SELECT [SectionID] FROM [SC_" & tmpShowStr & "_" & custCC.Tables(0).Rows(0).Item("PerfID") & "] WHERE ([KnownAs] LIKE '%" & tmpPerfDStr.Substring(tmpPerfDStr.LastIndexOf("$") + 1).Replace("'", "''") & "')", "")
@@ -93,8 +93,8 @@ Partial Public Class frmCustHistory
                                 custCC.Dispose()
                                 custCC = Nothing
                                 custCC = New DataSet
-                                custCC = theDBClass.getDatasetSubset(1, "SELECT [SectionDesc] FROM [TheaterSections] WHERE [SectionID]=" & perfSectionDS.Tables(0).Rows(0).Item("SectionID"), "")
                                 Try
+                                    custCC = theDBClass.getDatasetSubset(1, "SELECT [SectionDesc] FROM [TheaterSections] WHERE [SectionID]=" & perfSectionDS.Tables(0).Rows(0).Item("SectionID"), "")
                                     tmpSilStr = custCC.Tables(0).Rows(0).Item("SectionDesc")
                                     custCC.Clear()
                                     custCC.Dispose()
@@ -197,7 +197,7 @@ Partial Public Class frmCustHistory
                     tmpStr = tmpStr & tmpDS.Tables(0).Rows(finLoop).Item("ServiceCharge")
                     ' add the fullshowname, purchase date and (hidden) priceCode to the end of the line
 
-                    tmpShowStr = tmpDS.Tables(0).Rows(finLoop).Item("FullShowName") & "|" & Format$(CDate(tmpDS.Tables(0).Rows(finLoop).Item("Timestamp")), "MM/dd/yy Hh:mm:00") & "|" & tmpDS.Tables(0).Rows(finLoop).Item("PriceCode")
+                    tmpShowStr = tmpDS.Tables(0).Rows(finLoop).Item("FullShowName") & "|" & Format$(CDate(tmpDS.Tables(0).Rows(finLoop).Item("Timestamp")), "MM/dd/yy HH:mm:00") & "|" & tmpDS.Tables(0).Rows(finLoop).Item("PriceCode")
                     HList.Items.Add(tmpShowStr)
                     If doingRefund <> 0 Then
                         If tmpStr.IndexOf("Sold") <> -1 AndAlso tmpStr.IndexOf("(Rsrvd)") = -1 Then
