@@ -77,16 +77,15 @@ Partial Public Class frmCustHistory
             If theCard <> "" Then
                 ' Keeps the unmasked number; only CardNumText is masked.
                 HCardNumText.Text = theCard
-                ' Takes 4 characters at a time, or 3 when exactly 3 are left. So 16 digits split
-                ' 4-4-4-4 and 15 digits split 4-4-4-3. A remainder of 1 or 2 characters cannot be
-                ' cut 4 wide.
+                ' Takes 4 characters at a time, or whatever is left when fewer remain. So 16 digits
+                ' split 4-4-4-4 and 15 digits split 4-4-4-3.
                 While theCard <> ""
                     If LoginLevel = 1 Then
-                        CardNumText.Text += theCard.Substring(0, IIf((theCard.Length = 3), 3, 4)) + "-"
+                        CardNumText.Text += theCard.Substring(0, Math.Min(4, theCard.Length)) + "-"
                     Else
                         CardNumText.Text += "XXXX-"
                     End If
-                    theCard = theCard.Substring(IIf((theCard.Length = 3), 3, 4))
+                    theCard = theCard.Substring(Math.Min(4, theCard.Length))
                 End While
                 ' Drops the trailing "-".
                 CardNumText.Text = CardNumText.Text.Substring(0, CardNumText.Text.Length - 1)
