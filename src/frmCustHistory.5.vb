@@ -52,6 +52,7 @@ Partial Public Class frmCustHistory
         If List1.SelectedItems.Count = 0 Then Exit Sub
 
         Me.Enabled = False
+        Try
 
         tcnt = -1
         PerfDate = Now
@@ -100,6 +101,7 @@ Partial Public Class frmCustHistory
                     End If
                 End If
             ElseIf Not IsDBNull(cRS.Tables(0).Rows(0).Item("MAddLine1")) Then
+                FAddr = cRS.Tables(0).Rows(0).Item("MAddLine1")
                 TCity = cRS.Tables(0).Rows(0).Item("MCity") & ", " & cRS.Tables(0).Rows(0).Item("MState")
                 SoldFor = IIf(IsDBNull(cRS.Tables(0).Rows(0).Item("MZip")), "", cRS.Tables(0).Rows(0).Item("MZip"))
                 If Not IsDBNull(cRS.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -281,13 +283,13 @@ Partial Public Class frmCustHistory
                             MsgBox("There was an error retrieving TICKET TEMPLATE INFO: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                             Exit Sub
                         End If
-                        pageHt = swDt.Tables(0).Rows(0).Item("Height")
-                        pageWd = swDt.Tables(0).Rows(0).Item("Width")
-                        topMargin = swDt.Tables(0).Rows(0).Item("TopMargin")
-                        leftMargin = swDt.Tables(0).Rows(0).Item("LeftMargin")
                         TTNm = "LANDSCAPE"
 
                         If Not swDt Is Nothing AndAlso swDt.Tables(0).Rows.Count <> 0 Then
+                            pageHt = swDt.Tables(0).Rows(0).Item("Height")
+                            pageWd = swDt.Tables(0).Rows(0).Item("Width")
+                            topMargin = swDt.Tables(0).Rows(0).Item("TopMargin")
+                            leftMargin = swDt.Tables(0).Rows(0).Item("LeftMargin")
 
                             ' A template taller than it is wide switches to portrait. TTNm was
                             ' reset to LANDSCAPE above for each new template.
@@ -408,6 +410,7 @@ Partial Public Class frmCustHistory
                                     AxViewPro1.FontItalic = False
                                     rsPP = theDBClass.getDatasetSubset(CInt(1), "SELECT [PerfID] FROM [" _
                                                 & thePCname & "] WHERE [Performances]=#" & SeatRow.Substring(3) & "#", "")
+                                    If theDBClass.DBErrorString <> "" OrElse rsPP Is Nothing OrElse rsPP.Tables(0).Rows.Count = 0 Then Exit For
                                     Dim PerfInt As Integer = CInt(rsPP.Tables(0).Rows(0).Item("PerfID"))
                                     Dim ScanID As Integer = theDBClass.getScanID("ADD", "", "", SeatNum, fixedPerf, PerfInt)
                                     ' A ScanID of -1 leaves the object loop at once, so no barcode
@@ -476,7 +479,7 @@ Partial Public Class frmCustHistory
                                         If sIX <> -1 Then descFld = SeatNum.Substring(sIX + 5)
                                         ' find the last # ADA = (first substring in seatnum starting w/#)
                                         sIX = descFld.Length - 1
-                                        While IsNumeric(descFld.Substring(sIX, 1))
+                                        While sIX >= 0 AndAlso IsNumeric(descFld.Substring(sIX, 1))
                                             sIX -= 1
                                         End While
                                         sIX += 1
@@ -706,7 +709,9 @@ Partial Public Class frmCustHistory
             List1.SetSelected(List1.SelectedIndices(0), False)
         Next
 
-        Me.Enabled = True
+        Finally
+            Me.Enabled = True
+        End Try
 
     End Sub
 End Class
