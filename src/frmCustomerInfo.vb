@@ -118,32 +118,32 @@ Public Class frmCustomerInfo
             ' Only the first GroupText row is used. An empty GroupNText leaves that checkbox with
             ' its designer text.
             If tssdb.Tables(0).Rows.Count <> 0 Then
-                If tssdb.Tables(0).Rows(0).Item("Group1Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group1Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group1Text") <> "" Then
                     GrpChk1.Text = tssdb.Tables(0).Rows(0).Item("Group1Text")
                     GrpChk1.Visible = True
                     GrpChk1.Checked = False
                 End If
-                If tssdb.Tables(0).Rows(0).Item("Group2Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group2Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group2Text") <> "" Then
                     GrpChk2.Text = tssdb.Tables(0).Rows(0).Item("Group2Text")
                     GrpChk2.Visible = True
                     GrpChk2.Checked = False
                 End If
-                If tssdb.Tables(0).Rows(0).Item("Group3Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group3Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group3Text") <> "" Then
                     GrpChk3.Text = tssdb.Tables(0).Rows(0).Item("Group3Text")
                     GrpChk3.Visible = True
                     GrpChk3.Checked = False
                 End If
-                If tssdb.Tables(0).Rows(0).Item("Group4Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group4Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group4Text") <> "" Then
                     GrpChk4.Text = tssdb.Tables(0).Rows(0).Item("Group4Text")
                     GrpChk4.Visible = True
                     GrpChk4.Checked = False
                 End If
-                If tssdb.Tables(0).Rows(0).Item("Group5Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group5Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group5Text") <> "" Then
                     GrpChk5.Text = tssdb.Tables(0).Rows(0).Item("Group5Text")
                     GrpChk5.Visible = True
                     GrpChk5.Checked = False
                 End If
-                If tssdb.Tables(0).Rows(0).Item("Group6Text") <> "" Then
+                If Not IsDBNull(tssdb.Tables(0).Rows(0).Item("Group6Text")) AndAlso tssdb.Tables(0).Rows(0).Item("Group6Text") <> "" Then
                     GrpChk6.Text = tssdb.Tables(0).Rows(0).Item("Group6Text")
                     GrpChk6.Visible = True
                     GrpChk6.Checked = False
@@ -291,6 +291,8 @@ Public Class frmCustomerInfo
         Dim theIDs() As String
         Dim zalviniaDB As DataSet = New DataSet()
         Dim MonExp As String
+
+        If List1.SelectedIndex = -1 Then Exit Sub
 
         brr = List1.Items.Item(List1.SelectedIndex).ToString    'Customer to be displayed and/or sold...
 
@@ -535,7 +537,7 @@ Public Class frmCustomerInfo
                 crr = ""
                 crr = crr & "This customer has already purchased the following Gift Cards:" & vbCrLf
                 xx = 0
-                For xx = 0 To zalviniaDB.Tables(0).Rows.Count - 1 Step 2
+                For xx = 0 To zalviniaDB.Tables(0).Rows.Count - 1
                     crr = crr & "Card Number: " & zalviniaDB.Tables(0).Rows(xx).Item("GiftCardID") & vbCrLf
                 Next
                 If xx > 0 Then
@@ -616,7 +618,7 @@ Public Class frmCustomerInfo
         If InfoText13.Text = "" Then
             drr = MsgBox("The Home Telephone Number Is Empty..." & vbCrLf & vbCrLf & "Continue anyway?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Missing Customer Information!")
             If drr = DialogResult.No Then
-                InfoText14.Focus()
+                InfoText13.Focus()
                 Exit Sub
             End If
         End If
