@@ -25,6 +25,8 @@ Partial Public Class frmLabels
         File.Delete(Application.StartupPath & "\Reports\Labels.mdb")
         File.Copy(Application.StartupPath & "\Reports\EmptyLabels.Mdb", Application.StartupPath & "\Reports\Labels.mdb")
       Catch ex As Exception
+        MsgBox("There was an error preparing the label file: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+        Exit Sub
       End Try
 
       Me.Cursor = Cursors.WaitCursor
@@ -273,6 +275,7 @@ Partial Public Class frmLabels
                 Exit For
               End If
             Next
+            If theLabName = "" Then Continue For
             ReDim Preserve labelArray(UBound(labelArray) + 1)
             labelArray(UBound(labelArray)) = theLabName
             Dim theComm As OleDb.OleDbCommand = New OleDb.OleDbCommand
@@ -308,6 +311,8 @@ Partial Public Class frmLabels
                 Else
                   theLabName = theLabName & CustDataSet.Tables(0).Rows(i).Item("MZip").ToString.Replace("'", "''") & "', '"
                 End If
+              Else
+                Continue For
               End If
             Else
               If (CustDataSet.Tables(0).Rows(i).Item("AddLine1") IsNot System.DBNull.Value) And (CustDataSet.Tables(0).Rows(i).Item("Zip") IsNot System.DBNull.Value) Then
@@ -335,6 +340,8 @@ Partial Public Class frmLabels
                 Else
                   theLabName = theLabName & CustDataSet.Tables(0).Rows(i).Item("Zip").ToString.Replace("'", "''") & "', '"
                 End If
+              Else
+                Continue For
               End If
             End If
             theLabName = theLabName & CustDataSet.Tables(0).Rows(i).Item("email").ToString.Replace("'", "''") & "|" & CustDataSet.Tables(0).Rows(i).Item("telephone").ToString.Replace("'", "''") & "')"
@@ -410,7 +417,7 @@ NxtDesc:
           If nextZip2 > 2 Then
             nextZip2 = 0
             selItem = selItem + 1
-            If selItem > 9 Then
+            If selItem > 9 AndAlso i < CustDataSet.Tables(0).Rows.Count - 1 Then
               ViewPro1.NewPage()
               HScroll1.Maximum = HScroll1.Maximum + 1
               HScroll1.Visible = True
