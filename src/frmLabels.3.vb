@@ -31,6 +31,7 @@ Partial Public Class frmLabels
                 ' CheckFileExists is off so a new name can be typed. StreamWriter creates the file
                 ' or overwrites an existing one.
                 oWrite = New StreamWriter(OpenFileDialog1.FileName)
+                Try
                 'write the header: name     address1    address2    city   state   zip
                 If Option12.Checked = True Then
                     oWrite.WriteLine("Name,Address1,Address2,City," & STATEStr & "," & ZIPPOSTALStr & ",Email,Phone")
@@ -57,23 +58,25 @@ Partial Public Class frmLabels
                             If datarow < tempDS.Tables(0).Rows.Count Then 'otherwise you will get an error when trying to get the record
                                 If Option12.Checked = True Then
                                     mystr = tempDS.Tables(0).Rows(datarow).Item("email").ToString.Split("|")
-                                    oWrite.WriteLine(tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & "," & mystr(0) & "," & mystr(1))
+                                    oWrite.WriteLine(tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & "," & mystr(0) & "," & If(mystr.Length > 1, mystr(1), ""))
                                 Else
                                     ' Splitting "Berkeley, CA" gives "Berkeley" and " CA". The
-                                    ' state keeps the space after the comma, and index 1 requires
-                                    ' a comma in every CityState.
+                                    ' state keeps the space after the comma. Without a comma the
+                                    ' state is left empty.
                                     mystr = tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.Split(",") 'Berkeley, CA       0=city    1=state
                                     reCStr = tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & vbTab & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & vbTab & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & vbTab
-                                    reCStr = reCStr & (mystr(0)) & vbTab & (mystr(1))
+                                    reCStr = reCStr & (mystr(0)) & vbTab & If(mystr.Length > 1, mystr(1), "")
                                     'write it all out now
                                     mystr = tempDS.Tables(0).Rows(datarow).Item("email").ToString.Split("|")
-                                    oWrite.WriteLine(reCStr & vbTab & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & vbTab & mystr(0) & vbTab & mystr(1))
+                                    oWrite.WriteLine(reCStr & vbTab & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & vbTab & mystr(0) & vbTab & If(mystr.Length > 1, mystr(1), ""))
                                 End If
                             End If
                         Next
                     End If
                 End If
-                oWrite.Close()
+                Finally
+                    oWrite.Close()
+                End Try
                 MsgBox("The mailing label file: " & OpenFileDialog1.FileName & " has been created.", MsgBoxStyle.Information, "Operation Complete")
             End If
 
@@ -96,6 +99,7 @@ Partial Public Class frmLabels
             tempDS = theDBClass.getRPTDataset("\Reports\Labels.mdb", "SELECT * FROM [theLabel] ORDER BY [Last Name]")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving THE_LABEL: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                CloseExcelTemplate()
                 Dispose()
                 Me.Cursor = Cursors.Default
                 Exit Sub
@@ -114,11 +118,11 @@ Partial Public Class frmLabels
                             outArray(datarow, 3) = If(tempDS.Tables(0).Rows(I).Item("AddLine2") Is DBNull.Value, " ", CType(tempDS.Tables(0).Rows(I).Item("AddLine2").ToString.ToUpper, String))
                             tempstr = tempDS.Tables(0).Rows(I).Item("CityState").ToString.Split(",")
                             outArray(datarow, 4) = If(tempstr(0) Is DBNull.Value, " ", CType(tempstr(0).ToString.ToUpper, String))
-                            outArray(datarow, 5) = If(tempstr(1) Is DBNull.Value, " ", CType(tempstr(1).ToString.ToUpper, String))
+                            outArray(datarow, 5) = If(tempstr.Length > 1, CType(tempstr(1).ToString.ToUpper, String), " ")
                             outArray(datarow, 6) = "'" & If(tempDS.Tables(0).Rows(I).Item("Zipcode") Is DBNull.Value, " ", CType(tempDS.Tables(0).Rows(I).Item("Zipcode"), String))
                             tempstr = tempDS.Tables(0).Rows(I).Item("email").ToString.Split("|")
                             outArray(datarow, 7) = If(tempstr(0) Is DBNull.Value, " ", CType(tempstr(0).ToString.ToUpper, String))
-                            outArray(datarow, 8) = If(tempstr(1) Is DBNull.Value, " ", CType(tempstr(1).ToString.ToUpper, String))
+                            outArray(datarow, 8) = If(tempstr.Length > 1, CType(tempstr(1).ToString.ToUpper, String), " ")
                             datarow += 1
                         End If
                     Next
@@ -147,6 +151,7 @@ Partial Public Class frmLabels
             OpenFileDialog1.ShowDialog()
             If OpenFileDialog1.FileName <> "" Then
                 oWrite = New StreamWriter(OpenFileDialog1.FileName)
+                Try
                 'write the header: name     address1    address2    city   state   zip
                 If Option12.Checked = True Then
                     oWrite.WriteLine("Name,Address1,Address2,City," & STATEStr & "," & ZIPPOSTALStr & ",Email,Phone")
@@ -168,25 +173,27 @@ Partial Public Class frmLabels
                     If tempDS.Tables(0).Rows.Count <> 0 Then
                         For datarow = 0 To tempDS.Tables(0).Rows.Count - 1
                             If Option12.Checked = True Then
-                                ' The email field carries email and phone joined by "|". Index 1
-                                ' is read, so every value must contain a "|".
+                                ' The email field carries email and phone joined by "|". Without
+                                ' a "|" the phone is left empty.
                                 myStr = tempDS.Tables(0).Rows(datarow).Item("email").ToString.Split("|")
                                 ' CityState is written whole. Its own comma, as in "Berkeley, CA",
                                 ' supplies the split between the City and State header columns, so
                                 ' each line lines up with the eight-column header.
-                                oWrite.WriteLine(tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & "," & myStr(0) & "," & myStr(1))
+                                oWrite.WriteLine(tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.ToUpper & "," & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & "," & myStr(0) & "," & If(myStr.Length > 1, myStr(1), ""))
                             Else
                                 myStr = tempDS.Tables(0).Rows(datarow).Item("CityState").ToString.Split(",") 'Berkeley, CA       0=city    1=state
                                 ReCStr = tempDS.Tables(0).Rows(datarow).Item("NameLine").ToString.ToUpper & vbTab & tempDS.Tables(0).Rows(datarow).Item("AddLine1").ToString.ToUpper & vbTab & tempDS.Tables(0).Rows(datarow).Item("AddLine2").ToString.ToUpper & vbTab
-                                ReCStr = ReCStr & (myStr(0)) & vbTab & (myStr(1))
+                                ReCStr = ReCStr & (myStr(0)) & vbTab & If(myStr.Length > 1, myStr(1), "")
                                 'write it all out now
                                 myStr = tempDS.Tables(0).Rows(datarow).Item("email").ToString.Split("|")
-                                oWrite.WriteLine(ReCStr & vbTab & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & vbTab & myStr(0).ToString.ToUpper & vbTab & myStr(1).ToString.ToUpper)
+                                oWrite.WriteLine(ReCStr & vbTab & tempDS.Tables(0).Rows(datarow).Item("Zipcode") & vbTab & myStr(0).ToString.ToUpper & vbTab & If(myStr.Length > 1, myStr(1).ToString.ToUpper, ""))
                             End If
                         Next
                     End If
                 End If
-                oWrite.Close()
+                Finally
+                    oWrite.Close()
+                End Try
                 MsgBox("The mailing label file: " & OpenFileDialog1.FileName & " has been created.", MsgBoxStyle.Information, "Operation Complete")
             End If
 
@@ -210,6 +217,7 @@ Partial Public Class frmLabels
             tempDS = theDBClass.getRPTDataset("\Reports\Labels.mdb", "SELECT [nameLine], [Last Name], [AddLine1], [AddLine2], [CityState], [zipCode],  [email] FROM [theLabel] ORDER BY [Last Name]")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving THE_LABEL: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                CloseExcelTemplate()
                 Dispose()
                 Me.Cursor = Cursors.Default
                 Exit Sub
@@ -222,17 +230,17 @@ Partial Public Class frmLabels
                         outArray(datarow, 1) = tempDS.Tables(0).Rows(I).Item("Last Name").ToString.ToUpper
                         outArray(datarow, 2) = If(tempDS.Tables(0).Rows(I).Item("AddLine1") Is DBNull.Value, " ", CType(tempDS.Tables(0).Rows(I).Item("AddLine1").ToString.ToUpper, String))
                         outArray(datarow, 3) = If(tempDS.Tables(0).Rows(I).Item("AddLine2") Is DBNull.Value, " ", CType(tempDS.Tables(0).Rows(I).Item("AddLine2").ToString.ToUpper, String))
-                        ' Same comma split as the text export. Index 1 must exist, and the state
-                        ' part keeps its leading space.
+                        ' Same comma split as the text export. The state part keeps its leading
+                        ' space.
                         tempstr = tempDS.Tables(0).Rows(I).Item("CityState").ToString.Split(",")
                         outArray(datarow, 4) = If(tempstr(0) Is DBNull.Value, " ", CType(tempstr(0).ToString.ToUpper, String))
-                        outArray(datarow, 5) = If(tempstr(1) Is DBNull.Value, " ", CType(tempstr(1).ToString.ToUpper, String))
+                        outArray(datarow, 5) = If(tempstr.Length > 1, CType(tempstr(1).ToString.ToUpper, String), " ")
                         ' The leading apostrophe makes Excel keep the zip as text, so a zip such
                         ' as 02134 keeps its leading zero.
                         outArray(datarow, 6) = "'" & If(tempDS.Tables(0).Rows(I).Item("Zipcode") Is DBNull.Value, " ", CType(tempDS.Tables(0).Rows(I).Item("Zipcode"), String))
                         tempstr = tempDS.Tables(0).Rows(I).Item("email").ToString.Split("|")
                         outArray(datarow, 7) = If(tempstr(0) Is DBNull.Value, " ", CType(tempstr(0).ToString.ToUpper, String))
-                        outArray(datarow, 8) = If(tempstr(1) Is DBNull.Value, " ", CType(tempstr(1).ToString.ToUpper, String))
+                        outArray(datarow, 8) = If(tempstr.Length > 1, CType(tempstr(1).ToString.ToUpper, String), " ")
                         datarow += 1
                     Next
                     ExcelDataRange("A1", "I" & datarow, outArray)
