@@ -97,7 +97,7 @@ Partial Public Class frmLabels
 				End If
 				gEndDate = CDate(Format(DateSerial(CInt(LHRDates(2)), CInt(LHRDates(0)), CInt(LHRDates(1))), "yyyy/MM/dd ") & ETime.Text & ":00")
 			Else
-				gEndDate = CDate(Format(DateSerial(CInt(LHRDates(2)), CInt(LHRDates(0)), CInt(LHRDates(1))), "yyyy/MM/dd 23:59:00"))
+				gEndDate = CDate(Format(DateSerial(CInt(LHRDates(2)), CInt(LHRDates(0)), CInt(LHRDates(1))), "yyyy/MM/dd 23:59:59"))
 			End If
 		End If
 		
@@ -105,11 +105,14 @@ Partial Public Class frmLabels
 		Me.gEndDate = gEndDate
 		
 		' File.Copy throws if the target already exists, so each file is deleted before the empty
-		' template is copied over it. If a delete fails, the copy also fails and the old rows stay
-		' in place.
+		' template is copied over it. If Labels.mdb cannot be replaced, the run stops with a
+		' message.
+		theDBClass.CloseRPTDB()
 		Try
 			System.IO.File.Delete(Application.StartupPath & "\Reports\Labels.mdb")
 		Catch ex As Exception
+			MsgBox("There was an error preparing the label file: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+			Exit Sub
 		End Try
 		Try
 			System.IO.File.Delete(Application.StartupPath & "\Reports\Labels2.mdb")
@@ -122,6 +125,8 @@ Partial Public Class frmLabels
 		Try
 			System.IO.File.Copy(Application.StartupPath & "\Reports\EmptyLabels.Mdb", Application.StartupPath & "\Reports\Labels.mdb")
 		Catch ex As Exception
+			MsgBox("There was an error preparing the label file: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+			Exit Sub
 		End Try
 		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 		theDBClass.RPTDBConnect(Application.StartupPath & "\Reports\Labels.mdb")
@@ -134,10 +139,12 @@ Partial Public Class frmLabels
 		End If
 		
 		' Both ends of the range are inclusive.
-		ds = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] WHERE ([Deleted]=False and [DateAdded]>= #" & gStartDate & "# and [DateAdded]<= #" & gEndDate & "#) " & sStr, "")
+		ds = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] WHERE ([Deleted]=False and [DateAdded]>= #" & JetDate(gStartDate) & "# and [DateAdded]<= #" & JetDate(gEndDate) & "#) " & sStr, "")
 		
 		If theDBClass.DBErrorString <> "" Then
 			MsgBox("There was an error retrieving THE_CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+			theDBClass.CloseGlbDB()
+			theDBClass.CloseRPTDB()
 			Me.Dispose()
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 			Exit Sub
@@ -282,6 +289,8 @@ Partial Public Class frmLabels
 		
 		If theDBClass.DBErrorString <> "" Then
 			MsgBox("There was an error retrieving THE_LABELs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+			theDBClass.CloseGlbDB()
+			theDBClass.CloseRPTDB()
 			Me.Dispose()
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 			Exit Sub
@@ -319,11 +328,11 @@ Partial Public Class frmLabels
 					
 					iCol = iCol + 1
 					' After three columns, the next row starts. After ten rows, which is 30
-					' labels, a new page starts.
+					' labels, a new page starts when more labels follow.
 					If iCol > 2 Then
 						iCol = 0
 						iRow = iRow + 1 'next row
-						If iRow > 9 Then
+						If iRow > 9 AndAlso i < ds.Tables(0).Rows.Count - 1 Then
 							ViewPro1.NewPage()
 							HScroll1.Maximum = HScroll1.Maximum + 1
 							HScroll1.Visible = True
