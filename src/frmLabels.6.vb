@@ -24,8 +24,8 @@ Partial Public Class frmLabels
 		wasReport = True						'used in error routine
 		Try
 			' The Fields table is rebuilt for each run. The old copy is closed, deleted and
-			' replaced from the template, so no rows from an earlier report remain. Failures here
-			' are ignored.
+			' replaced from the template, so no rows from an earlier report remain. A failed copy
+			' stops the report; other failures here are ignored.
 			theDBClass.CloseRPTDB()
 		Catch ex As Exception
 
@@ -38,7 +38,8 @@ Partial Public Class frmLabels
 		Try
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
 		Catch ex As Exception
-
+			MsgBox("There was an error preparing the report database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+			Exit Sub
 		End Try
 
 		Me.Cursor = Cursors.WaitCursor
@@ -163,7 +164,7 @@ Partial Public Class frmLabels
                                         If Not customerDS Is Nothing Then
 											If customerDS.Tables(0).Rows.Count <> 0 Then
 												''put the name and address into a string
-												mystate = customerDS.Tables(0).Rows(0).Item(IIf(RadioButton1.Checked = True, "MAddLine1", "AddLine1"))
+												mystate = customerDS.Tables(0).Rows(0).Item(IIf(RadioButton1.Checked = True, "MAddLine1", "AddLine1")).ToString
 
 												shortstr = customerDS.Tables(0).Rows(0).Item("Salutation") & " " & customerDS.Tables(0).Rows(0).Item("FirstName") & " " & customerDS.Tables(0).Rows(0).Item("lastName")
 												shortstr = shortstr.Replace("'", "_")
@@ -335,6 +336,7 @@ Partial Public Class frmLabels
 								Exit For
 							End If
 						Next
+						If mystate = "" Then Continue For
 						ReDim Preserve list_Ary(UBound(list_Ary) + 1)
 						list_Ary(UBound(list_Ary)) = mystate
 
@@ -362,11 +364,13 @@ Partial Public Class frmLabels
                                     mystate = mystate & customerDS.Tables(0).Rows(i2).Item("MZip") & "|"
                                     zipfld = customerDS.Tables(0).Rows(i2).Item("MZip")
                                 End If
+                            Else
+                                Continue For
                             End If
                         Else
                             If customerDS.Tables(0).Rows(i2).Item("AddLine1") IsNot System.DBNull.Value And customerDS.Tables(0).Rows(i2).Item("Zip") IsNot System.DBNull.Value Then
 
-                                mystate = myCaps(customerDS.Tables(0).Rows(i2).Item("lastName").ToString) & ",  " & myCaps(customerDS.Tables(0).Rows(i2).Item("Salutation").ToString) & " " & myCaps(customerDS.Tables(0).Rows(i2).Item("firstName").ToString) & "|"
+                                mystate = myCaps(customerDS.Tables(0).Rows(i2).Item("lastName").ToString) & ",  " & IIf(useSALChk.Checked = True, myCaps(customerDS.Tables(0).Rows(i2).Item("Salutation").ToString) & " ", "") & myCaps(customerDS.Tables(0).Rows(i2).Item("firstName").ToString) & "|"
                                 If customerDS.Tables(0).Rows(i2).Item("AddLine1") IsNot System.DBNull.Value Then
 									mystate = mystate & customerDS.Tables(0).Rows(i2).Item("AddLine1").ToString & "|"
 								Else
@@ -385,6 +389,8 @@ Partial Public Class frmLabels
 									mystate = mystate & customerDS.Tables(0).Rows(i2).Item("Zip") & "|"
 									zipfld = customerDS.Tables(0).Rows(i2).Item("Zip")
 								End If
+							Else
+								Continue For
 							End If
 						End If
                         mystate = mystate & customerDS.Tables(0).Rows(i2).Item("telephone")
@@ -482,7 +488,7 @@ Partial Public Class frmLabels
 									ViewPro1.Table = allDataStr
 									ViewPro1.CurrentY = ViewPro1.CurrentY + 275
 									ViewPro1.FontBold = False
-									rowPerPage = 0
+									rowPerPage = 1
 									allDataStr = "|"
 								Else
 									rowPerPage = rowPerPage + 1
