@@ -135,20 +135,20 @@ Partial Public Class frmLabels
       ' Only the first row of GroupText is read. For a non-empty GroupNText, option x0 shows the
       ' text, x1 shows "NON-" plus the text, and x2 starts checked. For example, "Dealers" gives
       ' "Dealers" and "NON-Dealers".
-      If ds10s.Tables(0).Rows(0).Item("Group1Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group1Text").ToString <> "" Then
         GroupBox2.Visible = True
         GOption20.Text = ds10s.Tables(0).Rows(0).Item("Group1Text")
         GOption22.Checked = True
         GOption21.Text = "NON-" & GOption20.Text
       End If
-      If ds10s.Tables(0).Rows(0).Item("Group2Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group2Text").ToString <> "" Then
         GroupBox3.Visible = True
         GOption30.Text = ds10s.Tables(0).Rows(0).Item("Group2Text")
         GOption32.Checked = True
         GOption31.Text = "NON-" & GOption30.Text
       End If
 
-      If ds10s.Tables(0).Rows(0).Item("Group3Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group3Text").ToString <> "" Then
         GroupBox4.Visible = True
         GOption40.Text = ds10s.Tables(0).Rows(0).Item("Group3Text")
         GOption42.Checked = True
@@ -157,21 +157,21 @@ Partial Public Class frmLabels
       End If
 
 
-      If ds10s.Tables(0).Rows(0).Item("Group4Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group4Text").ToString <> "" Then
         GroupBox5.Visible = True
         GOption50.Text = ds10s.Tables(0).Rows(0).Item("Group4Text")
         GOption52.Checked = True
         GOption51.Text = "NON-" & GOption50.Text
 
       End If
-      If ds10s.Tables(0).Rows(0).Item("Group5Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group5Text").ToString <> "" Then
         GroupBox6.Visible = True
         GOption60.Text = ds10s.Tables(0).Rows(0).Item("Group5Text")
         GOption62.Checked = True
         GOption61.Text = "NON-" & GOption60.Text
 
       End If
-      If ds10s.Tables(0).Rows(0).Item("Group6Text") <> "" Then
+      If ds10s.Tables(0).Rows(0).Item("Group6Text").ToString <> "" Then
         GroupBox7.Visible = True
         GOption70.Text = ds10s.Tables(0).Rows(0).Item("Group6Text")
         GOption72.Checked = True
