@@ -22,7 +22,7 @@ Public Class frmMain
             e.Cancel = True '  /* keep form open */
             Return
         Else
-            For i = 0 To Me.MdiChildren.Length - 1
+            For i = Me.MdiChildren.Length - 1 To 0 Step -1
                 Me.MdiChildren(i).Close()
             Next
         End If
@@ -204,7 +204,7 @@ Public Class frmMain
         If mResult = DialogResult.No Then
             Exit Sub
         Else
-            For i = 0 To Me.MdiChildren.Length - 1
+            For i = Me.MdiChildren.Length - 1 To 0 Step -1
                 Me.MdiChildren(i).Close()
             Next
 
@@ -275,7 +275,7 @@ Public Class frmMain
                     myinfoset = Nothing
                 End If
             End If
-            For i = 0 To Me.MdiChildren.Length - 1
+            For i = Me.MdiChildren.Length - 1 To 0 Step -1
                 Me.MdiChildren(i).Close()
             Next
             MenuItem8.Enabled = False
