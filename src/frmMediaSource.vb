@@ -90,6 +90,8 @@ Public Class frmMediaSource
                     ' It is marked only if it has text.
                     If Not found Then
                         found = True
+                        thisIndex = row * 10 + col
+                        oldIndex = row * 10 + col
                         If GridText(row * 10 + col).Text <> "" Then
                             GridText(row * 10 + col).BackColor = System.Drawing.Color.Yellow
                             GridText(row * 10 + col).ForeColor = System.Drawing.Color.LightBlue
