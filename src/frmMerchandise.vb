@@ -139,7 +139,7 @@ Public Class frmMerchandise
             End If
 
             ' Next, if gift card used, make sure we have the amount available on that card
-            If GCCardNumText.Text <> "" Then
+            If GCCardNumText.Text <> "" Or Val(GCAmtText.Text) <> 0 Then
                 AGCDataset = New DataSet
                 ' Apostrophes are doubled because the card number is placed inside a quoted SQL
                 ' literal.
@@ -296,7 +296,7 @@ Public Class frmMerchandise
                 ' as the street instead.
                 If Not (IsNumeric(CustomerText1.Text.Substring(0, 1))) AndAlso CustomerText1.Text.ToUpper.IndexOf("PO") = -1 And CustomerText1.Text.ToUpper.IndexOf("P O") = -1 And CustomerText1.Text.ToUpper.IndexOf("P.O.") = -1 Then
                     If CustomerText2.Text <> "" Then
-                        If Not (IsNumeric(CustomerText2.Text.Substring(0, CustomerText2.Text.IndexOf(" ")))) AndAlso CustomerText2.Text.ToUpper.IndexOf("PO") = -1 And CustomerText2.Text.ToUpper.IndexOf("P O") = -1 And CustomerText2.Text.ToUpper.IndexOf("P.O.") = -1 Then
+                        If Not (IsNumeric(CustomerText2.Text.Split(" "c)(0))) AndAlso CustomerText2.Text.ToUpper.IndexOf("PO") = -1 And CustomerText2.Text.ToUpper.IndexOf("P O") = -1 And CustomerText2.Text.ToUpper.IndexOf("P.O.") = -1 Then
                             MsgBox("The Address Line seems improperly entered (no street number or PO Box?)", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Sorry")
                             CustomerText2.Focus()
                             Exit Sub
@@ -315,11 +315,11 @@ Public Class frmMerchandise
                 Credit.setStreet = InfoText2.Text
                 Credit.setLName = InfoText0.Text
                 Credit.setFName = InfoText1.Text
-                ' This uses the same street-number or PO Box rule as the gift card branch, and it
-                ' also reads the CustomerText fields.
-                If Not (IsNumeric(CustomerText1.Text.Substring(0, 1))) AndAlso CustomerText1.Text.ToUpper.IndexOf("PO") = -1 And CustomerText1.Text.ToUpper.IndexOf("P O") = -1 And CustomerText1.Text.ToUpper.IndexOf("P.O.") = -1 Then
+                ' This uses the same street-number or PO Box rule as the gift card branch, applied
+                ' to the buyer address entered on this form.
+                If Not (IsNumeric(InfoText2.Text.Substring(0, 1))) AndAlso InfoText2.Text.ToUpper.IndexOf("PO") = -1 And InfoText2.Text.ToUpper.IndexOf("P O") = -1 And InfoText2.Text.ToUpper.IndexOf("P.O.") = -1 Then
                     If CustomerText2.Text <> "" Then
-                        If Not (IsNumeric(CustomerText2.Text.Substring(0, CustomerText2.Text.IndexOf(" ")))) AndAlso CustomerText2.Text.ToUpper.IndexOf("PO") = -1 And CustomerText2.Text.ToUpper.IndexOf("P O") = -1 And CustomerText2.Text.ToUpper.IndexOf("P.O.") = -1 Then
+                        If Not (IsNumeric(CustomerText2.Text.Split(" "c)(0))) AndAlso CustomerText2.Text.ToUpper.IndexOf("PO") = -1 And CustomerText2.Text.ToUpper.IndexOf("P O") = -1 And CustomerText2.Text.ToUpper.IndexOf("P.O.") = -1 Then
                             MsgBox("The Address Line seems improperly entered (no street number or PO Box?)", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Sorry")
                             CustomerText2.Focus()
                             Exit Sub
@@ -328,12 +328,12 @@ Public Class frmMerchandise
                         End If
                     Else
                         MsgBox("The Address Line seems improperly entered (no street number or PO Box?)", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Sorry")
-                        CustomerText2.Focus()
+                        InfoText2.Focus()
                         Exit Sub
                     End If
                 End If
-                Credit.setZip = CustomerText5.Text
-                Credit.theAmount = Val(CreditAmttext.Text)
+                Credit.setZip = InfoText3.Text
+                Credit.theAmount = Val(CCAmtText.Text)
             End If
 
             Credit.setCOMMENT = ChargeDesc.Text
@@ -348,6 +348,11 @@ Public Class frmMerchandise
             Auth = Credit.getAuth
 
             If CreditAuthDetail.ErrNumber <> 0 Then
+                Try
+                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'CREDIT DENIED', '" & glbLoginName & "', '" & Credit.theAmount & "', " & glbCustomerID & ",'','','', 'ERROR RETURNED FROM AUTHORIZATION WAS: " & Replace(CreditAuthDetail.ErrDescr, "'", "''") & "');")
+                Catch ex As Exception
+
+                End Try
                 MsgBox("Credit Card Authority Returned This Error: " + CreditAuthDetail.ErrDescr + vbCrLf + vbCrLf + "You may have mis-entered the credit card number, please re-check all fields.", MsgBoxStyle.Critical, "Sorry")
                 Exit Sub
             End If
@@ -378,7 +383,7 @@ Public Class frmMerchandise
 
         End If
 
-        crAuth = CStr(-1)
+        If crAuth = "" Then crAuth = CStr(-1)
 
         ' Year, month, day, hour, minute and second are joined without padding or separators. The
         ' merchandise branch replaces this with a name-and-item memo.
@@ -439,7 +444,7 @@ Public Class frmMerchandise
             myCommand.Connection = theDBClass.CustomerDBConn
             ' A new card starts with LastTransactionType 0. Redemptions later set it to 1, or to 3
             ' once the balance is used up.
-            myCommand.CommandText = "INSERT INTO [GiftCardsTbl] ([CustomerID], [GiftCardID], [GiftCardAmount], [LastTransactionDate], [LastTransactionType], [SoldInProject], [MemoField]) VALUES (?, ?, ?, #" & Now() & "#, '" & 0 & "', ?, ?)"
+            myCommand.CommandText = "INSERT INTO [GiftCardsTbl] ([CustomerID], [GiftCardID], [GiftCardAmount], [LastTransactionDate], [LastTransactionType], [SoldInProject], [MemoField]) VALUES (?, ?, ?, #" & JetDate(Now()) & "#, '" & 0 & "', ?, ?)"
             ' OleDb ignores parameter names and binds by position, so the AddWithValue calls must
             ' follow the order of the ? marks.
             myCommand.Parameters.Clear()
@@ -451,7 +456,7 @@ Public Class frmMerchandise
             Try
                 myCommand.ExecuteNonQuery()
             Catch ex As Exception
-
+                MsgBox("The gift card could not be created: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
             End Try
 
             myCommand.CommandText = "INSERT INTO [GCFinancials] ([TotalAmtThisSale], [TransactionType], [timestamp],  [CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[Memo], [PurchCategory], [CustomerID], [AmountThisSeat], [GiftCardID]) VALUES (?, ?, ?, ?, ?, ?, ?, ?, " & response & ", " & glbCustomerID & ", ?, ?)"
@@ -473,7 +478,7 @@ Public Class frmMerchandise
             Try
                 myCommand.ExecuteNonQuery()
             Catch ex As Exception
-
+                MsgBox("The sale could not be recorded: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
             End Try
 
 
@@ -520,7 +525,7 @@ Public Class frmMerchandise
             Try
                 myCommand.ExecuteNonQuery()
             Catch ex As Exception
-
+                MsgBox("The sale could not be recorded: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
             End Try
 
             ' The gift card balance is reduced only when gift card tender was entered. AGCAmount
@@ -538,6 +543,7 @@ Public Class frmMerchandise
                 Try
                     myCommand.ExecuteNonQuery()
                 Catch ex As Exception
+                    MsgBox("The gift card balance could not be updated: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
                 End Try
             End If
 
@@ -812,27 +818,23 @@ Outahere:
         Dim dCardAmount As Decimal
         Dim AMatchDataset As DataSet
 
-        If CompCardChk.Checked = False Then
-        Else
-            Try
-                dCardAmount = CDec(NewAmountText.Text)
-            Catch ex As Exception
-                MsgBox("The dollar amount entered does not appear valid!" & vbCrLf & vbCrLf & "Please try again...", MsgBoxStyle.Exclamation, "Sorry")
-                NewAmountText.Focus()
-                NewAmountText.SelectionStart = 0
-                NewAmountText.SelectionLength = NewAmountText.Text.Length
-                Return -1
-            End Try
+        Try
+            dCardAmount = CDec(NewAmountText.Text)
+        Catch ex As Exception
+            MsgBox("The dollar amount entered does not appear valid!" & vbCrLf & vbCrLf & "Please try again...", MsgBoxStyle.Exclamation, "Sorry")
+            NewAmountText.Focus()
+            NewAmountText.SelectionStart = 0
+            NewAmountText.SelectionLength = NewAmountText.Text.Length
+            Return -1
+        End Try
 
-            If Val(NewAmountText.Text) = 0 Then
-                MsgBox("The Card Amount appears invalid", MsgBoxStyle.Exclamation, "Sorry")
-                doAddGiftCard = -1
-                NewAmountText.Focus()
-                NewAmountText.SelectionStart = 0
-                NewAmountText.SelectionLength = NewAmountText.Text.Length
-                Exit Function
-            End If
-
+        If Val(NewAmountText.Text) = 0 Then
+            MsgBox("The Card Amount appears invalid", MsgBoxStyle.Exclamation, "Sorry")
+            doAddGiftCard = -1
+            NewAmountText.Focus()
+            NewAmountText.SelectionStart = 0
+            NewAmountText.SelectionLength = NewAmountText.Text.Length
+            Exit Function
         End If
 
         If CardNumbertxt.Text = "" Then
@@ -850,7 +852,7 @@ Outahere:
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the THE_CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-            Exit Function
+            Return -1
 
         ElseIf Not AMatchDataset Is Nothing AndAlso AMatchDataset.Tables(0).Rows.Count <> 0 Then
             MsgBox("This Card Number Is Already In Use!" & vbCrLf & vbCrLf & "Please use another card and number...", MsgBoxStyle.Exclamation, "Sorry")
@@ -982,6 +984,11 @@ Outahere:
         dsTemplates = New DataSet
 
         dsTemplates = theDBClass.getGlbDataset("MT_DBases\Tickets.mdb", "SELECT * FROM [ttemplateIDs] WHERE [anID]=" & glbEnvTicketID)
+        If theDBClass.DBErrorString <> "" OrElse dsTemplates Is Nothing OrElse dsTemplates.Tables(0).Rows.Count = 0 Then
+            MsgBox("There was an error retrieving TICKET INFO: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+            Me.Enabled = True
+            Exit Sub
+        End If
         ' Template margins are in inches and are converted with 1440 twips per inch below.
         Dim aTopMargin As Decimal = dsTemplates.Tables(0).Rows(0)("TopMargin")
         Dim aLeftMargin As Decimal = dsTemplates.Tables(0).Rows(0)("LeftMargin")
@@ -1041,7 +1048,7 @@ Outahere:
 
                             ssc = tstr.Trim.LastIndexOf(" ")
                             If ssc > 16 Then
-                                tstr = tstr.Substring(17) & " " & tstr.Substring(tstr.Length - 2)
+                                tstr = tstr.Substring(0, 17) & " " & tstr.Substring(tstr.Length - 2)
                             End If
 
 
@@ -1581,6 +1588,7 @@ Outahere:
         nform.SearchText.Text = ""
 
         nform.ShowDialog()
+        nform.Dispose()
 
     End Sub
 

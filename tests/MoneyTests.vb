@@ -113,6 +113,35 @@ Public Class MoneyTests
     End Sub
 
     <Fact>
+    Public Sub MerchandiseSplitBetweenCashAndCardKeepsTheCardsAuthorization()
+        Dim main As frmMain = OpenProject()
+        UseDialog(Of frmMerchandise)(
+            Sub(f)
+                f.ChargeDesc.Text = "MUG"
+                f.CreditAmttext.Text = "30"
+                f.CashAmttext.Text = "10"
+                f.CCAmtText.Text = "20"
+                f.InfoText0.Text = "Brown"
+                f.InfoText1.Text = "Ann"
+                f.InfoText2.Text = "7 Elm St"
+                f.InfoText3.Text = "62704"
+                f.CardNumberText0.Text = "4111"
+                f.CardNumberText1.Text = "1111"
+                f.CardNumberText2.Text = "1111"
+                f.CardNumberText3.Text = "1111"
+                f.ExpMonthText.Text = "12"
+                f.ExpYearText.Text = "29"
+                Answer("Print Receipt?", "No")
+                ClickIdle(f.AcceptButn)
+            End Sub)
+        OpenMenu(main.MenuItem25)
+        Assert.Contains("OK!: Merchandise Sale Complete!", Shown)
+        Dim sale As DataRow = DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]='MERCH'")(0)
+        Assert.Equal("10|0|20", sale("TotalForSale"))
+        Assert.Equal("NO_AUTH", sale("AuthCode"))
+    End Sub
+
+    <Fact>
     Public Sub MerchandiseRefusesTenderThatMissesTheAmountOrTheCard()
         Dim main As frmMain = OpenProject()
         UseDialog(Of frmMerchandise)(
