@@ -35,7 +35,7 @@ Public Class frmOTFPKG
         Dim aQEPLAN As DataSet, selectString As String
         Dim aQ As DataSet, aShowName As String
         Dim iVal As Integer, nMin As Integer
-        ' Each array holds entries 0 to 250, so at most 251 performances can be on sale at once.
+        ' Each array starts with entries 0 to 250 and grows when more performances are on sale.
         Dim nMean(250) As Date, PerfIDMin(250) As Integer, ShowIDmin(250) As Integer
         Dim showName(250) As String
 
@@ -91,6 +91,12 @@ Public Class frmOTFPKG
                                         asDate = CStr(DateValue(DateSerial(Year(aQEPLAN.Tables(0).Rows(y)("Performances")), Month(aQEPLAN.Tables(0).Rows(y)("Performances")), Microsoft.VisualBasic.Day(aQEPLAN.Tables(0).Rows(y)("Performances"))))) & " " & CStr(TimeValue(CStr((DateAndTime.Hour(aQEPLAN.Tables(0).Rows(y)("Performances")) + 4) & ":" & Minute(aQEPLAN.Tables(0).Rows(y)("Performances")) & ":00")))
                                     End If
                                     If asDate > Now() Then
+                                        If iVal > UBound(nMean) Then
+                                            ReDim Preserve nMean(iVal * 2)
+                                            ReDim Preserve PerfIDMin(iVal * 2)
+                                            ReDim Preserve ShowIDmin(iVal * 2)
+                                            ReDim Preserve showName(iVal * 2)
+                                        End If
                                         nMean(iVal) = aQEPLAN.Tables(0).Rows(y)("Performances")
                                         PerfIDMin(iVal) = aQEPLAN.Tables(0).Rows(y)("PerfID")
                                         showName(iVal) = aShowName
@@ -154,7 +160,8 @@ Public Class frmOTFPKG
         List2.Items.Clear()
         OTFHidden.Items.Clear()
         OTFListMAX = 0
-        ' thisPLAN is not reset, so later additions must still match the first plan chosen.
+        ' thisPLAN is reset, so the next show added fixes the plan again.
+        thisPLAN = ""
         Me.Refresh()
     End Sub
 
@@ -173,6 +180,7 @@ Public Class frmOTFPKG
             List2.Items.RemoveAt(List2.SelectedIndices(j))
         Next
         OTFListMAX = List2.Items.Count
+        If List2.Items.Count = 0 Then thisPLAN = ""
     End Sub
 
     Private Sub exitButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles exitButton.Click
