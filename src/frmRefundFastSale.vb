@@ -140,7 +140,7 @@ Public Class frmRefundFastSale
             ' Main rows are padded to column 200 before the service charge is appended, so this
             ' slice holds only the seat amount. Val reads its leading number; for example, "12.50"
             ' followed by spaces gives 12.50.
-            Amount = Amount + CDec(Val(List1.SelectedItems(i).ToString.Substring(AmountOffset, 20)))
+            If List1.SelectedItems(i).ToString.Length >= AmountOffset + 20 Then Amount = Amount + CDec(Val(List1.SelectedItems(i).ToString.Substring(AmountOffset, 20)))
         Next
         Amount = Amount + CDec(Val(RefText.Text))
         RefLbl.Text = "Total Refund: " & VB.Format(Amount, "currency")
@@ -234,7 +234,7 @@ Public Class frmRefundFastSale
         End Select
         ' CustomerID -1 marks an anonymous fast sale. Only rows still of type SOLD or SOLD_EXCHG
         ' are listed.
-        SQLcommand = "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & oBDate & "# and [Timestamp]<= #" & oEDate & "#) and [CustomerID]=-1 and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG')" & RemoveString
+        SQLcommand = "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(oBDate) & "# and [Timestamp]<= #" & JetDate(oEDate) & "#) and [CustomerID]=-1 and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG')" & RemoveString
         theRecordSet = New DataSet
         theInnerRecordSet = New DataSet
         theInnerInnerRecordSet = New DataSet
@@ -395,7 +395,7 @@ Public Class frmRefundFastSale
         Dim Amount As Decimal
         Amount = 0
         For i = 0 To List1.SelectedItems.Count - 1
-            Amount = Amount + CDec(Val(List1.SelectedItems(i).ToString.Substring(AmountOffset, 20)))
+            If List1.SelectedItems(i).ToString.Length >= AmountOffset + 20 Then Amount = Amount + CDec(Val(List1.SelectedItems(i).ToString.Substring(AmountOffset, 20)))
         Next
         RefLbl.Text = "Total Refund: " & VB.Format(Amount, "currency")
     End Sub
@@ -462,11 +462,10 @@ Public Class frmRefundFastSale
 
         Dim aCryptor As cypher
 
-        ' The password is asked for on every refund while LoginLevel is 0. frmPassword leaves
+        ' The password is asked for on every refund while LoginLevel is not 1. frmPassword leaves
         ' "USER" for a non-admin login and an empty string for a wrong password.
-        If LoginLevel = 0 Then
+        If LoginLevel <> 1 Then
             gAdminPword = ""
-            LoginLevel = 0
             Dim gPwd As New frmPassword
             gPwd.ShowDialog()
             If gAdminPword = "USER" Then
@@ -502,7 +501,7 @@ Public Class frmRefundFastSale
                     Exit Sub
                 End If
             End If
-            If Val(ExpMonthText.Text) = 0 Or Val(ExpMonthText.Text) > 12 Then
+            If Not cashRefund And (Val(ExpMonthText.Text) = 0 Or Val(ExpMonthText.Text) > 12) Then
                 VB.MsgBox("The expiration date [month] for this card is incorrect...", MsgBoxStyle.Critical, "Sorry")
                 Exit Sub
             End If
@@ -510,11 +509,12 @@ Public Class frmRefundFastSale
 
         ' The refund total is taken from the RefLbl text after the currency symbol, not
         ' recomputed. It is whatever the last selection or RefText change wrote there.
-        aGrandTotalSale = CDec(Val(RefLbl.Text.Substring(RefLbl.Text.IndexOf(theDBClass.GetCurrencySymbol) + 1)))
+        aGrandTotalSale = CDec(Val(RefLbl.Text.Substring(RefLbl.Text.IndexOf(theDBClass.GetCurrencySymbol) + 1).Replace(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyGroupSeparator, "")))
         Dim theExtraRS As DataSet
         ' Only the PNRef of the first selected row found is kept. It becomes the reference for the
         ' card credit and for every refund row. With no selection it stays empty.
         For i = 0 To List1.SelectedItems.Count - 1
+            If List1.SelectedItems(i).ToString.Length < AmountOffset + 20 Then Continue For
             theExtraRS = New DataSet
             theArr = List1.SelectedItems(i).ToString.Split("|")
             theExtraRS = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] WHERE [theID]=" & theArr(1).Trim, "")
@@ -575,6 +575,7 @@ Public Class frmRefundFastSale
         ' Walks the selection from the end so that removing a refunded row leaves the lower
         ' SelectedIndices entries pointing at the same rows.
         For i = List1.SelectedItems.Count - 1 To 0 Step -1
+            If List1.SelectedItems(i).ToString.Length < AmountOffset + 20 Then Continue For
             SeatName = List1.SelectedItems(i).ToString.Substring(34, 15).Trim
             ShowName = SeatName
             ' For "X$OTF$A12", SeatName becomes "A12" and ShowName keeps the full text. For
@@ -604,6 +605,7 @@ Public Class frmRefundFastSale
             Try
                 theCommand.ExecuteNonQuery()
             Catch ex As Exception
+                VB.MsgBox("There was an error returning seat " & SeatName & " to 'Available': " & ex.Message, MsgBoxStyle.Critical, "Sorry")
 
             End Try
 
@@ -614,6 +616,7 @@ Public Class frmRefundFastSale
             Try
                 theCommand.ExecuteNonQuery()
             Catch ex As Exception
+                VB.MsgBox("There was an error marking seat " & SeatName & " as refunded in the FINANCIALS: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
 
             End Try
 
@@ -640,6 +643,7 @@ Public Class frmRefundFastSale
             Try
                 theCommand.ExecuteNonQuery()
             Catch ex As Exception
+                VB.MsgBox("There was an error recording the REFUND for seat " & SeatName & " in the FINANCIALS: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
 
             End Try
             theDBClass.doTransaction("INSERT INTO [Transactions] " & _
@@ -678,6 +682,7 @@ Public Class frmRefundFastSale
             Try
                 theCommand.ExecuteNonQuery()
             Catch ex As Exception
+                VB.MsgBox("There was an error recording the extra REFUND in the FINANCIALS: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
 
             End Try
             theDBClass.doTransaction("INSERT INTO [Transactions] " & _
