@@ -32,8 +32,7 @@ Public Class frmRefundGiftCard
             lProjectName = driveMap & "\Projects\" & GiftDataSet.Tables(0).Rows(0).Item("SoldInProject")
             lMemoField = GiftDataSet.Tables(0).Rows(0).Item("memoField")
             Dim thisReduceCardAmt As Decimal = 0
-            If Me.Reductiontext.Text <> "" Then _
-                    thisReduceCardAmt = CDec(Me.Reductiontext.Text)
+            Decimal.TryParse(Me.Reductiontext.Text, thisReduceCardAmt)
         Else
             MsgBox("I could not find this card number, please try again...", MsgBoxStyle.Information, "Sorry")
             GCardNumTxt.Focus()
@@ -61,8 +60,7 @@ Public Class frmRefundGiftCard
 
     Private Sub Reductiontext_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Reductiontext.TextChanged
         Dim GiftAmt As Decimal = 0
-        If Me.Reductiontext.Text <> "" Then _
-                GiftAmt = CDec(Me.Reductiontext.Text)
+        Decimal.TryParse(Me.Reductiontext.Text, GiftAmt)
         On Error Resume Next
     End Sub
 
@@ -91,12 +89,14 @@ Public Class frmRefundGiftCard
         Dim cmdSend As OleDbCommand
         Dim cypherclass As New cypher
 
-        ' If no balance has been loaded yet, the lookup runs first. A card that still shows a zero
-        ' balance stops here.
-        If Val(CardAmtText.Text) = 0 Then
+        ' If no balance has been loaded yet, or it belongs to another card number, the lookup runs
+        ' first. A card that still shows a zero balance stops here.
+        If Val(CardAmtText.Text) = 0 OrElse lGiftCardID <> Me.GCardNumTxt.Text.Trim Then
             Button1_Click(sender, e)
         End If
-        If Val(CardAmtText.Text) = 0 Then _
+        If Val(CardAmtText.Text) = 0 OrElse lGiftCardID <> Me.GCardNumTxt.Text.Trim Then _
+            Exit Sub
+        If Not Decimal.TryParse(Me.Reductiontext.Text, payBackToCustomer) Then _
             Exit Sub
 
         If Val(Reductiontext.Text) > Val(CardAmtText.Text) Then
@@ -106,11 +106,10 @@ Public Class frmRefundGiftCard
             Reductiontext.SelectionLength = Reductiontext.Text.Length
             Exit Sub
         End If
-        ' The password prompt appears only at login level 0. frmPassword sets gAdminPword to
+        ' The password prompt appears at every login level other than 1. frmPassword sets gAdminPword to
         ' "USER" for a non-admin entry and leaves it empty on failure.
-        If LoginLevel = 0 Then
+        If LoginLevel <> 1 Then
             gAdminPword = ""
-            LoginLevel = 0
             Dim PWDialog As New frmPassword
             PWDialog.ShowDialog()
             If gAdminPword = "USER" Then    ' Check if User was found to be the "ADMIN" level user... 
@@ -149,11 +148,13 @@ Public Class frmRefundGiftCard
         cmdSend.CommandText = "UPDATE [GCFinancials] SET [TransactionType]='SOLD/REFUND' WHERE [TransactionType]='SOLD_GC' " & _
                              "and [GiftCardID]=?"
         cmdSend.Parameters.AddWithValue("@GiftCardID", Me.GCardNumTxt.Text)
-        ' Errors are ignored here and in the steps below, so every later step runs even if this
-        ' one fails.
+        ' Errors here and in the card updates below stop the operation; only the Transactions log
+        ' insert ignores its errors.
         Try
             cmdSend.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("There was an error updating this Gift Card sale: " & ex.Message, MsgBoxStyle.Exclamation, "Sorry")
+            Exit Sub
         End Try
 
         ' The parameters are not cleared, so the trailing ? reuses the @GiftCardID parameter added
@@ -165,6 +166,8 @@ Public Class frmRefundGiftCard
         Try
             cmdSend.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("There was an error inserting this Gift Card transaction: " & ex.Message, MsgBoxStyle.Exclamation, "Sorry")
+            Exit Sub
         End Try
 
 
@@ -206,6 +209,8 @@ Public Class frmRefundGiftCard
         Try
             cmdSend.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("There was an error updating this Gift Card balance: " & ex.Message, MsgBoxStyle.Exclamation, "Sorry")
+            Exit Sub
         End Try
         Me.CardAmtText.Text = payBackToCustomer
         Me.Reductiontext.Text = "0"
@@ -242,10 +247,11 @@ Public Class frmRefundGiftCard
             cmdSend.Parameters.Clear()
             cmdSend.CommandText = "INSERT INTO [GCFinancials] ([TotalAmtThisSale],[PurchCategory], [TransactionType], [timestamp],[CustomerID], [creditCardNumber] , " & _
                 "[PNRef], [AuthCode], [TotalForSale], [AmountThisSeat] ,[Memo],[GiftCardID]) VALUES ('0',59 , 'CANCEL', '" & _
-                Format(Now(), "MM/dd/yy hh:mm:ss tt") & "','0','','','','',0,'" & sTransactionNo & "', " & Val(GCardNumTxt.Text) & ")"
+                Format(Now(), "MM/dd/yy hh:mm:ss tt") & "','0','','','','',0,'" & sTransactionNo & "', ?)"
+            cmdSend.Parameters.AddWithValue("@GiftCardID", Trim(GCardNumTxt.Text))
 
             ' The CANCEL log row is written only if the delete did not throw. It stores the card
-            ' number as a number through Val.
+            ' number as typed, through a parameter.
             Try
                 cmdSend.ExecuteNonQuery()
 

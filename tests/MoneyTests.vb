@@ -46,6 +46,8 @@ Public Class MoneyTests
         Dim main As frmMain = OpenProject()
         UseDialog(Of frmRefundGiftCard)(
             Sub(f)
+                f.GCardNumTxt.Text = "1001"
+                f.Button1.PerformClick()
                 f.GCardNumTxt.Text = "1002"
                 f.Reductiontext.Text = "11"
                 ClickIdle(f.GOButn)
