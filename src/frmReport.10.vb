@@ -8,7 +8,7 @@ Partial Public Class frmReport
 	''' <summary>
 	''' Builds the whole report in three sections: package sales, package reservations, then OTF
 	''' package seats. whichWay "DETAIL" adds buyer lines, and any other value gives the summary.
-	''' Every error path shows a message and leaves before EndDoc. All but one of them also close
+	''' Every error path shows a message and leaves before EndDoc. All of them also close
 	''' the database.
 	''' </summary>
 	Public Sub doTSSreport(ByVal whichWay As String)
@@ -134,7 +134,7 @@ Partial Public Class frmReport
 					' The table name is built from the show name and performance ID. The date
 					' range is inclusive at both ends. Only rows with this PkgID, PurchCategory 9
 					' and "$PKG$" in KnownAs count as package sales.
-					theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & ShowName & "_" & perfName & "] WHERE ([DateSold]>= #" & gStartDate & "# and [DateSold]<= #" & gEndDate & "#) and [PkgID]=" & PID & " and [PurchCategory]=9 and [KnownAs] LIKE '%$PKG$%'", "")
+					theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & ShowName & "_" & perfName & "] WHERE ([DateSold]>= #" & JetDate(gStartDate) & "# and [DateSold]<= #" & JetDate(gEndDate) & "#) and [PkgID]=" & PID & " and [PurchCategory]=9 and [KnownAs] LIKE '%$PKG$%'", "")
 
 					If theDBClass.DBErrorString <> "" Then
 						MsgBox("There was an error retrieving the SC_SHOWs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -235,17 +235,21 @@ Partial Public Class frmReport
 					theDS = New DataSet
 					theDS = theDBClass.getDatasetSubset(1, "SELECT [Category1] FROM [PriceModels_" & packName & "] WHERE [ModelID]=1", "")
 					' Revenue is Category1 of price model 1 for this package times the seats sold,
-					' for example 120 x 5 = 600. This query runs even when no seats were sold and
-					' expects a row to exist.
-					OTFsum = theDS.Tables(0).Rows(0)("Category1") * seatsSold
+					' for example 120 x 5 = 600. This query runs even when no seats were sold, and
+					' without a row the amount stays zero.
+					If theDS IsNot Nothing AndAlso theDS.Tables.Count > 0 AndAlso theDS.Tables(0).Rows.Count <> 0 Then
+						OTFsum = theDS.Tables(0).Rows(0)("Category1") * seatsSold
+					End If
 					AxViewPro1.FontBold = True
 					AxViewPro1.ObjectAlign = enumObjectAlign.oaLeft
 					' With no seats sold the amount prints as zero.
 					AxViewPro1.Text = "Package Name: " & packName & " ... SOLD SEATS: " & seatsSold & " ...  " & Format(IIf(seatsSold = 0, 0, OTFsum), "currency")
 					AxViewPro1.CurrentY = AxViewPro1.CurrentY + 450
 					AxViewPro1.FontBold = False
-					theDS.Clear()
-					theDS.Dispose()
+					If theDS IsNot Nothing Then
+						theDS.Clear()
+						theDS.Dispose()
+					End If
 					theDS = Nothing
 				End If
 
@@ -352,10 +356,11 @@ Partial Public Class frmReport
 					theDS.Dispose()
 					theDS = Nothing
 					theDS = New DataSet
-					theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & ShowName & "_" & perfName & "] WHERE ([DateSold]>= #" & gStartDate & "# and [DateSold]<= #" & gEndDate & "#) and [PkgID]=" & PID & " and [PurchCategory]=-97 and [KnownAs] LIKE '%$PKG$%'", "")
+					theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & ShowName & "_" & perfName & "] WHERE ([DateSold]>= #" & JetDate(gStartDate) & "# and [DateSold]<= #" & JetDate(gEndDate) & "#) and [PkgID]=" & PID & " and [PurchCategory]=-97 and [KnownAs] LIKE '%$PKG$%'", "")
 					If theDBClass.DBErrorString <> "" Then
 						MsgBox("There was an error retrieving the SC_SHOWs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
 						Me.Cursor = Cursors.Default
+						theDBClass.CloseGlbDB()
 						Exit Sub
 					Else
 						If theDS Is Nothing OrElse theDS.Tables(0).Rows.Count = 0 Then
@@ -404,7 +409,7 @@ Partial Public Class frmReport
 		OTFsum = 0
 		theDS = New DataSet
 		' Picks Financials rows in the same inclusive date range whose Seat contains "$OTF$".
-		theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] Where ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and Seat like '%$OTF$%'", "")
+		theDS = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] Where ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and Seat like '%$OTF$%'", "")
 
 		If theDBClass.DBErrorString <> "" Then
 			MsgBox("There was an error retrieving the OTF PACKAGE Seats: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
