@@ -119,6 +119,12 @@ Partial Public Class frmReport
 
         X.Connection = theDBClass.glbDBConn
 
+        X.CommandText = "DELETE FROM [Fields]"
+        Try
+            X.ExecuteNonQuery()
+        Catch ex As Exception
+        End Try
+
         ASql = "INSERT INTO [Fields] ("
 
         ' ProjectDBConnect is passed just the file name, so the folder part is stripped from each
@@ -155,9 +161,9 @@ Partial Public Class frmReport
                 ' DISTINCT on these four columns turns seat rows that share Internet, Memo,
                 ' TotalForSale and CustomerID into a single report line. It includes types
                 ' beginning SOLD, except the two exchange types.
-                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2')", "")
+                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2')", "")
             Else
-                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [PurchCategory]=9", "")
+                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [PurchCategory]=9", "")
             End If
 
             ' Any query error ends the whole report. Rows already inserted stay in the report
@@ -165,6 +171,8 @@ Partial Public Class frmReport
             If Not theDBClass.DBErrorString = "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                 Cursor = System.Windows.Forms.Cursors.Default
+                theDBClass.CloseGlbDB()
+                AxViewPro1.EndDoc()
                 Exit Sub
             End If
 
@@ -191,7 +199,7 @@ Partial Public Class frmReport
                         ' The matching row is found by TotalForSale plus Memo, and only its first
                         ' row supplies the timestamp, category and check number. Single quotes are
                         ' doubled so the values stay inside the SQL string literals.
-                        dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CheckNumber] FROM [Financials] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and [TotalForSale]='" & dataset2.Tables(0).Rows(itemct).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                        dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CheckNumber] FROM [Financials] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and [TotalForSale]='" & dataset2.Tables(0).Rows(itemct).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "'", "")
                         If Not theDBClass.DBErrorString = "" Then
                             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                             Cursor = System.Windows.Forms.Cursors.Default
@@ -251,7 +259,7 @@ Partial Public Class frmReport
                                 ' Redemptions are matched to the sale by CustomerID and Memo
                                 ' within the same date range, and each matching row adds its
                                 ' amount and its card ID.
-                                dataset1 = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & "and [TransactionType]='REDEEM_GC'" & " and [CustomerID]=" & dataset2.Tables(0).Rows(itemct).Item("CustomerID") & " and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                                dataset1 = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & "and [TransactionType]='REDEEM_GC'" & " and [CustomerID]=" & dataset2.Tables(0).Rows(itemct).Item("CustomerID") & " and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "'", "")
                                 If Not theDBClass.DBErrorString = "" Then
                                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                                     Cursor = System.Windows.Forms.Cursors.Default
@@ -330,7 +338,7 @@ Partial Public Class frmReport
 
                                 'For tickets and subs....this pulls out the actual Shows, Perfs & Seat numbers (and the cc stuff they may have paid for most of them with....)
                                 dataset1 = New DataSet
-                                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Seat], [Show], [Performance], [CreditCardNumber] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)" & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & dataset2.Tables(0).Rows(itemct).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Performance], [Seat]", "")
+                                dataset1 = theDBClass.getDatasetSubset(1, "SELECT distinct [Seat], [Show], [Performance], [CreditCardNumber] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)" & " and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & dataset2.Tables(0).Rows(itemct).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(itemct).Item("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Performance], [Seat]", "")
                                 If Not theDBClass.DBErrorString = "" Then
                                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                                     Cursor = System.Windows.Forms.Cursors.Default
@@ -475,7 +483,7 @@ Partial Public Class frmReport
                                             For items = 1 To dataset1.Tables(0).Rows.Count - 1
                                                 'if this particular record/tran is for the same venue/performance....show it....otherwise, if a lot of seats were purchased,
                                                 ' it would consume a lot of real estate on the report....
-                                                If CurVenue = dataset1.Tables(0).Rows(items).Item("Show") Then
+                                                If CurVenue = dataset1.Tables(0).Rows(items).Item("Show") And CurPerf = dataset1.Tables(0).Rows(items).Item("Performance") Then
                                                     ShowStr = ShowStr & dataset1.Tables(0).Rows(items).Item("Seat") & ", "
 
                                                 Else
@@ -510,10 +518,10 @@ Partial Public Class frmReport
                                 X.Parameters.Clear()
                                 X.Parameters.AddWithValue("Field1", StringFieldList)
                                 X.Parameters.AddWithValue("Field3", ShowStr & chk4)
-                                ' The date is stored as "MM/dd/yyyy HH:mm:ss" text in Field10,
+                                ' The date is stored as "yyyy/MM/dd HH:mm:ss" text in Field10,
                                 ' which is the first sort key when the rows are read back for
                                 ' printing.
-                                X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "MM/dd/yyyy HH:mm:ss"))
+                                X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "yyyy/MM/dd HH:mm:ss"))
 
                                 ' Insert errors are ignored. The row's amounts were already added
                                 ' to the running totals above, so the totals still include a row
@@ -533,7 +541,7 @@ Partial Public Class frmReport
 
             'get the Merchandise sales
             dataset1 = New DataSet
-            dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [AmountThisSeat], [Timestamp], [PurchCategory], [CustomerID], [CheckNumber], [CreditCardNumber]  FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
+            dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [AmountThisSeat], [Timestamp], [PurchCategory], [CustomerID], [CheckNumber], [CreditCardNumber]  FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
             If Not theDBClass.DBErrorString = "" Then
                 MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                 Cursor = System.Windows.Forms.Cursors.Default
@@ -657,7 +665,7 @@ Partial Public Class frmReport
                         X.Parameters.Clear()
                         X.Parameters.AddWithValue("Field1", StringFieldList)
                         X.Parameters.AddWithValue("Field3", ShowStr)
-                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "MM/dd/yyyy HH:mm:ss"))
+                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "yyyy/MM/dd HH:mm:ss"))
 
                         Try
                             X.ExecuteNonQuery()
@@ -679,7 +687,7 @@ Partial Public Class frmReport
 
             'get the Refunds and Credits
             dataset1 = New DataSet
-            dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Seat], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')", "")
+            dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Seat], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')", "")
             If Not theDBClass.DBErrorString = "" Then
                 MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                 Cursor = System.Windows.Forms.Cursors.Default
@@ -698,7 +706,7 @@ Partial Public Class frmReport
                         RowTotal = 0.0#
 
                         dataset1 = New DataSet
-                        dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Performance], [Show], [Seat], [TransactionType], [Timestamp], [PurchCategory], [CustomerID], [CreditCardNumber], [AmountThisSeat], [CheckNumber] FROM [Financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & "and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')" & " and [TotalForSale]='" & dataset2.Tables(0).Rows(items).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(items).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                        dataset1 = theDBClass.getDatasetSubset(1, "SELECT [Performance], [Show], [Seat], [TransactionType], [Timestamp], [PurchCategory], [CustomerID], [CreditCardNumber], [AmountThisSeat], [CheckNumber] FROM [Financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & "and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')" & " and [TotalForSale]='" & dataset2.Tables(0).Rows(items).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & dataset2.Tables(0).Rows(items).Item("Memo").ToString.Replace("'", "''") & "'", "")
                         If Not theDBClass.DBErrorString = "" Then
                             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                             Cursor = System.Windows.Forms.Cursors.Default
@@ -767,7 +775,7 @@ Partial Public Class frmReport
                                     cardNumber = Format(-Val(s1(2)), "currency")
                                 Else
                                     If Val(s1(1)) > 0 Then
-                                        StringFieldList = "0.00|" & Format(-CDbl(s1(1)), "currency") & "|0.00|||"
+                                        StringFieldList = "0.00|" & Format(-CDbl(s1(1)), "currency") & "|0.00|"
                                         cardNumber = Format(-Val(s1(1)), "currency")
 
                                         Chk = Chk - CDec(Val(s1(1)))
@@ -840,7 +848,7 @@ Partial Public Class frmReport
                         X.Parameters.Clear()
                         X.Parameters.AddWithValue("Field1", StringFieldList)
                         X.Parameters.AddWithValue("Field3", ShowStr)
-                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "MM/dd/yyyy HH:mm:ss"))
+                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "yyyy/MM/dd HH:mm:ss"))
 
                         Try
                             X.ExecuteNonQuery()
@@ -860,7 +868,7 @@ doNext:
         ' databases.
         If CanDoDonor Then
             dataset1 = New DataSet
-            dataset1 = theDBClass.getGlbDataset("MT_DBases\ZALVINIADonor.mdb", "SELECT *  FROM [History] WHERE ([theDate]>= #" & gStartDate & "# and [theDate]<= #" & gEndDate & "#)")
+            dataset1 = theDBClass.getGlbDataset("MT_DBases\ZALVINIADonor.mdb", "SELECT *  FROM [History] WHERE ([theDate]>= #" & JetDate(gStartDate) & "# and [theDate]<= #" & JetDate(gEndDate) & "#)")
             If Not theDBClass.DBErrorString = "" Then
                 MsgBox("There was an error retrieving the DONATIONS SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
                 Cursor = System.Windows.Forms.Cursors.Default
@@ -920,12 +928,13 @@ doNext:
 
                         'next fields are the gift card columns.... and the amount of the donation...
 
-                        StringFieldList = StringFieldList & "|||" & Format(alternamt, "Currency")
+                        StringFieldList = StringFieldList & "|" & Format(alternamt, "Currency")
 
                         myBuyerID = CLng(dataset2.Tables(0).Rows(items).Item("CustomerID"))
 
                         If myBuyerID = -1 Or myBuyerID = 0 Then
                             'no buyer details
+                            StringFieldList = "Fast Sale" & "|" & ddd & "|" & StringFieldList
                         Else
                             dataset1 = New DataSet
                             dataset1 = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] WHERE [CustomerID]=" & myBuyerID, "")
@@ -988,7 +997,7 @@ doNext:
                         X.Parameters.Clear()
                         X.Parameters.AddWithValue("Field1", StringFieldList)
                         X.Parameters.AddWithValue("Field3", ShowStr)
-                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "MM/dd/yyyy HH:mm:ss"))
+                        X.Parameters.AddWithValue("Field10", VB.Format(CDate(ddd), "yyyy/MM/dd HH:mm:ss"))
 
                         Try
                             X.ExecuteNonQuery()
@@ -1116,7 +1125,7 @@ doNext:
         dataset1 = New DataSet
         ' Gift-card sales (category 50) are printed straight away, not stored in the report
         ' database, so they appear after the merged listing and are not sorted with it.
-        dataset1 = theDBClass.getDatasetSubset(0, "SELECT distinct [customerid], [TotalForSale], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and [TransactionType]='SOLD_GC' and [PurchCategory]=50", "")
+        dataset1 = theDBClass.getDatasetSubset(0, "SELECT distinct [customerid], [TotalForSale], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and [TransactionType]='SOLD_GC' and [PurchCategory]=50", "")
         If Not theDBClass.DBErrorString = "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
             Cursor = System.Windows.Forms.Cursors.Default
@@ -1200,8 +1209,8 @@ doNext:
 
                     myBuyerID = CLng(dataset2.Tables(0).Rows(items).Item("CustomerID"))
 
-                    ' ddd is not set in this section, so the date cell shows the value left from
-                    ' the last row handled earlier.
+                    ' ddd takes this sale's timestamp for the date cell.
+                    ddd = dataset2.Tables(0).Rows(items).Item("Timestamp")
                     If myBuyerID = -1 Or myBuyerID = 0 Then
                         'no buyer details
                         StringFieldList = "Fast Sale" & "|" & ddd & "|" & StringFieldList
@@ -1281,7 +1290,7 @@ doNext:
         ' Gift-card refunds (category 56) are not printed row by row. They take money off the
         ' cash, check, credit and grand totals, while the net figures add them as positive
         ' amounts.
-        dataset1 = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and [TransactionType]='REFUND' and [PurchCategory]=56", "")
+        dataset1 = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and [TransactionType]='REFUND' and [PurchCategory]=56", "")
         If Not theDBClass.DBErrorString = "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
             Cursor = System.Windows.Forms.Cursors.Default
@@ -1379,7 +1388,7 @@ doNext:
         dataset1 = New DataSet
         ' This counts category 57 gift-card rows with a nonzero TotalForSale. It is a number of
         ' rows, not an amount.
-        dataset1 = theDBClass.getDatasetSubset(0, "SELECT [TotalForSale], [Timestamp] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) " & " and [TransactionType]='SOLD_GC' and [TotalForSale]<>'0|0|0' and [PurchCategory]=57", "")
+        dataset1 = theDBClass.getDatasetSubset(0, "SELECT [TotalForSale], [Timestamp] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & " and [TransactionType]='SOLD_GC' and [TotalForSale]<>'0|0|0' and [PurchCategory]=57", "")
         If Not theDBClass.DBErrorString = "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Sorry")
             Cursor = System.Windows.Forms.Cursors.Default
@@ -1521,7 +1530,7 @@ doNext:
         'OK, now we just have to write out the hash table in pieces...the first one's a headings
         AxViewPro1.FontBold = True
         ' The per-show breakdown starts on a page of its own.
-        AxViewPro1.TableFormat = "2500|1200|1200|1200|1200|1200|1200|1200|1200"
+        AxViewPro1.TableFormat = "2500|1200|1200|1200|1200|1200|1200|1200|1200|1200"
         AxViewPro1.Table = "Show|CASH|CHECK|CC_TOTAL|Visa|DISC|MC|AMEX|OTHER|GCARDS"
         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 325
         AxViewPro1.ObjectAlign = VIEWPR32Lib.enumObjectAlign.PVOBJECTRIGHT
