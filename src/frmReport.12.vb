@@ -93,8 +93,8 @@ Partial Public Class frmReport
                 rsTemp = New DataSet
                 ' DISTINCT collapses rows with the same Memo, TotalForSale and CustomerID, so such
                 ' a sale is counted once. Exchange types and all-zero totals are left out.
-                rsTemp = theDBClass.getDatasetSubset(1, "SELECT distinct [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]<>'0|0|0'", "")
+                rsTemp = theDBClass.getDatasetSubset(1, "SELECT distinct [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]<>'0|0|0'", "")
                 ' On any query error the report stops without EndDoc. The connection is first put
                 ' back on the current project so the rest of the form keeps working.
                 If theDBClass.DBErrorString <> "" Then
@@ -118,8 +118,8 @@ Partial Public Class frmReport
                             rsTemp = New DataSet
                             ' Doubling single quotes keeps a memo or total that contains an
                             ' apostrophe inside the SQL literal.
-                            rsTemp = theDBClass.getDatasetSubset(1, "SELECT [Timestamp] FROM [Financials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                                    "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD_GC') and [TotalForSale]='" & rsFin.Tables(0).Rows(iMem).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & rsFin.Tables(0).Rows(iMem).Item("Memo").ToString.Replace("'", "''") & "' and [PurchCategory]<>" & "50", "")
+                            rsTemp = theDBClass.getDatasetSubset(1, "SELECT [Timestamp] FROM [Financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                                    "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD_GC') and [TotalForSale]='" & rsFin.Tables(0).Rows(iMem).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & rsFin.Tables(0).Rows(iMem).Item("Memo").ToString.Replace("'", "''") & "' and [PurchCategory]<>" & "50", "")
 
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
@@ -133,7 +133,6 @@ Partial Public Class frmReport
                                 rsTemp.Clear()
                                 rsTemp.Dispose()
                                 rsTemp = Nothing
-                            End If
 
                             ' TotalForSale holds "cash|check|credit". Example: "20|0|15.5" gives
                             ' cash 20.00, check 0.00, credit 15.50 and a line total of 35.50. Val
@@ -163,15 +162,15 @@ Partial Public Class frmReport
                             strLine = strLine & Format(LineTot, "currency")
                             CRLineTotal = CRLineTotal + LineTot
                             CRLineTotalR = CRLineTotalR + LineTot
-
+                            End If
 
                             rsTemp = New DataSet
                             ' Redemptions are matched to the sale by CustomerID and memo.
                             ' CustomerID is spliced in unquoted, so it must be numeric. GClineTot
                             ' is only reset once per project, so it sums over all sales rows of
                             ' the project.
-                            rsTemp = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                                    "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='REDEEM_GC' and [CustomerID]=" & rsFin.Tables(0).Rows(iMem).Item("CustomerID") & _
+                            rsTemp = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                                    "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='REDEEM_GC' and [CustomerID]=" & rsFin.Tables(0).Rows(iMem).Item("CustomerID") & _
                                                     " and [memo]='" & rsFin.Tables(0).Rows(iMem).Item("Memo").ToString.Replace("'", "''") & "'", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
@@ -228,8 +227,8 @@ Partial Public Class frmReport
                 rsFin = Nothing
                 rsTemp = New DataSet
 
-                rsTemp = theDBClass.getDatasetSubset(1, "SELECT [Seat], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]<>'0|0|0'", "")
+                rsTemp = theDBClass.getDatasetSubset(1, "SELECT [Seat], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]<>'0|0|0'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
                     Me.Cursor = Cursors.Default
@@ -310,8 +309,8 @@ Partial Public Class frmReport
                 rsFin = New DataSet
 
                 'CHECK If it's a merchandise transaction
-                rsFin = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [Timestamp] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
+                rsFin = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [Timestamp] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
                     Me.Cursor = Cursors.Default
@@ -389,8 +388,8 @@ Partial Public Class frmReport
         rsTemp = New DataSet
         ' The gift card sections run once, after the project loop, so they are not split by
         ' project. These sales, of both types, are added to the grand totals.
-        rsTemp = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType]='SOLD_GC' or [TransactionType]='SOLD/REFUND') and [PurchCategory]=50", "")
+        rsTemp = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType]='SOLD_GC' or [TransactionType]='SOLD/REFUND') and [PurchCategory]=50", "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
@@ -456,8 +455,8 @@ Partial Public Class frmReport
         rsTemp = New DataSet
         ' These refunds are subtracted from the grand totals, so this row prints negative amounts.
         ' Example: "5|0|0" shows cash and total as -5.00.
-        rsTemp = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='REFUND' and [PurchCategory]=56", "")
+        rsTemp = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='REFUND' and [PurchCategory]=56", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
             Me.Cursor = Cursors.Default
@@ -515,8 +514,8 @@ Partial Public Class frmReport
         CRLineTotal = 0
 
         rsTemp = New DataSet
-        rsTemp = theDBClass.getDatasetSubset(0, "SELECT [TotalForSale], [Timestamp] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                            "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='SOLD_GC' and [TotalForSale]<>'0|0|0' and [PurchCategory]=57", "")
+        rsTemp = theDBClass.getDatasetSubset(0, "SELECT [TotalForSale], [Timestamp] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                            "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='SOLD_GC' and [TotalForSale]<>'0|0|0' and [PurchCategory]=57", "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, vbInformation, "Sorry")
