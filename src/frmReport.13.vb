@@ -43,6 +43,8 @@ Partial Public Class frmReport
 		Try 
 			System.IO.File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True) 'Copy report.mdb from the server to the reports sub-folder
 		Catch excep As Exception
+			MsgBox("There was an error preparing the report database: " & excep.Message, MsgBoxStyle.OKOnly+MsgBoxStyle.Information, "Sorry")
+			Exit Sub
 		End Try
 		
 		objCommand = New OleDbCommand
@@ -93,6 +95,8 @@ Partial Public Class frmReport
         theRecordset = theDBClass.getDatasetSubset(1, "SELECT [PerfID] FROM [" & theArray(0) & "]", "")
 		If theDBClass.DBErrorString <> "" Then
 			MsgBox("There was an error retrieving the SHOWs: " & theDBClass.DBErrorString, MsgBoxStyle.OKOnly+MsgBoxStyle.Information, "Sorry")
+			AxViewPro1.EndDoc()
+			theDBClass.CloseGlbDB()
 			Exit Sub
 		End If
 		
@@ -107,7 +111,7 @@ Partial Public Class frmReport
 					theRecordset = New DataSet
                     ' Each performance has its own table, SC_<show>_<PerfID>. Both date bounds are
                     ' inclusive, and owners 0 and -1 are left out.
-                    theRecordset = theDBClass.getDatasetSubset(1, "SELECT count(*) as theCount, [Owner] FROM [SC_" & theArray(0) & "_" & perfID & "]" & " WHERE ([DateSold]>= #" & gStartDate & "# and [DateSold]<= #" & gEndDate & "#)" & " and [PurchCategory]=" & (9) & " and [Owner] <> 0 and [Owner] <> -1 group by [Owner]", "")
+                    theRecordset = theDBClass.getDatasetSubset(1, "SELECT count(*) as theCount, [Owner] FROM [SC_" & theArray(0) & "_" & perfID & "]" & " WHERE ([DateSold]>= #" & JetDate(gStartDate) & "# and [DateSold]<= #" & JetDate(gEndDate) & "#)" & " and [PurchCategory]=" & (9) & " and [Owner] <> 0 and [Owner] <> -1 group by [Owner]", "")
 					If theDBClass.DBErrorString <> "" Then
 						MsgBox("There was an error retrieving the Chart data: " & theDBClass.DBErrorString, MsgBoxStyle.OKOnly+MsgBoxStyle.Information, "Sorry")
 						Exit Sub
