@@ -87,11 +87,17 @@ Partial Public Class frmReport
         ' there.
         theDBClass.ArchDBConnect(Application.StartupPath & "\Reports\Report.mdb")
         rptCmd.Connection = theDBClass.glbDBConn
+        rptCmd.CommandText = "DELETE FROM [Fields]"
+        Try
+            rptCmd.ExecuteNonQuery()
+        Catch ex As Exception
+
+        End Try
 
         insertSQL = "INSERT INTO [Fields] ("
         tDS = New DataSet
         ' SALEWIDE rows feed only the fee total printed at 648. The per-sale lookups exclude them.
-        tDS = theDBClass.getDatasetSubset(1, "SELECT [AcrossTheSale] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType] = 'SALEWIDE')", "")
+        tDS = theDBClass.getDatasetSubset(1, "SELECT [AcrossTheSale] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType] = 'SALEWIDE')", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs(SALEWIDE): " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
@@ -115,7 +121,7 @@ Partial Public Class frmReport
         ' DISTINCT over Internet, Memo, TotalForSale and CustomerID folds the per-seat rows of one
         ' sale into a single report line. Exchange rows are excluded here and again at 203, so the
         ' two filters must stay the same.
-        tDS = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD_EXCHG')", "")
+        tDS = theDBClass.getDatasetSubset(1, "SELECT distinct [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD_EXCHG')", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
@@ -133,7 +139,7 @@ Partial Public Class frmReport
                     tDS = New DataSet
                     ' A sale is identified by its TotalForSale string plus its Memo. Only the
                     ' first matching row supplies the date, category and check number.
-                    tDS = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CheckNumber] FROM [Financials] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "'", "")
+                    tDS = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CheckNumber] FROM [Financials] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "'", "")
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                         Me.Cursor = Cursors.Default
@@ -174,7 +180,7 @@ Partial Public Class frmReport
                             ' Redemptions are matched by customer and memo, not by TotalForSale.
                             ' Every REDEEM_GC row for that pair within the date range adds to this
                             ' sale's gift card amount.
-                            tDS = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE [TransactionType]='REDEEM_GC' and [CustomerID]=" & tempDS2.Tables(0).Rows(i)("CustomerID") & " and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)", "")
+                            tDS = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE [TransactionType]='REDEEM_GC' and [CustomerID]=" & tempDS2.Tables(0).Rows(i)("CustomerID") & " and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                                 Me.Cursor = Cursors.Default
@@ -237,7 +243,7 @@ Partial Public Class frmReport
                             tDS = New DataSet
                             ' The ORDER BY on Show then Seat lets the loop below group consecutive
                             ' seats of one show. The card number is taken from the first row only.
-                            tDS = theDBClass.getDatasetSubset(1, "SELECT distinct [Show], [Performance], [Seat], [CreditCardNumber] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Seat]", "")
+                            tDS = theDBClass.getDatasetSubset(1, "SELECT distinct [Show], [Performance], [Seat], [CreditCardNumber] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Seat]", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                                 Me.Cursor = Cursors.Default
@@ -278,7 +284,7 @@ Partial Public Class frmReport
                                     ' split at 579.
                                     tempLine = showName & " " & wcEvent & " -- " & seatName & ", "
                                     For j = 1 To tDS.Tables(0).Rows.Count - 1
-                                        If showName = tDS.Tables(0).Rows(j)("Show") Then
+                                        If showName = tDS.Tables(0).Rows(j)("Show") And wcEvent = tDS.Tables(0).Rows(j)("Performance") Then
                                             tempLine = tempLine & tDS.Tables(0).Rows(j)("Seat") & ", "
                                         Else
                                             showName = tDS.Tables(0).Rows(j)("Show")
@@ -300,7 +306,7 @@ Partial Public Class frmReport
                             ' Field1 must keep exactly seven pipe-separated cells to fit the
                             ' seven-column TableFormat. Field3 is the "@"-separated detail, and
                             ' Field10 is the sort key read back at 550.
-                            insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "MM/dd/yyyy HH:mm:ss") & "')"
+                            insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "yyyy-MM-dd HH:mm:ss") & "')"
                             rptCmd.CommandText = insertSQL
                             Try
                                 ' A failed insert is ignored. The row's amounts were already added
@@ -322,7 +328,7 @@ Partial Public Class frmReport
         tDS = New DataSet
         ' Merchandise rows are not made DISTINCT, so each row becomes its own report line. Rows
         ' whose TotalForSale is all zero are skipped.
-        tDS = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [AmountThisSeat], [Timestamp], [PurchCategory], [CustomerID], [CheckNumber], [CreditCardNumber]  FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
+        tDS = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [AmountThisSeat], [Timestamp], [PurchCategory], [CustomerID], [CheckNumber], [CreditCardNumber]  FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
@@ -408,7 +414,7 @@ Partial Public Class frmReport
                         End If
                     End If
                     insertSQL = "INSERT INTO [Fields] ("
-                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "MM/dd/yyyy HH:mm:ss") & "')"
+                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "yyyy-MM-dd HH:mm:ss") & "')"
                     rptCmd.CommandText = insertSQL
                     Try
                         rptCmd.ExecuteNonQuery()
@@ -419,7 +425,7 @@ Partial Public Class frmReport
             End If
         End If
         tDS = New DataSet
-        tDS = theDBClass.getDatasetSubset(1, "SELECT [Seat], [show], [Performance], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')", "")
+        tDS = theDBClass.getDatasetSubset(1, "SELECT [Seat], [show], [Performance], [Memo], [AmountThisSeat], [TotalForSale], [CustomerID], [TransactionType] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT')", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
@@ -433,7 +439,7 @@ Partial Public Class frmReport
                     tmpAmt = 0
                     tempStr = ""
                     tDS = New DataSet
-                    tDS = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CustomerID], [CreditCardNumber], [AmountThisSeat] FROM [Financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([CustomerID]=" & tempDS2.Tables(0).Rows(i)("CustomerID") & ") and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "'", "")
+                    tDS = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [PurchCategory], [CustomerID], [CreditCardNumber], [AmountThisSeat] FROM [Financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([CustomerID]=" & tempDS2.Tables(0).Rows(i)("CustomerID") & ") and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]='" & tempDS2.Tables(0).Rows(i)("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDS2.Tables(0).Rows(i)("Memo").ToString.Replace("'", "''") & "'", "")
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                         Me.Cursor = Cursors.Default
@@ -461,12 +467,12 @@ Partial Public Class frmReport
                                 If tempStr2 <> "" Then
                                     For j = 0 To 3
                                         If ccTypes(j) = Val(tempStr2.Substring(0, 1)) Then
-                                            ccAMTs(j) += Val(strArr(2))
+                                            ccAMTs(j) -= Val(strArr(2))
                                             Exit For
                                         End If
                                     Next
                                     If j = 4 Then
-                                        ccAMTs(j) += Val(strArr(2))
+                                        ccAMTs(j) -= Val(strArr(2))
                                     End If
                                 End If
                                 totAMT -= Val(strArr(2))
@@ -527,7 +533,7 @@ Partial Public Class frmReport
                     tempLine = tempLine & "@"
 
                     insertSQL = "INSERT INTO [Fields] ("
-                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "MM/dd/yyyy HH:mm:ss") & "')"
+                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & tempLine.Replace("'", "''") & "', '" & Format(CDate(trDate), "yyyy-MM-dd HH:mm:ss") & "')"
                     rptCmd.CommandText = insertSQL
                     Try
                         rptCmd.ExecuteNonQuery()
@@ -545,10 +551,11 @@ Partial Public Class frmReport
         tDS = New DataSet
         ' Gift card sales use the same credit, cash, check order as refunds. They add to the cash,
         ' check or credit totals, but never to GiftCardRec or the card brand breakdown.
-        tDS = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo], [customerid] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType]='SOLD_GC' or [TransactionType]='SOLD/REFUND') and [PurchCategory]=50", "")
+        tDS = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [Timestamp], [memo], [customerid] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType]='SOLD_GC' or [TransactionType]='SOLD/REFUND') and [PurchCategory]=50", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
+            theDBClass.CloseGlbDB()
             theDBClass.CloseProjectDB()
             theDBClass.ProjectDBConnect(thisProject & ".mdb")
             Exit Sub
@@ -576,6 +583,9 @@ Partial Public Class frmReport
                         tempStr2 = Format(Val(strArr(1)), "currency")
                         ChkRec += Val(strArr(1))
                         totAMT += Val(strArr(1))
+                    Else
+                        tempStr = "0.00|0.00|0.00|"
+                        tempStr2 = "0.00"
                     End If
                     tempStr = tempStr & "|" & tempStr2
                     CustomerID = tempDS2.Tables(0).Rows(i)("CustomerID")
@@ -604,7 +614,7 @@ Partial Public Class frmReport
                     insertSQL = "INSERT INTO [Fields] ("
 
                     ' The detail column for gift card sales is always the fixed text "Gift Card".
-                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & "Gift Card" & "', '" & Format(CDate(trDate), "MM/dd/yyyy HH:mm:ss") & "')"
+                    insertSQL = insertSQL & "[Field1], [Field3], [Field10]) VALUES ('" & tempStr.Replace("'", "''") & "', '" & "Gift Card" & "', '" & Format(CDate(trDate), "yyyy-MM-dd HH:mm:ss") & "')"
                     rptCmd.CommandText = insertSQL
                     Try
                         rptCmd.ExecuteNonQuery()
