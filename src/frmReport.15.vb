@@ -59,7 +59,7 @@ Partial Public Class frmReport
         If ShowNamesList.Text = "ALL" Then
             ' DiscountAmt is stored as "amount|coupon". LIKE '%|%' keeps only rows that carry a
             ' coupon part. Both date bounds are inclusive.
-            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|%'", "")
+            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|%'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -68,7 +68,7 @@ Partial Public Class frmReport
         ElseIf ShowNamesList.Text = "MANUAL" Then
             CnCString = ShowNamesList.Text
             ' Matches rows whose coupon part ends with MANUAL.
-            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|" & CnCString & "'", "")
+            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|" & CnCString & "'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -78,7 +78,7 @@ Partial Public Class frmReport
             CnCString = resultList(0).Trim
             ' Single quotes are doubled so that a name containing an apostrophe stays inside the
             ' SQL literal.
-            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|" & CnCString.Replace("'", "''") & "'", "")
+            aDataSet = theDBClass.getDatasetSubset(1, "SELECT distinct [discountAmt] FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|" & CnCString.Replace("'", "''") & "'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -109,7 +109,7 @@ Partial Public Class frmReport
             aDataSet = Nothing
             aDataSet = New System.Data.DataSet
             If ShowNamesList.Text = "ALL" Then
-                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|%'", "")
+                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|%'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Me.Cursor = Cursors.Default
@@ -117,7 +117,7 @@ Partial Public Class frmReport
                 End If
             ElseIf ShowNamesList.Text = "MANUAL" Then
                 CnCString = ShowNamesList.Text
-                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|" & CnCString & "'", "")
+                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|" & CnCString & "'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Me.Cursor = Cursors.Default
@@ -125,7 +125,7 @@ Partial Public Class frmReport
                 End If
             Else
                 CnCString = resultList(0).Trim
-                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [discountAmt] LIKE '%|" & CnCString.Replace("'", "''") & "'", "")
+                aDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [discountAmt] LIKE '%|" & CnCString.Replace("'", "''") & "'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Me.Cursor = Cursors.Default
@@ -146,8 +146,9 @@ Partial Public Class frmReport
                 idx = CnCString.IndexOf("|")
                 If idx <> -1 Then
                     qryStr = resultList(1).Trim
-                    ' Rows whose coupon part is NONE or blank are not counted.
-                    If qryStr <> "NONE" And qryStr <> "" Then
+                    ' Rows whose coupon part is NONE or blank, or is not the chosen coupon, are
+                    ' not counted.
+                    If qryStr <> "NONE" And qryStr <> "" And (ShowNamesList.Text = "ALL" Or StrComp(qryStr, ShowNamesList.Text.Split("|"c)(0).Trim, CompareMethod.Text) = 0) Then
                         ' This is a linear search over the names seen so far. Exit For leaves
                         ' found True on a match.
                         For len = 0 To UBound(arrList)
