@@ -140,7 +140,7 @@ Partial Public Class frmReport
                     For y = 0 To 9
                         ' An empty label still adds a pipe, so the later cells stay in their
                         ' columns.
-                        If newDs.Tables(0).Rows(x).Item("MediaSource" & CStr(y + 1)) <> "" Then
+                        If newDs.Tables(0).Rows(x).Item("MediaSource" & CStr(y + 1)).ToString <> "" Then
                             strPrintData = strPrintData & newDs.Tables(0).Rows(x).Item("MediaSource" & CStr(y + 1)) & ": "
 
                             ' The AuthCode for a cell is the row times 10 plus the column index.
@@ -151,7 +151,7 @@ Partial Public Class frmReport
 
                             'count the sales that used this media source.
                             MatrixDs = New DataSet
-                            MatrixDs = theDBClass.getDatasetSubset(1, "SELECT COUNT(*) as theCount FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [Show]='" & Replace(theseShowNames, "'", "''") & "' and [AuthCode]='" & intIndex & "'", "")
+                            MatrixDs = theDBClass.getDatasetSubset(1, "SELECT COUNT(*) as theCount FROM [FINANCIALS] WHERE [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [Show]='" & Replace(theseShowNames, "'", "''") & "' and [AuthCode]='" & intIndex & "'", "")
 
                             'check to see if there was an error.
                             If theDBClass.DBErrorString <> "" Then
@@ -318,7 +318,7 @@ Partial Public Class frmReport
             FinancialsDs = New DataSet
             ' Dates are compared with >= and <=, so both ends of the range are included. The
             ' category and show names have quotes doubled before they go into the SQL text.
-            FinancialsDs = theDBClass.getDatasetSubset(1, "Select * from [Financials] Where [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [CSACategory]='" & Replace(Categories(x), "'", "''") & "' and [Show]='" & Replace(theseShowNames, "'", "''") & "' order by [CustomerID]", "")
+            FinancialsDs = theDBClass.getDatasetSubset(1, "Select * from [Financials] Where [TransactionType]<>'SALEWIDE' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [CSACategory]='" & Replace(Categories(x), "'", "''") & "' and [Show]='" & Replace(theseShowNames, "'", "''") & "' order by [CustomerID]", "")
 
             'check to see if there was an error.
             If theDBClass.DBErrorString <> "" Then
