@@ -44,6 +44,11 @@ Partial Public Class frmReport
         totalTixSold = 0
         TotalSum = 0
         ReDim tempArray(0)
+        For j1 = 0 To 30
+            ' tGold is cleared once before any show and summed only once, after all shows, so
+            ' the GOLD CARD line covers every show handled.
+            tGold(j1) = 0
+        Next j1
 
         ' PScroll.Maximum doubles as the page count. It starts at 1, grows by one on each NewPage,
         ' and feeds "Page 1 of N".
@@ -52,8 +57,8 @@ Partial Public Class frmReport
 
         'Clean up previously generated database
         Try
-            ' Errors from both file steps are ignored. A locked or missing file leaves whatever
-            ' Report.mdb is already there, and the copy overwrites it.
+            ' Errors from the delete are ignored. The copy overwrites any Report.mdb left there,
+            ' and a failed copy stops the report.
             System.IO.File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch except As System.Exception
         End Try
@@ -61,6 +66,8 @@ Partial Public Class frmReport
         Try
             System.IO.File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch except As System.Exception
+            MsgBox("There was an error preparing the REPORT database: " & except.Message, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
         End Try
 
         'create the command with which to add and fetch
@@ -109,6 +116,7 @@ Partial Public Class frmReport
                         ' value with no underscore makes Substring throw.
                         theShows = theShows.Substring(0, theShows.LastIndexOf("_"))
                     ElseIf whichKind = "ONE" Then
+                        If n > 0 Then GoTo nextShowforsalr2
                         showhitsNow = 1
                         theShows = tempArray(0)
                     Else
@@ -136,6 +144,8 @@ Partial Public Class frmReport
                         theShowsNowDS.Clear()
                         theShowsNowDS.Dispose()
                         theShowsNowDS = Nothing
+                        oleDBCmd1.Dispose()
+                        theDBClass.CloseGlbDB()
                         ' Leaving here stops the whole report. Rows already inserted stay in
                         ' Report.mdb until the next run deletes it.
                         Exit Sub
@@ -174,12 +184,6 @@ Partial Public Class frmReport
 
                         'initialize the UI and passed variables with 0's.
                         'set up hold and structure to hold all the data pulled in
-                        For j1 = 0 To 30
-                            ' tGold is cleared for each show reported and summed only once, after
-                            ' all shows. The GOLD CARD line shows the entries left in it after the
-                            ' last show handled.
-                            tGold(j1) = 0
-                        Next j1
                         'go thru the PERFORMANCEs table for this show and capture the data --- RECORDs dated before "TODAY" are to be added up, disregarded for "incoming progress information"
                         theShowsNow = New DataSet
                         theShowsNow = theDBClass.getDatasetSubset(1, "SELECT * FROM [" & theShows & "]", "")
@@ -189,6 +193,7 @@ Partial Public Class frmReport
                             theShowsNowDS.Clear()
                             theShowsNowDS.Dispose()
                             theShowsNowDS = Nothing
+                            theDBClass.CloseGlbDB()
                             Exit Sub
                         End If
                         If Not theShowsNow Is Nothing Then
@@ -474,12 +479,17 @@ nextShowforsalr2:
         ' Both ends of the gStartDate to gEndDate range are inclusive, and only SALEWIDE rows
         ' count, whichever show they belong to.
         theShowsNow = theDBClass.getDatasetSubset(1, "SELECT [AcrossTheSale] FROM [financials]" & _
-                                                " WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and" & _
+                                                " WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and" & _
                                                 " ([TransactionType] = 'SALEWIDE')", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs(SALEWIDE): " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
             theDBClass.CloseGlbDB()
+            AxViewPro1.EndDoc()
+            Try
+                theDBClass.CloseRPTDB()
+            Catch except As Exception
+            End Try
             Exit Sub
         End If
 

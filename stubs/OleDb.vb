@@ -67,6 +67,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbCommand
+        Implements IDisposable
         Public Connection As OleDbConnection
         Public CommandText As String
         Private ReadOnly theParameters As New OleDbParameterCollection
@@ -251,6 +252,9 @@ Namespace Global.System.Data.OleDb
             End If
             Return d.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
