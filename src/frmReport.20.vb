@@ -25,10 +25,10 @@ Partial Public Class frmReport
 
                 Dim objBmp As New Bitmap(glbRptLogo)
 
-                ' Each side works out to exactly 1440, whatever the bitmap's size. A 300x150 image
-                ' becomes 1440x1440.
-                AxViewPro1.ObjectWidth = System.Math.Round(objBmp.Width * (1440 / objBmp.Width))
-                AxViewPro1.ObjectHeight = System.Math.Round(objBmp.Height * (1440 / objBmp.Height))
+                ' The longer side works out to exactly 1440 and the other keeps the bitmap's
+                ' proportions. A 300x150 image becomes 1440x720, a 150x300 image 720x1440.
+                AxViewPro1.ObjectWidth = System.Math.Round(objBmp.Width * (1440 / System.Math.Max(objBmp.Width, objBmp.Height)))
+                AxViewPro1.ObjectHeight = System.Math.Round(objBmp.Height * (1440 / System.Math.Max(objBmp.Width, objBmp.Height)))
                 AxViewPro1.Picture = objBmp
             Catch ex As Exception
             End Try
@@ -125,7 +125,7 @@ Partial Public Class frmReport
         ' rows or no dataset, PricLen stays 0 and only gift cards are totalled.
         For j = 1 To PricLen
             datSet = New DataSet
-            datSet = DBC.getDatasetSubset(1, "SELECT [AmountThisSeat], [ServiceCharge], [DiscountAmt], [PriceModel], [PriceCode] FROM [financials] WHERE [FullShowName]='SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and ([Seat] like '%$PKG$%') and [PriceModel]=" & j & " and ([TimeStamp]>= #" & gStartDate & "# and [TimeStamp]<= #" & gEndDate & "#)", "")
+            datSet = DBC.getDatasetSubset(1, "SELECT [AmountThisSeat], [ServiceCharge], [DiscountAmt], [PriceModel], [PriceCode] FROM [financials] WHERE [FullShowName]='SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and ([Seat] like '%$PKG$%') and [PriceModel]=" & j & " and ([TimeStamp]>= #" & JetDate(gStartDate) & "# and [TimeStamp]<= #" & JetDate(gEndDate) & "#)", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Exit Sub
@@ -161,9 +161,8 @@ Partial Public Class frmReport
                                 Else
                                     thisAmount = CDec(datSet.Tables(0).Rows(cntr)("DiscountAmt"))
                                 End If
-                                ' Discounts are keyed by the row's own PriceModel and PriceCode,
-                                ' so package and single seats land in the same cell.
-                                tDisc(CInt(Val(datSet.Tables(0).Rows(cntr)("PriceModel"))), CInt(Val(datSet.Tables(0).Rows(cntr)("PriceCode")))) += thisAmount
+                                ' Package discounts are kept beside the package sales, at j + 10.
+                                tDisc(j + 10, 1) += thisAmount
                             End If
                         Next
                         datSet.Clear()
@@ -173,7 +172,7 @@ Partial Public Class frmReport
                 End If
             End If
             datSet = New DataSet
-            datSet = DBC.getDatasetSubset(1, "SELECT [AmountThisSeat], [ServiceCharge], [DiscountAmt], [PurchCategory], [TransactionType], [PriceModel],  [PriceCode] FROM [financials] WHERE [FullShowName]='SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and ([Seat] not like '%$PKG$%') and [PriceModel]=" & j & " and ([TimeStamp]>= #" & gStartDate & "# and [TimeStamp]<= #" & gEndDate & "#)", "")
+            datSet = DBC.getDatasetSubset(1, "SELECT [AmountThisSeat], [ServiceCharge], [DiscountAmt], [PurchCategory], [TransactionType], [PriceModel],  [PriceCode] FROM [financials] WHERE [FullShowName]='SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and ([Seat] not like '%$PKG$%') and [PriceModel]=" & j & " and ([TimeStamp]>= #" & JetDate(gStartDate) & "# and [TimeStamp]<= #" & JetDate(gEndDate) & "#)", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Exit Sub
@@ -229,7 +228,7 @@ Partial Public Class frmReport
         Next
         ' now, do calculations for the Gift Card stuff
         datSet = New DataSet
-        datSet = DBC.getDatasetSubset(0, "SELECT * FROM [GCfinancials] WHERE [FullShowName] = '" & "SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and [TransactionType]='REDEEM_GC' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)", "")
+        datSet = DBC.getDatasetSubset(0, "SELECT * FROM [GCfinancials] WHERE [FullShowName] = '" & "SC_" & Replace(whichType, "'", "''") & "_" & perfID & "' and [TransactionType]='REDEEM_GC' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Exit Sub
