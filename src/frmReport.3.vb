@@ -46,9 +46,9 @@ Partial Public Class frmReport
             endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), Format(Now(), "dd") + IIf(WeekCnt = 1, 0, (8 - WeekCnt))), "yyyy/MM/dd 23:59:59"))
             startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), Format(Now(), "dd") + IIf(WeekCnt = 1, -6, (2 - WeekCnt))), "yyyy/MM/dd 00:00:00"))
             If VerisignChk.Checked = True Then
-                ' The shifted end keeps the Sunday date with hour TimeSpan - 1, so the week stops
-                ' before the shift hour on Sunday.
-                endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), Format(Now(), "dd") + IIf(WeekCnt = 1, 0, (8 - WeekCnt))), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
+                ' The shifted end moves one day later, to the Monday after Sunday with hour
+                ' TimeSpan - 1, so Sunday is covered for a full 24 hours.
+                endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), Format(Now(), "dd") + 1 + IIf(WeekCnt = 1, 0, (8 - WeekCnt))), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
                 startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), Format(Now(), "dd") + IIf(WeekCnt = 1, -6, (2 - WeekCnt))), "yyyy/MM/dd " & TimeSpan & ":00:00"))
             End If
         ElseIf TFOption3.Checked = True Then        ' Week prior to this one
@@ -70,7 +70,7 @@ Partial Public Class frmReport
             endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), DateTime.DaysInMonth(Format(Now(), "yy"), (Format(Now(), "MM")))), "yyyy/MM/dd 23:59:59"))
             startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), "01"), "yyyy/MM/dd 00:00:00"))
             If VerisignChk.Checked = True Then
-                endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), "31"), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
+                endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM") + 1, "01"), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
                 startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), "01"), "yyyy/MM/dd " & TimeSpan & ":00:00"))
             End If
         ElseIf TFOption5.Checked = True Then    ' Month prior to this one 
@@ -87,13 +87,13 @@ Partial Public Class frmReport
             ' For today, verisign is not true, due to the hours
             If VerisignChk.Checked = True Then
                 If CInt(Format(Now(), "MM")) = 1 Then
-                    endDate = CDate(Format(DateSerial(Format(Now(), "yy") - 1, 12, DateTime.DaysInMonth(Format(Now(), "yy") - 1, 12)), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
-                    startDate = CDate(Format(DateSerial(Format(Now(), "yy") - 1, 12, "01"), "yyyy/MM/dd 00:00:00"))
+                    endDate = CDate(Format(DateSerial(Format(Now(), "yy"), 1, "01"), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
+                    startDate = CDate(Format(DateSerial(Format(Now(), "yy") - 1, 12, "01"), "yyyy/MM/dd " & TimeSpan & ":00:00"))
                 Else
                     ' In the shifted case the window ends on the 1st of this month just before the
                     ' shift hour; with TimeSpan = 5 that is 04:59:59.
                     endDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM"), "01"), "yyyy/MM/dd " & TimeSpan - 1 & ":59:59"))
-                    startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM") - 1, "01"), "yyyy/MM/dd 00:00:00"))
+                    startDate = CDate(Format(DateSerial(Format(Now(), "yy"), Format(Now(), "MM") - 1, "01"), "yyyy/MM/dd " & TimeSpan & ":00:00"))
                 End If
             End If
         Else    ' This leaves a begin and end date to work with
@@ -120,18 +120,18 @@ Partial Public Class frmReport
                     Exit Sub
                 End If
                 ' The time is expected as hours:minutes, because ":00" seconds are appended to it.
-                startDate = CDate(Format(dtBuild, "yyyy/MM/dd ") & STime.Text & ":00")
+                startDate = CDate(Format(dtBuild, "yyyy/MM/dd ") & Format(CDate(STime.Text), "HH:mm") & ":00")
 
                 ' Correct the times for comparing to the dates in the db
                 If VerisignChk.Checked = True Then
                     startHourPos = InStr(STime.Text, ":")
-                    ' Val reads the leading hour digits. If the shifted hour passes 23, the date
-                    ' moves to the next day and the hour wraps: 22:30 with TimeSpan = 5 gives
-                    ' 03:30:00 on the following day.
-                    If Val(STime.Text) + TimeSpan > 23 Then
-                        startDate = CDate(Format(DateSerial(startDateArray(2), startDateArray(0), startDateArray(1) + 1), "yyyy/MM/dd " & ((Val(STime.Text) + TimeSpan) Mod 24) & ":" & Mid(STime.Text, startHourPos + 1) & ":00"))
+                    ' The hour and minutes come from the start time read above. If the shifted hour
+                    ' passes 23, the date moves to the next day and the hour wraps: 22:30 with
+                    ' TimeSpan = 5 gives 03:30:00 on the following day.
+                    If Hour(startDate) + TimeSpan > 23 Then
+                        startDate = CDate(Format(DateSerial(startDateArray(2), startDateArray(0), startDateArray(1) + 1), "yyyy/MM/dd " & ((Hour(startDate) + TimeSpan) Mod 24) & ":" & Format(startDate, "mm") & ":00"))
                     Else
-                        startDate = CDate(Format(DateSerial(startDateArray(2), startDateArray(0), startDateArray(1)), "yyyy/MM/dd " & (Val(STime.Text) + TimeSpan) & ":" & Mid(STime.Text, startHourPos + 1) & ":00"))
+                        startDate = CDate(Format(DateSerial(startDateArray(2), startDateArray(0), startDateArray(1)), "yyyy/MM/dd " & (Hour(startDate) + TimeSpan) & ":" & Format(startDate, "mm") & ":00"))
                     End If
                 End If
             Else    ' If the starting time is blank, then we set it to 00:00
@@ -155,18 +155,18 @@ Partial Public Class frmReport
                     ETime.Focus()
                     Exit Sub
                 End If
-                endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), "yyyy/MM/dd ") & ETime.Text & ":00")
+                endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), "yyyy/MM/dd ") & Format(CDate(ETime.Text), "HH:mm") & ":00")
                 If VerisignChk.Checked = True Then
                     startHourPos = InStr(ETime.Text, ":")
-                    If Val(ETime.Text) + TimeSpan > 23 Then
+                    If Hour(endDate) + TimeSpan > 23 Then
                         ' Ending seconds are set to 59 so that the whole end minute is included.
-                        endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1) + 1), "yyyy/MM/dd " & ((Val(ETime.Text) + TimeSpan) Mod 24) & ":" & Mid(ETime.Text, startHourPos + 1) & ":59"))
+                        endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1) + 1), "yyyy/MM/dd " & ((Hour(endDate) + TimeSpan) Mod 24) & ":" & Format(endDate, "mm") & ":59"))
                     Else
-                        endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), "yyyy/MM/dd " & (Val(ETime.Text) + TimeSpan) & ":" & Mid(ETime.Text, startHourPos + 1) & ":59"))
+                        endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), "yyyy/MM/dd " & (Hour(endDate) + TimeSpan) & ":" & Format(endDate, "mm") & ":59"))
                     End If
                 End If
             Else
-                endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), ("yyyy/MM/dd 23:59:00")))
+                endDate = CDate(Format(DateSerial(endDateArray(2), endDateArray(0), endDateArray(1)), ("yyyy/MM/dd 23:59:59")))
                 If VerisignChk.Checked = True Then
                     ' With no end time and the shift checked, the end day runs until just before
                     ' the shift hour on the next day; with TimeSpan = 5 that is 04:59:59 the next
