@@ -15,6 +15,7 @@ Partial Public Class frmReport
         Dim exTotal As Decimal = 0
         Dim tcredits As Decimal
         Dim exSCharge As Decimal = 0
+        Dim gDiscPrior As Decimal = 0
         Dim theShows(30, 9) As Decimal
         Dim showNP() As String
         Dim thePShows As DataSet
@@ -80,6 +81,7 @@ Partial Public Class frmReport
                         For j = 0 To thePShows.Tables(0).Rows.Count - 1
                             ' The per-unit figures are cleared for each show, so each section
                             ' prints only that show's numbers.
+                            gDiscPrior += sumSectionDiscounts()
                             GiftCardRedemption = 0
                             For z = 0 To 30
                                 For k = 0 To 9
@@ -134,11 +136,13 @@ Partial Public Class frmReport
                             ' Only slot 1 of tSCharge counts toward the service charge total.
                             exSCharge += tSCharge(1)
                             Me.GiftCardRedemptionT += GiftCardRedemption
-                            AxViewPro1.NewPage()
-                            TopOfPage("Sales Summary")
-                            PScroll.Maximum = PScroll.Maximum + 1
-                            PScroll.Visible = True
-                            PageLbl.Visible = True
+                            If j <> thePShows.Tables(0).Rows.Count - 1 Then
+                                AxViewPro1.NewPage()
+                                TopOfPage("Sales Summary")
+                                PScroll.Maximum = PScroll.Maximum + 1
+                                PScroll.Visible = True
+                                PageLbl.Visible = True
+                            End If
                         Next j
                         thePShows.Clear()
                         thePShows.Dispose()
@@ -165,6 +169,7 @@ Partial Public Class frmReport
                         ' so the show list must be read from this copy instead.
                         tempDS = theData.Copy()
                         For i = 0 To tempDS.Tables(0).Rows.Count - 1
+                            gDiscPrior += sumSectionDiscounts()
                             GiftCardRedemption = 0
                             For j = 0 To 30
                                 For k = 0 To 9
@@ -319,7 +324,6 @@ Partial Public Class frmReport
                         Next kj
                     Next ik
                     exSCharge += tSCharge(1)
-                    exTotal += GiftCardRedemption
                     GiftCardRedemptionT += GiftCardRedemption
                 Else
                     tempDS = New DataSet()
@@ -433,8 +437,8 @@ Partial Public Class frmReport
         ' delimits the date literals. DISTINCT collapses rows that are equal in all three columns,
         ' so each such duplicate adds to tcredits only once.
         tempDS = theDBClass.getDatasetSubset(1, "SELECT DISTINCT [TotalForSale], [Memo], [AmountThisSeat] FROM [Financials] WHERE ([show]='" & showNP(0).Replace("'", "''") & "' and " & _
-                                            "[Timestamp]>= #" & gStartDate & "# and " & _
-                                            "[Timestamp]<= #" & gEndDate & "#) and [TransactionType]='CREDIT'", "")
+                                            "[Timestamp]>= #" & JetDate(gStartDate) & "# and " & _
+                                            "[Timestamp]<= #" & JetDate(gEndDate) & "#) and [TransactionType]='CREDIT'", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Me.Cursor = Cursors.Default
@@ -463,7 +467,7 @@ Partial Public Class frmReport
         AxViewPro1.ObjectAlign = 1
         AxViewPro1.CurrentX = (AxViewPro1.PageWidth / 2) - (AxViewPro1.ObjectWidth / 2) - AxViewPro1.MarginLeft
         AxViewPro1.Text = "CREDITS Applied to This Show in the Timeframe For This Report: " & Format(tcredits * -1, "currency")
-        gGDisc = 0
+        gGDisc = gDiscPrior
         ' Discounts are taken only from rows 1 to 9 and columns 1 to 9 of tDisc, a narrower range
         ' than the 1 to 30 used for sales.
         For j = 1 To 9
@@ -496,5 +500,15 @@ Partial Public Class frmReport
         ' NewPage.
         PageLbl.Text = "Page 1 of " & PScroll.Maximum
     End Sub
+
+    Private Function sumSectionDiscounts() As Decimal
+        Dim s As Decimal = 0
+        For r As Integer = 1 To 9
+            For c As Integer = 1 To 9
+                s += tDisc(r, c)
+            Next c
+        Next r
+        Return s
+    End Function
 
 End Class
