@@ -77,8 +77,7 @@ Partial Public Class frmReport
         End Try
         Try
             ' Deleting and then copying gives each run a fresh report database from the recovery
-            ' version. If the copy fails, the error is ignored and the run goes on with whatever
-            ' file is left, if any.
+            ' version. If the copy fails, the report stops with a message.
             File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch ex As Exception
         End Try
@@ -90,6 +89,10 @@ Partial Public Class frmReport
         Try
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch ex As Exception
+            MsgBox("There was an error copying the REPORT database: " & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, _
+            "Sorry")
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
         'set to ONE so when a new page is created is sets to TWO. PScroll.value sets the upper limit
