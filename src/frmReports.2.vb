@@ -54,7 +54,7 @@ Partial Public Class frmReport
         ' The performance is matched as text, so thePerfStr must parse as a date and the stored
         ' Performance must use exactly this "ddd MMM dd, yyyy hh:mmtt" format. Single quotes in
         ' the show name are doubled for the SQL literal.
-        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [Show]='" & Replace(theShowStr, "'", "''") & "' and [Performance]='" & Format(CDate(thePerfStr), "ddd MMM dd, yyyy hh:mmtt") & "' and ([TransactionType]='REFUND') ORDER BY [TimeStamp]", "")
+        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [Show]='" & Replace(theShowStr, "'", "''") & "' and [Performance]='" & Format(CDate(thePerfStr), "ddd MMM dd, yyyy hh:mmtt") & "' and ([TransactionType]='REFUND') ORDER BY [TimeStamp]", "")
         ' On a lookup error the method leaves at once. Rows already inserted stay in the report
         ' file.
         If theDBClass.DBErrorString <> "" Then
@@ -232,8 +232,8 @@ Partial Public Class frmReport
 
         Try
             ' Start from a fresh copy of the template each run. Rows are only ever inserted into
-            ' [Fields], so a reused file would repeat earlier reports. Failures of either step are
-            ' ignored.
+            ' [Fields], so a reused file would repeat earlier reports. A failed delete is ignored,
+            ' and a failed copy stops the report.
             File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch ex As Exception
 
@@ -243,7 +243,8 @@ Partial Public Class frmReport
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
 
         Catch ex As Exception
-
+            MsgBox("There was an error preparing the report database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
         End Try
 
         spsComm = New OleDbCommand
@@ -260,7 +261,7 @@ Partial Public Class frmReport
         theDataSet = New DataSet
         theSubDataSet = New DataSet
         ' First Select ONLY SOLD and SOLD_EXCHG ON THIS SHOW from the FINANCIALS table.
-        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and [PurchCategory]=" & PURCHCAT.WEBSALE & " ORDER BY [TimeStamp]", "")
+        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and [PurchCategory]=" & PURCHCAT.WEBSALE & " ORDER BY [TimeStamp]", "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -528,7 +529,7 @@ Partial Public Class frmReport
 
         ' Only the row count is used, so no ORDER BY is needed. A category with no rows prints no
         ' line at all.
-        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and [PurchCategory]=" & PURCHCAT.COMPSELL, "")
+        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and [PurchCategory]=" & PURCHCAT.COMPSELL, "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -558,7 +559,7 @@ Partial Public Class frmReport
 
         theDataSet = New DataSet
 
-        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [PurchCategory]=" & PURCHCAT.HOUSESELL, "")
+        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [PurchCategory]=" & PURCHCAT.HOUSESELL, "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -588,7 +589,7 @@ Partial Public Class frmReport
 
         theDataSet = New DataSet
 
-        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [PurchCategory]=" & PURCHCAT.RESERVE, "")
+        theDataSet = theDBClass.getDatasetSubset(1, "SELECT * FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [Show]='" & anArray(0).Trim.Replace("'", "''") & "' and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') and [PurchCategory]=" & PURCHCAT.RESERVE, "")
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
