@@ -67,8 +67,7 @@ Partial Public Class frmReport
         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 350
 
         ' Report.mdb is replaced by a fresh copy of the template each run so the Fields table
-        ' starts empty. Both errors are swallowed, so if the copy fails, rows from an earlier run
-        ' are read back too.
+        ' starts empty. A failed delete is ignored, and a failed copy stops the report.
         Try
             File.Delete(Application.StartupPath & "\Reports\Report.mdb")
 
@@ -78,6 +77,8 @@ Partial Public Class frmReport
         Try
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch es As Exception
+            VB.MsgBox("There was an error preparing the report database: " & es.Message, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
         End Try
 
         Dim sqlCmd As New OleDb.OleDbCommand            ' this  is the command object that will post the fields to the RPT database
@@ -86,8 +87,8 @@ Partial Public Class frmReport
         customers = New DataSet
 
         ' Both date bounds are inclusive and are inserted as Jet #date# literals taken from the
-        ' Date values' string form.
-        customers = theDBClass.getDatasetSubset(0, "SELECT * FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SOLD_GC' or [TransactionType]='ADD_GC')", "")
+        ' Date values written month-first by JetDate.
+        customers = theDBClass.getDatasetSubset(0, "SELECT * FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SOLD_GC' or [TransactionType]='ADD_GC')", "")
 
         If theDBClass.DBErrorString <> "" Then
             VB.MsgBox("There was an error retrieving the GIFT_CARD_Financials: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -151,6 +152,7 @@ Partial Public Class frmReport
 
                         If theDBClass.DBErrorString <> "" Then
                             VB.MsgBox("There was an error retrieving the Customer Info: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                            theDBClass.CloseGlbDB()
                             Exit Sub
                         End If
                         If Not (customers Is Nothing) AndAlso customers.Tables(0).Rows.Count <> 0 Then
@@ -209,7 +211,7 @@ Partial Public Class frmReport
 
                     sqlCmd.CommandText = srchStr
                     sqlCmd.Parameters.Clear()
-                    sqlCmd.Parameters.AddWithValue("@Field10", Format(CDate(thisTimeStamp), "MM/dd/yyyy HH:mm:ss"))
+                    sqlCmd.Parameters.AddWithValue("@Field10", Format(CDate(thisTimeStamp), "yyyy/MM/dd HH:mm:ss"))
                     sqlCmd.Parameters.AddWithValue("@Field1", Line)
                     Try
                         ' If an insert fails, that row is left out of the listing, but its amounts
@@ -410,6 +412,8 @@ Partial Public Class frmReport
         Try
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch es As Exception
+            VB.MsgBox("There was an error preparing the report database: " & es.Message, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
         End Try
 
         theDBClass.ArchDBConnect(Application.StartupPath & "\Reports\Report.mdb")
@@ -436,6 +440,7 @@ Partial Public Class frmReport
 
         If theDBClass.DBErrorString <> "" Then
             VB.MsgBox("There was an error retrieving the Customer Info: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+            theDBClass.CloseGlbDB()
             Exit Sub
         End If
 
