@@ -130,8 +130,8 @@ Partial Public Class frmReport
                                             End If
                                             tCount = tCount + theCounts(rowCt + 10, rowCt2)
                                             ' For packages the grand total takes the recorded sale
-                                            ' amount. Regular rows add count times price instead.
-                                            grandTotal = grandTotal + tSales(rowCt + 10, rowCt2)
+                                            ' amount plus its discount. Regular rows add count times price instead.
+                                            grandTotal = grandTotal + tSales(rowCt + 10, rowCt2) + tDisc(rowCt + 10, rowCt2)
 
                                             AxViewPro1.FontBold = False
                                             ' The category is counted in the totals above even
@@ -426,7 +426,7 @@ Partial Public Class frmReport
         tempDS = New DataSet
         ' Dates go between # marks as date literals. SALEWIDE rows are used first. The SOLD and
         ' SOLD_EXCHG query below runs only when this one returns nothing.
-        tempDS = tempDB.getDatasetSubset(1, "SELECT [Performance],[DiscountAmt], [CustomerID], [PriceModel], [PriceCode], [TotalForSale] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SALEWIDE') ORDER BY CustomerID", "")
+        tempDS = tempDB.getDatasetSubset(1, "SELECT [Performance],[DiscountAmt], [CustomerID], [PriceModel], [PriceCode], [AmountThisSeat], [TotalForSale] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SALEWIDE') ORDER BY CustomerID", "")
         If tempDB.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the PRICE MODELs: " & tempDB.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Exit Sub
@@ -441,13 +441,14 @@ Partial Public Class frmReport
 
                 End Try
                 tempDS = New DataSet
-                tempDS = tempDB.getDatasetSubset(1, "SELECT [Performance], [DiscountAmt], [CustomerID], [PriceModel], [PriceCode], [AmountThisSeat], [TotalForSale] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') ORDER BY CustomerID", "")
+                tempDS = tempDB.getDatasetSubset(1, "SELECT [Performance], [DiscountAmt], [CustomerID], [PriceModel], [PriceCode], [AmountThisSeat], [TotalForSale] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') ORDER BY CustomerID", "")
             End If
         End If
 
-        ' -1 means no customer group has started yet. Grouping works only because both queries
+        ' groupStarted stays False until the first customer group starts. Grouping works only because both queries
         ' sort by CustomerID, so each customer's rows are next to each other.
         Dim lastCustID As Integer = -1
+        Dim groupStarted As Boolean = False
         tempString = ""
         Dim tempString2 As String
         Dim totSale As Decimal
@@ -489,7 +490,8 @@ Partial Public Class frmReport
                     tempItemAmt += Val(tempAmt(2))
                 End If
                 'Deal with Data
-                If lastCustID = -1 Then
+                If Not groupStarted Then
+                    groupStarted = True
                     lastCustID = CInt(tempDS2.Tables(0).Rows(rowCt)("customerID"))
                     totSale = tempItemAmt
                     totDisc = totDiscount
@@ -583,7 +585,7 @@ Partial Public Class frmReport
         tempDS = New DataSet
         ' Lists every customer with a sale in the date range. Redemptions are then looked up one
         ' customer at a time.
-        tempDS = tempDB.getDatasetSubset(1, "SELECT distinct [CustomerID] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') ORDER BY CustomerID", "")
+        tempDS = tempDB.getDatasetSubset(1, "SELECT distinct [CustomerID] FROM [Financials] WHERE [Show]='" & showType & "' and ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='SOLD' or [TransactionType]='SOLD_EXCHG') ORDER BY CustomerID", "")
 
         If tempDB.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the FINANCIALS for GIFT CARD Analysis: " & tempDB.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -602,7 +604,7 @@ Partial Public Class frmReport
                 tempDS = New DataSet
                 ' This query goes through theDBClass rather than tempDB. On error it restores the
                 ' cursor and closes the global database before leaving.
-                tempDS = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [TransactionType]='REDEEM_GC' and [CustomerID]=" & tempDS2.Tables(0).Rows(rowCt)("CustomerID") & " and  [Show]='" & showType & "'", "")
+                tempDS = theDBClass.getDatasetSubset(0, "SELECT [AmountThisSeat], [GiftCardID] FROM [GCFinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [TransactionType]='REDEEM_GC' and [CustomerID]=" & tempDS2.Tables(0).Rows(rowCt)("CustomerID") & " and  [Show]='" & showType & "'", "")
 
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
