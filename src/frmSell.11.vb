@@ -212,6 +212,7 @@ Partial Public Class frmSell
 							clearTemporaryHold(whichSeat, "0", TheBigList.Items.Item(X))
 
 							numberOfTargets = numberOfTargets + 1
+							ExchangeButn.Enabled = False
 							TheBigList.Items.RemoveAt(X)
 
 							endPaint()
@@ -313,12 +314,14 @@ Partial Public Class frmSell
 							seatsSelected = seatsSelected - 1
 							SeatsLbl2.Text = "Seats Selected #" & seatsSelected
 
-							PRList.Items.Clear()
+							If SeatList.Items.Count <= 1 Then
+								PRList.Items.Clear()
 
-							LNameText.Text = ""
-							FNameText.Text = ""
-							SubscrChk.Checked = False
-							glbCustomerID = 0
+								LNameText.Text = ""
+								FNameText.Text = ""
+								SubscrChk.Checked = False
+								glbCustomerID = 0
+							End If
 
 							For findRow = SeatList.Items.Count - 1 To 0 Step -1
 								thecols = SeatList.Items.Item(findRow).ToString.Split("|"c)
@@ -393,9 +396,11 @@ Partial Public Class frmSell
 										Else
 											MsgBox("You can not mix 'Price Models' when multiply-selecting..." & vbCrLf & vbCrLf & "Assign Price Codes to the currently selected seats *then* add new selections in a the new Price Model area." & vbCrLf & vbCrLf & "(This last selection will be ignored)", MsgBoxStyle.Information, "Sorry")
 											PRList.Focus()
-											rstCustomer.Clear()
-											rstCustomer.Dispose()
-											rstCustomer = Nothing
+											If rstCustomer IsNot Nothing Then
+												rstCustomer.Clear()
+												rstCustomer.Dispose()
+												rstCustomer = Nothing
+											End If
 											Exit Sub
 										End If
 									End If
