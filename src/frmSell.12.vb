@@ -399,9 +399,10 @@ Partial Public Class frmSell
                 If ctlImage(i).CustomerID = FindHisSeatsID Then
                     'Make sure the seat doesn't already exist in the selected list on the right...
                     For IIndex = 0 To TheBigList.Items.Count - 1
-                        'Search from the last occurrence of "|" so that a KnownAs containing a | sign is handled
+                        'Read the seat index field counted back from the last occurrence of "|" so that a KnownAs containing a | sign is handled
                         foundIndex = TheBigList.Items.Item(IIndex).ToString.LastIndexOf("|")
-                        foundIndex = Val(TheBigList.Items.Item(IIndex).ToString.Substring(foundIndex))
+                        Dim beforeLast As String = TheBigList.Items.Item(IIndex).ToString.Substring(0, foundIndex)
+                        foundIndex = Val(beforeLast.Substring(beforeLast.LastIndexOf("|") + 1))
                         If i = foundIndex Then
                             foundIndex = -1
                             Exit For
@@ -417,10 +418,10 @@ Partial Public Class frmSell
                         ctlImage(i).Tag = "Y" & ctlImage(i).Tag.Substring(1)
                         ReDim Preserve RetStrings(UBound(RetStrings) + 1)
                         RetStrings(UBound(RetStrings)) = ctlImage(i).PriceQuote & "|" & i
+                        seatsSelected = seatsSelected + 1
+                        SeatsLbl2.Text = "Seats Selected #" & seatsSelected
+                        SeatList.Items.Add(ctlImage(i).KnownAs + " ~ " + ctlImage(i).PriceQuote + "|" + CType(i, String))
                     End If
-                    seatsSelected = seatsSelected + 1
-                    SeatsLbl2.Text = "Seats Selected #" & seatsSelected
-                    SeatList.Items.Add(ctlImage(i).KnownAs + " ~ " + ctlImage(i).PriceQuote + "|" + CType(i, String))
                     NowClearButn.Visible = True
                     AmtDueFrame.Enabled = False
                     AddNewCUstomerButn.Enabled = False
@@ -440,6 +441,7 @@ Partial Public Class frmSell
                 rs = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] WHERE [CustomerID]=" & FindHisSeatsID, "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the CUSTOMER: " & theDBClass.DBErrorString, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Sorry")
+                    frmCompleteTheSale0.Dispose()
                     Exit Sub
                 End If
                 If Not IsNothing(rs) Then
@@ -497,6 +499,7 @@ Partial Public Class frmSell
             Loop
             frmCompleteTheSale0.List1.Items.Add(TheNewStr)
             frmCompleteTheSale0.ShowDialog()
+            frmCompleteTheSale0.Dispose()
         End If
         PRList.Focus()
         Refresh()
