@@ -80,10 +80,12 @@ Partial Public Class frmSell
                 End If
             Next pQ
 
-            AssignPrCode()
-            e.Handled = True
-            PRList.Focus()
-            Exit Sub
+            If PRList.SelectedIndex = pQ Then        'MEANING THAT THE ABOVE LOOP FOUND AN APPROPRIATE ENTRY IN THE PR LIST
+                AssignPrCode()
+                e.Handled = True
+                PRList.Focus()
+                Exit Sub
+            End If
         End If
 
         e.Handled = True
@@ -415,6 +417,7 @@ Private Sub paymentButn0_Click(ByVal sender As Object, ByVal e As System.EventAr
     comingFrom = "SELL"
 
     frmPayment.ShowDialog()
+    frmPayment.Dispose()
 
     ' AmountTendered is non-empty only if the payment form recorded a payment. Fast sales are then
     ' finished through ExchangeButn_Click, named customers through CompleteSaleButn.
