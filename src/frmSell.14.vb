@@ -98,18 +98,20 @@ Partial Public Class frmSell
                 End If
 
 
-                Try : NewSoldToValue = thisSeat.Substring(thisSeat.LastIndexOf("$OTF$") + 5) : Catch ex As Exception : End Try
+                If thisSeat.LastIndexOf("$OTF$") <> -1 Then
+                    Try : NewSoldToValue = thisSeat.Substring(thisSeat.LastIndexOf("$OTF$") + 5) : Catch ex As Exception : End Try
+                End If
                 'fix on the fly... if this is an OTF seat chosen for exchange
 
                 rs1 = New DataSet
-                rs1 = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & theFullShowName & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "' and ([TransactionType]='SOLD_EXCHG') ORDER BY [Timestamp]")
+                rs1 = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & Replace(theFullShowName, "'", "''") & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "' and ([TransactionType]='SOLD_EXCHG') ORDER BY [Timestamp]")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the EXCHANGE-FINANCIALS: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Exit Sub
                 Else
                     If rs1 Is Nothing OrElse rs1.Tables(0).Rows.Count = 0 Then
                         rs1 = New DataSet
-                        rs1 = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & theFullShowName & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "' and ([TransactionType]='SOLD') ORDER BY [Timestamp]")
+                        rs1 = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & Replace(theFullShowName, "'", "''") & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "' and ([TransactionType]='SOLD') ORDER BY [Timestamp]")
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the EXCHANGE-FINANCIALS: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                             Exit Sub
@@ -185,7 +187,7 @@ Partial Public Class frmSell
                 End If
 
                 Try
-                    If theDBClass.doProjectExecute("UPDATE [Financials] SET [TransactionType]='" & theTransType & "' WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & theFullShowName & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "'") = False Then
+                    If theDBClass.doProjectExecute("UPDATE [Financials] SET [TransactionType]='" & theTransType & "' WHERE [CustomerID]=" & glbCustomerID & " and [FullShowName]='" & Replace(theFullShowName, "'", "''") & "' and [Seat] LIKE '%" & Replace(thisSeat, "'", "''") & "'") = False Then
                         MsgBox("Error UPDATING FINANCIAL(exchange)... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                     End If
                 Catch ex As Exception
@@ -206,7 +208,7 @@ Partial Public Class frmSell
 
                 Try
 
-                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & LorleLin.glbLoginName & "', '0', " & LorleLin.glbCustomerID & ",'" & Replace(NewSoldToValue, "'", "''") & "','" & theShowPerf & "','" & theSeats & "', 'This original seat was exchanged');")
+                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & LorleLin.glbLoginName & "', '0', " & LorleLin.glbCustomerID & ",'" & Replace(NewSoldToValue, "'", "''") & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "', 'This original seat was exchanged');")
 
                 Catch ex As Exception
                 End Try
@@ -257,7 +259,7 @@ Partial Public Class frmSell
                 End If
 
                 Try
-                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [ServiceCharge], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp],[FullShowName],[Seat],[CustomerID],[TotalForSale],[TotalAmtThisSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[Show],[Performance],[Memo], [PNRef]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','" & CSACategory & "', '" & ServiceCharge & "'," & ctlImage(pos).PrModel & "," & PurchCategory & ", " & Val(NewPriceCode) & ", False,'SOLD_EXCHG', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & theFullShowName & "','" & Replace(theS3Data, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & AmountTendered & "','" & theCSAData & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & origAmount & "','" & theShowPerf & "','" & theSeats & "'," & Memo & ",'" & PNRef & "')") = False Then
+                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [ServiceCharge], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp],[FullShowName],[Seat],[CustomerID],[TotalForSale],[TotalAmtThisSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[Show],[Performance],[Memo], [PNRef]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','" & CSACategory & "', '" & ServiceCharge & "'," & ctlImage(pos).PrModel & "," & PurchCategory & ", " & Val(NewPriceCode) & ", False,'SOLD_EXCHG', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(theFullShowName, "'", "''") & "','" & Replace(theS3Data, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & AmountTendered & "','" & theCSAData & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & origAmount & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "'," & Memo & ",'" & PNRef & "')") = False Then
 
                         MsgBox("Error INSERTING FINANCIAL(exchange)... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
 
@@ -269,7 +271,7 @@ Partial Public Class frmSell
 
                 Try
 
-                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & LorleLin.glbLoginName & "', '0', " & LorleLin.glbCustomerID & ",'" & Replace(NewSoldToValue, "'", "''") & "','" & theShowPerf & "','" & theSeats & "', 'The  exchanged seat');")
+                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & LorleLin.glbLoginName & "', '0', " & LorleLin.glbCustomerID & ",'" & Replace(NewSoldToValue, "'", "''") & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "', 'The  exchanged seat');")
 
                 Catch ex As Exception
                 End Try
@@ -638,6 +640,8 @@ Partial Public Class frmSell
 
                     'Error retrieving info
                     MsgBox("There was an error retrieving the CUSTOMER: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                    Me.Cursor = Cursors.Default
+                    ExchangeButn.Enabled = True
                     Exit Sub
 
                 Else
@@ -654,13 +658,13 @@ Partial Public Class frmSell
                             ccc.setProv = rs1.Tables(0).Rows(0).Item("State")
                             ccc.setCity = rs1.Tables(0).Rows(0).Item("city")
 
-                            If Not (IsNumeric((rs1.Tables(0).Rows(0).Item("AddLine1").ToString.Substring(0, 1)))) Then
+                            If Not (IsNumeric((Microsoft.VisualBasic.Left(rs1.Tables(0).Rows(0).Item("AddLine1").ToString, 1)))) Then
                                 If (rs1.Tables(0).Rows(0).Item("AddLine1").ToString.ToUpper.IndexOf("PO") = -1) And (rs1.Tables(0).Rows(0).Item("AddLine1").ToString.ToUpper.IndexOf("P O") = -1) And (rs1.Tables(0).Rows(0).Item("AddLine1").ToString.ToUpper.IndexOf("P.O.") = -1) Then
 
                                     'Should not get here unless they did not enter a numeric street number (or PO Box)
                                     If Not IsDBNull(rs1.Tables(0).Rows(0).Item("AddLine2")) AndAlso rs1.Tables(0).Rows(0).Item("AddLine2").ToString <> "" Then
 
-                                        If Not (IsNumeric(rs1.Tables(0).Rows(0).Item("AddLine2").ToString.Substring(0, rs1.Tables(0).Rows(0).Item("AddLine2").ToString.IndexOf(" ")))) Then
+                                        If Not (IsNumeric(rs1.Tables(0).Rows(0).Item("AddLine2").ToString.Split(" "c)(0))) Then
 
                                             If (rs1.Tables(0).Rows(0).Item("AddLine2").ToString.ToUpper.IndexOf("PO") = -1) And (rs1.Tables(0).Rows(0).Item("AddLine2").ToString.ToUpper.IndexOf("P O") = -1) And (rs1.Tables(0).Rows(0).Item("AddLine2").ToString.ToUpper.IndexOf("P.O.") = -1) Then
 
@@ -700,6 +704,8 @@ Partial Public Class frmSell
 
             If creditCardNumber.Length < 15 Then
                 MsgBox("Card number got lost..." & vbCrLf & vbCrLf & "Please click the Payment Button again.", MsgBoxStyle.Exclamation, "Sorry")
+                Me.Cursor = Cursors.Default
+                ExchangeButn.Enabled = True
                 Exit Sub
             End If
 
@@ -777,9 +783,9 @@ Partial Public Class frmSell
         SalesRegister = Year(Now) & Month(Now) & Microsoft.VisualBasic.DateAndTime.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
 
         If glbAlwaysFeeType = "PERSALE" Then
-            ServiceChargeValue = CDbl(ServiceChargeValue) / TheBigList.Items.Count()
+            ServiceChargeValue = CDbl(ServiceChargeValue)
         Else
-            ServiceChargeValue = CDbl(ServiceChargeValue) / TheBigList.Items.Count() + glbAlwaysFee
+            ServiceChargeValue = CDbl(ServiceChargeValue) + glbAlwaysFee * TheBigList.Items.Count()
         End If
 
         DiscountValue = 0
@@ -845,7 +851,7 @@ Partial Public Class frmSell
 
             If LorleLin.doingConvert Then
                 Try
-                    If theDBClass.doProjectExecute("DELETE * FROM [Financials] WHERE [seat]='" & Replace(thisSeat, "'", "''") & "' and ([CustomerID]=" & LorleLin.glbCustomerID & " or [CustomerID]=-1) and ([PurchCategory]=-97 or [PurchCategory]=-98 or [PurchCategory]=-99) and [FullShowName]='" & theFullShowName & "' and [Performance]='" & theSeats & "'") = False Then
+                    If theDBClass.doProjectExecute("DELETE * FROM [Financials] WHERE [seat]='" & Replace(thisSeat, "'", "''") & "' and ([CustomerID]=" & LorleLin.glbCustomerID & " or [CustomerID]=-1) and ([PurchCategory]=-97 or [PurchCategory]=-98 or [PurchCategory]=-99) and [FullShowName]='" & Replace(theFullShowName, "'", "''") & "' and [Performance]='" & theSeats & "'") = False Then
                         MsgBox("Error Deleting item from FINANCIALS... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                     End If
                 Catch ex As Exception
@@ -868,12 +874,12 @@ Partial Public Class frmSell
             Do
                 If discData(TrimIDX) <> "" Then
                     Dim p As Integer = discData(TrimIDX).IndexOf("_::_")
-                    If discData(TrimIDX).Substring(0, 8) = "ALLSHOWS" Then
+                    If discData(TrimIDX).StartsWith("ALLSHOWS") Then
                         'This is the global discount percent
                         DiscountValue = discData(250).Substring(p + 4)
                         Exit Do
 
-                    ElseIf discData(TrimIDX).Substring(0, 15) = "ACROSS_THE_SALE" Then
+                    ElseIf discData(TrimIDX).StartsWith("ACROSS_THE_SALE") Then
                         'This is the right-side "ACROSS_THE_SALE" amount
                         DiscountValue = CDbl(discData(TrimIDX).Substring(p + 4)) / TheBigList.Items.Count()
                         discData(TrimIDX) = ""
@@ -897,7 +903,7 @@ Partial Public Class frmSell
             If PurchCategory = -97 Or PurchCategory = -99 Then
 
                 Try
-                    If theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'SALE', '" & LorleLin.glbLoginName & "', '" & AmountTendered & "', " & LorleLin.glbCustomerID & ",'" & Replace(thisSeat, "'", "''") & "','" & theShowPerf & "','" & theSeats & "', 'Seat SOLD; PrCode: " & BL(5).Trim & "');") = False Then
+                    If theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'SALE', '" & LorleLin.glbLoginName & "', '" & AmountTendered & "', " & LorleLin.glbCustomerID & ",'" & Replace(thisSeat, "'", "''") & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "', 'Seat SOLD; PrCode: " & BL(5).Trim & "');") = False Then
 
                         'Do Nothing for now
 
@@ -932,11 +938,11 @@ Partial Public Class frmSell
                 If glbAlwaysFeeType = "PERSALE" Then
                     'we will divide the amount to spread over the number of seats in the sale:
 
-                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [TotalAmtThisSale], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','" & CSACategory & "','" & origAmount & "'," & BL2(0).Trim & "," & PurchCategory & "," & NewPriceCode & ",False, 'SOLD', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & theFullShowName & "','" & Replace(thisSeat, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue / TheBigList.Items.Count() & "','" & theShowPerf & "','" & theSeats & "','" & SalesRegister & "')") = False Then
+                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [TotalAmtThisSale], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','" & CSACategory & "','" & origAmount & "'," & BL2(0).Trim & "," & PurchCategory & "," & NewPriceCode & ",False, 'SOLD', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & Replace(theFullShowName, "'", "''") & "','" & Replace(thisSeat, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue / TheBigList.Items.Count() & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "','" & SalesRegister & "')") = False Then
                         MsgBox("Error Inserting FINANCIAL... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                     End If
                 Else
-                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [TotalAmtThisSale], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbMailingFee & "','" & CSACategory & "','" & origAmount & "'," & BL2(0).Trim & "," & PurchCategory & "," & NewPriceCode & ",False, 'SOLD', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & theFullShowName & "','" & Replace(thisSeat, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue / TheBigList.Items.Count() & "','" & theShowPerf & "','" & theSeats & "','" & SalesRegister & "')") = False Then
+                    If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [CSACategory], [TotalAmtThisSale], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbMailingFee & "','" & CSACategory & "','" & origAmount & "'," & BL2(0).Trim & "," & PurchCategory & "," & NewPriceCode & ",False, 'SOLD', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & Replace(theFullShowName, "'", "''") & "','" & Replace(thisSeat, "'", "''") & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue / TheBigList.Items.Count() & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "','" & SalesRegister & "')") = False Then
                         MsgBox("Error Inserting FINANCIAL... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                     End If
 
@@ -950,12 +956,12 @@ Partial Public Class frmSell
 
                 Try
                     If glbAlwaysFeeType = "PERSALE" Then
-                        If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [TransactionType], [TotalAmtThisSale], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','SALEWIDE','" & origAmount & "','" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & theFullShowName & "','" & Val(TheBigList.Items.Count()) & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue * TheBigList.Items.Count() & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue & "','" & theShowPerf & "','" & theSeats & "','" & SalesRegister & "')") = False Then
+                        If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [TransactionType], [TotalAmtThisSale], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbAlwaysFee + glbMailingFee & "','SALEWIDE','" & origAmount & "','" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & Replace(theFullShowName, "'", "''") & "','" & Val(TheBigList.Items.Count()) & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue * TheBigList.Items.Count() & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "','" & SalesRegister & "')") = False Then
                             MsgBox("Error Inserting FINANCIAL (AcrossTheSale)... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                         End If
 
                     Else
-                        If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [TransactionType], [TotalAmtThisSale], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbMailingFee & "','SALEWIDE','" & origAmount & "','" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & theFullShowName & "','" & Val(TheBigList.Items.Count()) & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue * TheBigList.Items.Count() & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue & "','" & theShowPerf & "','" & theSeats & "','" & SalesRegister & "')") = False Then
+                        If theDBClass.doProjectExecute("INSERT INTO [Financials] ([AcrossTheSale], [TransactionType], [TotalAmtThisSale], [timestamp], [CheckNumber], [FullShowName],[Seat],[CustomerID],[CreditCardNumber],[PNRef],[AuthCode],[TotalForSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[ServiceCharge],[Show],[Performance],[Memo]) VALUES ('" & glbMailingFee & "','SALEWIDE','" & origAmount & "','" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & Replace(glbCheckNumber, "'", "''") & "','" & Replace(theFullShowName, "'", "''") & "','" & Val(TheBigList.Items.Count()) & "'," & LorleLin.glbCustomerID & ",'" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & AmountTendered & "'," & CurrentAmthisSeat & ",'" & DiscountValue * TheBigList.Items.Count() & "|" & discCoupon & "','" & AmountPaidForThis & "','" & ServiceChargeValue & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "','" & SalesRegister & "')") = False Then
                             MsgBox("Error Inserting FINANCIAL (AcrossTheSale)... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
                         End If
 
@@ -1089,7 +1095,7 @@ Partial Public Class frmSell
                 OneSeat = GCardAmounts(k)
 
                 Try
-                    If theDBClass.doCustomerExecute("INSERT INTO [GCFinancials] ([TotalAmtThisSale], [PurchCategory], [TransactionType], [timestamp],[CustomerID],[TotalForSale], [AmountThisSeat],[OriginalAmt],[Memo],[FullShowName],[Seat],[CreditCardNumber],[PNRef],[AuthCode],[Show],[Performance], [GiftCardID]) VALUES ('" & OneSeat & "',55,'REDEEM_GC', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "'," & LorleLin.glbCustomerID & ",'" & OneSeat & "','" & OneSeat & "','" & OneSeat & "','" & SalesRegister & "','" & theFullShowName & "','" & Replace(thisSeat, "'", "''") & "','" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & theShowPerf & "','" & theSeats & "', '" & Replace(GCardNumbers(k).Trim, "'", "''") & "')") = False Then
+                    If theDBClass.doCustomerExecute("INSERT INTO [GCFinancials] ([TotalAmtThisSale], [PurchCategory], [TransactionType], [timestamp],[CustomerID],[TotalForSale], [AmountThisSeat],[OriginalAmt],[Memo],[FullShowName],[Seat],[CreditCardNumber],[PNRef],[AuthCode],[Show],[Performance], [GiftCardID]) VALUES ('" & OneSeat & "',55,'REDEEM_GC', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "'," & LorleLin.glbCustomerID & ",'" & OneSeat & "','" & OneSeat & "','" & OneSeat & "','" & SalesRegister & "','" & Replace(theFullShowName, "'", "''") & "','" & Replace(thisSeat, "'", "''") & "','" & EncryptedCardNumber & "','" & PNRef & "','" & CreditAuthString & "','" & Replace(theShowPerf, "'", "''") & "','" & theSeats & "', '" & Replace(GCardNumbers(k).Trim, "'", "''") & "')") = False Then
 
                         MsgBox("Error INSERTING GCFINANCIAL... Error was: " & theDBClass.DBErrorString, MsgBoxStyle.Exclamation, "Sorry")
 
@@ -1115,7 +1121,7 @@ Partial Public Class frmSell
 
                     theDBClass.glbDBConnect("MT_DBases\ZALVINIADonor.mdb")
                     theCommand.Connection = theDBClass.glbDBConn
-                    theCommand.CommandText = "INSERT INTO [history] ([CampaignID], [customerID], [Amount], [theDate], [isPledge], [fromInternet], [ccc], [checkNum], [ccnum]) VALUES (" & glbDonorCampID & ", " & glbCustomerID & ", ?, #" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "# ,FALSE ,FALSE, ?, ?, ?)"
+                    theCommand.CommandText = "INSERT INTO [history] ([CampaignID], [customerID], [Amount], [theDate], [isPledge], [fromInternet], [ccc], [checkNum], [ccnum]) VALUES (" & glbDonorCampID & ", " & glbCustomerID & ", ?, #" & Format(Now, "MM\/dd\/yy hh\:mm\:ss tt") & "# ,FALSE ,FALSE, ?, ?, ?)"
                     theCommand.Parameters.Clear()
                     theCommand.Parameters.AddWithValue("@Amount", CStr(glbDonorAmt))
                     theCommand.Parameters.AddWithValue("@ccc", AmountTendered & "")

@@ -22,6 +22,7 @@ Public Class SaleTests
                                                    Assert.Equal(1, r("CustomerID"))
                                                End Sub)
         Assert.Equal(9, sold.Rows(1)("PurchCategory"))
+        Assert.Equal(2D, sold.Rows.Cast(Of DataRow).Where(Function(r) r("TransactionType") = "SOLD").Sum(Function(r) CDec(Val(r("ServiceCharge")))))
         Assert.Equal(2, Rows("SELECT * FROM [SC_Tempest_1] WHERE [Owner]=1 AND [PurchCategory]=9 AND [AmountPaid]=30").Rows.Count)
         Assert.Equal(Today, CDate(Cust("SELECT [LastSaleDate] FROM [theCustomers] WHERE [CustomerID]=1").Rows(0)(0)).Date)
         Assert.Equal("", f.LNameText.Text)
