@@ -136,6 +136,7 @@ Partial Public Class frmSell
                             End If
                         Else
                             If Not IsDBNull(aRS.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                tempCustomerAddress = aRS.Tables(0).Rows(0).Item("MAddLine1")
                                 tempCustomerCSZ = aRS.Tables(0).Rows(0).Item("MCity") & ", " & aRS.Tables(0).Rows(0).Item("MState")
                                 tempCustomerZip = aRS.Tables(0).Rows(0).Item("MZip")
                                 If Not IsDBNull(aRS.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -324,10 +325,11 @@ Partial Public Class frmSell
                                 ' The column name is built from the category number in field 5.
                                 ' For example, "3" reads Category3Name. A zero or non-numeric
                                 ' value asks for a column that does not exist, and PriceCatDesc
-                                ' keeps its previous value.
+                                ' is left empty.
                                 PriceCatDesc = aRS.Tables(0).Rows(0).Item("Category" & Val(rowSeat(5)) & "Name")
                             Catch ex As Exception
                                 'there is no Category Zero -- so let it go, it will catch itself on the next go around
+                                PriceCatDesc = ""
                             End Try
 
                             aRS.Clear()
@@ -602,7 +604,7 @@ Partial Public Class frmSell
                                         If TheToken.Length > 17 Then
                                             delim_loc = TheToken.Trim.LastIndexOf(" ")
                                             If delim_loc > 16 Then
-                                                TheToken = TheToken.Substring(17) & " " & TheToken.Substring(TheToken.Length - 2)
+                                                TheToken = TheToken.Substring(0, 17) & " " & TheToken.Substring(TheToken.Length - 2)
                                             End If
                                         End If
                                     Case 11 'zipcode
@@ -795,7 +797,7 @@ SkipAllObjProcessing:
                                     If TheToken.Length > 17 Then
                                         delim_loc = TheToken.Trim.LastIndexOf(" ")
                                         If delim_loc > 16 Then
-                                            TheToken = TheToken.Substring(17) & " " & TheToken.Substring(TheToken.Length - 2)
+                                            TheToken = TheToken.Substring(0, 17) & " " & TheToken.Substring(TheToken.Length - 2)
                                         End If
                                     End If
                                 Case 11 'zipcode
@@ -985,7 +987,7 @@ SkipAllObjProcessing:
                     ' Each label line is 150 twips (about a tenth of an inch) below the previous
                     ' one.
                     AxViewPro1.CurrentY += +150
-                    AxViewPro1.Text = aRS.Tables(0).Rows(0).Item("MAddLine1")
+                    AxViewPro1.Text = IIf(IsDBNull(aRS.Tables(0).Rows(0).Item("MAddLine1")), "", aRS.Tables(0).Rows(0).Item("MAddLine1"))
 
                     AxViewPro1.CurrentY += +150
                     AxViewPro1.Text = IIf(IsDBNull(aRS.Tables(0).Rows(0).Item("MAddLine2")), "", aRS.Tables(0).Rows(0).Item("MAddLine2"))
@@ -994,7 +996,7 @@ SkipAllObjProcessing:
                     AxViewPro1.Text = aRS.Tables(0).Rows(0).Item("MCity") & ", " & aRS.Tables(0).Rows(0).Item("MState")
 
                     AxViewPro1.CurrentY += +150
-                    tempCustomerZip = aRS.Tables(0).Rows(0).Item("MZip")
+                    tempCustomerZip = IIf(IsDBNull(aRS.Tables(0).Rows(0).Item("MZip")), "", aRS.Tables(0).Rows(0).Item("MZip"))
                     ' A zip longer than five characters that ends in a hyphen loses the hyphen, so
                     ' "12345-" prints as "12345".
                     If tempCustomerZip.Length > 5 AndAlso tempCustomerZip.Substring(tempCustomerZip.Length - 1, 1) = "-" Then tempCustomerZip = tempCustomerZip.Substring(0, tempCustomerZip.Length - 1)
