@@ -65,6 +65,7 @@ Partial Public Class frmSell
                 ' nothing there to restore.
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the FINANCIALSs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                    ProgressBar1.Visible = False
                     Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
@@ -216,6 +217,7 @@ Partial Public Class frmSell
             tDS = theDBClass.getDatasetSubset(1, thisString, "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the FINANCIALSs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                ProgressBar1.Visible = False
                 Me.Cursor = Cursors.Default
                 Exit Sub
             End If
