@@ -126,6 +126,7 @@ nextRcrd1:
                         '-------------
                         RtnDs = New DataSet
                         RtnDs = theDBClass.getDatasetSubset(1, "Select ShowID from [TheShows] where [TheShows] = '" & ChkDS.Tables(0).Rows(iCounter).Item("Show").ToString.Replace("'", "''") & "_1'", "")
+                        If RtnDs Is Nothing OrElse theDBClass.DBErrorString <> "" OrElse RtnDs.Tables.Count = 0 OrElse RtnDs.Tables(0).Rows.Count = 0 Then GoTo nextRcrd2
                         '-------------------------------------------------------
                         TheBigList.Items.Add(ChkDS.Tables(0).Rows(iCounter).Item("ServiceCharge") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("FullShowName") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("Show") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("Performance") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("Seat") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("AmountThisSeat") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("PriceCode") & "|" & ChkDS.Tables(0).Rows(iCounter).Item("CustomerID") & "|" & purch_str(2) & "|" & Format(CDate(ChkDS.Tables(0).Rows(iCounter).Item("timestamp")), "MM-dd-yy HH:mm:00") & "|" & RtnDs.Tables(0).Rows(0).Item(0) & "|" & ChkDS.Tables(0).Rows(iCounter).Item(0))
                         RtnDs.Clear()
