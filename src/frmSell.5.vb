@@ -251,7 +251,6 @@ Partial Public Class frmSell
                 Else ' there were both 'sold' and 'on-hold' items. We can clear the 'on-hold' ones still, can't we?
                     If Not doingConvert Then ' cancel! 
                         clearTemporaryHold(Rc, "0", TheBigList.Items(i))
-                        ctlImage(Rc).PriceQuote = "1" ' default to floor
                     End If
                 End If
             Next i
