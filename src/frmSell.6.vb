@@ -126,9 +126,9 @@ Partial Public Class frmSell
 
             Try : File.Delete(Application.StartupPath & "\Reports\Report.mdb") : Catch ex As Exception : End Try
             ' Copy with overwrite True replaces last run's report file with the MT_Report
-            ' template. Delete and copy errors are swallowed and only show up if the connect below
-            ' fails.
-            Try : File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True) : Catch ex As Exception : End Try
+            ' template. A delete error is swallowed, and a copy error stops the reprint with a
+            ' message.
+            Try : File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True) : Catch ex As Exception : MsgBox("Error creating REPORTS: " & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Sorry") : Exit Sub : End Try
             Dim RPTcmd As OleDbCommand = New OleDbCommand
             If theDBClass.ArchDBConnect(Application.StartupPath & "\Reports\Report.mdb") = False Then
                 MsgBox("Error opening REPORTS: " & theDBClass.DBErrorString)
@@ -209,7 +209,7 @@ Partial Public Class frmSell
                 ' This message does not stop the run: with no rows the list stays empty and the
                 ' "no Sales" message follows.
                 If DSfields Is Nothing Then MsgBox("Nothing from FINANCIALS")
-                If theDBClass.DBErrorString <> "" Then : MsgBox("There was an error retrieving FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Sorry") : Exit Sub : End If
+                If theDBClass.DBErrorString <> "" Then : MsgBox("There was an error retrieving FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Sorry") : theDBClass.CloseGlbDB() : Exit Sub : End If
                 If Not DSfields Is Nothing Then
                     If DSfields.Tables(0).Rows.Count <> 0 Then
                         dsPayMethods = DSfields.Copy
