@@ -162,10 +162,10 @@ skpRec:
 
                             ART = dsMDB.Tables(0).Rows(i).Item("TotalForSale").ToString.Split("|"c)
                             ds = New DataSet
-                            ' ShowID is looked up by the Show value plus "_1". Row 0 is read on
-                            ' the next line without a count check, so a match in TheShows is
-                            ' required.
+                            ' ShowID is looked up by the Show value plus "_1". A row with no
+                            ' match in TheShows is skipped.
                             ds = theDBClass.getDatasetSubset(1, "Select ShowID from [TheShows] where [TheShows] = '" & dsMDB.Tables(0).Rows(i).Item("Show").ToString.Replace("'", "''") & "_1'", "")
+                            If ds Is Nothing OrElse ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then GoTo skpThis
                             ' The ticket line has 12 "|" fields in a fixed order. The timestamp is
                             ' written with seconds forced to 00, and the last field is column 0 of
                             ' the financials row.
@@ -183,9 +183,8 @@ skpThis:
             ' below yields one receipt per customer and memo.
             tStr = tStr & " ORDER BY [CustomerID]"
             Try
-                ' A fresh copy of the MT_Report.mdb template replaces any earlier Report.mdb. Both
-                ' steps swallow errors, so a failed copy leaves any previous file in place, and a
-                ' missing file surfaces at RPTDBConnect.
+                ' A fresh copy of the MT_Report.mdb template replaces any earlier Report.mdb. A
+                ' delete error is swallowed, and a copy error stops the print with a message.
                 File.Delete(Application.StartupPath & "\Reports\Report.mdb")
             Catch exc As Exception
             End Try
@@ -193,6 +192,9 @@ skpThis:
             Try
                 File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
             Catch exr As Exception
+                MsgBox("There was an error creating the REPORT MDB: " & exr.Message, MsgBoxStyle.Information, "Sorry")
+                Me.Cursor = Cursors.Default
+                Exit Sub
             End Try
 			
 			' One command object is reused for every insert, with its text and connection reset
@@ -370,6 +372,7 @@ skpRcpt:
                             newName = dsMDB.Tables(0).Rows(i).Item("FullShowName").ToString.Substring(3)
                             newName = newName.Substring(0, newName.LastIndexOf("_"))
                             ds = theDBClass.getDatasetSubset(1, "Select ShowID from [TheShows] where [TheShows] = '" & newName.Replace("'", "''") & "_1'", "")
+                            If ds Is Nothing OrElse ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0 Then GoTo skpLolo
 
                             SQLstr = "INSERT INTO [Fields] ([Field1],  [Field3]) VALUES ('" & custName.Replace("'", "''") & "', " & "'"
 
