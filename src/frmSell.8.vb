@@ -20,7 +20,7 @@ Partial Public Class frmSell
             startDate = VB.DateSerial(VB.Format(Now, "yy"), VB.Format(Now, "MM"), (VB.Format(Now, "dd") - 1))
 
             ' The fixed times make both bounds cover whole days.
-            tfStr = " and ([Timestamp]>= #" & VB.Format(startDate, "MM/dd/yyyy 00:00:00") & "# and [Timestamp]<= #" & VB.Format(endDate, "MM/dd/yyyy 23:59:59") & "#)"
+            tfStr = " and ([Timestamp]>= #" & VB.Format(startDate, "MM\/dd\/yyyy 00\:00\:00") & "# and [Timestamp]<= #" & VB.Format(endDate, "MM\/dd\/yyyy 23\:59\:59") & "#)"
         Else
             'Ensure that both anchors check out as valid dates
             If Not VB.IsDate(SText.Text) Then
@@ -35,7 +35,7 @@ Partial Public Class frmSell
                 Exit Sub
             End If
             endDate = CDate(EText.Text)
-            tfStr = " and ([Timestamp]>= #" & VB.Format(startDate, "MM/dd/yyyy 00:00:00") & "# and [Timestamp]<= #" & VB.Format(endDate, "MM/dd/yyyy 23:59:59") & "#)"
+            tfStr = " and ([Timestamp]>= #" & VB.Format(startDate, "MM\/dd\/yyyy 00\:00\:00") & "# and [Timestamp]<= #" & VB.Format(endDate, "MM\/dd\/yyyy 23\:59\:59") & "#)"
         End If
     End Sub
 End Class
