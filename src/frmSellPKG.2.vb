@@ -259,6 +259,7 @@ Partial Public Class frmSellPKG
     End Sub
 
     Public Sub startPaint()
+        If lGraphics IsNot Nothing Then lGraphics.Dispose()
         ' On the first call lBitmap is Nothing. The exception is swallowed so a fresh bitmap is
         ' always made.
         Try
@@ -275,6 +276,7 @@ Partial Public Class frmSellPKG
     Public Sub AddToImage()
         ' This draws straight onto the current chart image rather than a new bitmap, so
         ' mainPicture.Image must already be set.
+        If lGraphics IsNot Nothing Then lGraphics.Dispose()
         lGraphics = Graphics.FromImage(mainPicture.Image)
     End Sub
     ''' <summary>
