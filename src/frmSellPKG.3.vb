@@ -79,6 +79,8 @@ Partial Public Class frmSellPKG
 
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the SC_CHART: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+                endPaint()
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -111,7 +113,7 @@ Partial Public Class frmSellPKG
                                 QuadButn1.Enabled = True
                             End If
 
-                            If CStr(theDB.Tables(0).Rows(I)("KnownAs")) = "$AISLE$" Then
+                            If CStr(theDB.Tables(0).Rows(Z)("KnownAs")) = "$AISLE$" Then
                                 Continue For
                             End If
 
@@ -226,6 +228,7 @@ Partial Public Class frmSellPKG
                                         If Not IsDBNull(theDB.Tables(0).Rows(Z)("PkgID")) AndAlso theDB.Tables(0).Rows(Z)("PkgID") = theShowArr(1) Then
                                             ctlImage(ZZ).PriceQuote = "R"
                                             theIMG = RImg
+                                            doPaint = True
                                             ctlImage(ZZ).KnownAs = theDB.Tables(0).Rows(Z)("KnownAs")
                                             ctlImage(ZZ).CustomerID = theDB.Tables(0).Rows(Z)("Owner")
                                             ' Seats held under this package count toward
@@ -441,11 +444,11 @@ Partial Public Class frmSellPKG
                                 ' the last "|".
                                 HList2.Items.Add(perfdate & " ~ " & theds.Tables(0).Rows(Z)("ShowName") & Space(100) & "|" & theds.Tables(0).Rows(Z)("PerfID"))
                             Else
-                                ' The item is inserted before the first item whose text compares
-                                ' greater than the new date string. itl reaches Count only when no
+                                ' The item is inserted before the first item whose date is not
+                                ' earlier than the new date. itl reaches Count only when no
                                 ' item does, and then the item is appended.
                                 For itl = 0 To HList2.Items.Count - 1
-                                    If perfdate < HList2.Items(itl) Then
+                                    If CDate(perfdate) <= CDate(HList2.Items(itl).ToString.Split("~"c)(0)) Then
                                         HList2.Items.Insert(itl, perfdate & " ~ " & theds.Tables(0).Rows(Z)("ShowName") & Space(100) & "|" & theds.Tables(0).Rows(Z)("PerfID"))
                                         Exit For
                                     End If
