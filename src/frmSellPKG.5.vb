@@ -232,7 +232,7 @@ Partial Public Class frmSellPKG
                         End Try
 
                         Try
-                            theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & glbLoginName & "', '0', " & glbCustomerID & "," & "'" & SqlLiteralText(theSeat) & "','" & dsx.Tables(0).Rows(0)("Show") & "','" & Format(dsx.Tables(0).Rows(0)("Performance"), "ddd MMM dd, yyyy hh:mmtt") & "', " & "'" & "This original PKG seat was exchanged" & "');")
+                            theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'EXCHANGE', '" & glbLoginName & "', '0', " & glbCustomerID & "," & "'" & SqlLiteralText(theSeat) & "','" & SqlLiteralText(dsx.Tables(0).Rows(0)("Show")) & "','" & Format(dsx.Tables(0).Rows(0)("Performance"), "ddd MMM dd, yyyy hh:mmtt") & "', " & "'" & "This original PKG seat was exchanged" & "');")
                         Catch ecb As Exception
 
                         End Try
@@ -261,6 +261,21 @@ Partial Public Class frmSellPKG
                 End If
 
                 HoldType = 9
+                If (Val(HoldKitCode) = 0) Then
+                    bigPRC = HoldKitCode
+                    If (bigPRC = "G") Then
+                        HoldType = -96
+                    End If
+                    If (bigPRC = "C") Then
+                        HoldType = -99
+                    End If
+                    If (bigPRC = "H") Then
+                        HoldType = -98
+                    End If
+                    If (bigPRC = "R") Then
+                        HoldType = -97
+                    End If
+                End If
                 For z = 1 To theChartMAX ' chartMAX
                     HoldAmountPaid = amts(z)
                     If (Val(HoldKitCode) = 0) Then HoldAmountPaid = 0
@@ -274,22 +289,7 @@ Partial Public Class frmSellPKG
                         MsgBox("Error UPDATING Seating Chart(Exchange)...Error was: " & ecb.Message, MsgBoxStyle.Exclamation, "Sorry")
 
                     End Try
-                    If (Val(HoldKitCode) = 0) Then
-                        bigPRC = HoldKitCode
-                        If (bigPRC = "G") Then
-                            HoldType = -96
-                        End If
-                        If (bigPRC = "C") Then
-                            HoldType = -99
-                        End If
-                        If (bigPRC = "H") Then
-                            HoldType = -98
-                        End If
-                        If (bigPRC = "R") Then
-                            HoldType = -97
-                        End If
-                    End If
-                    thisCmd.CommandText = "INSERT INTO [Financials] ([ServiceCharge], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp],[FullShowName],[Seat],[CustomerID],[TotalForSale],[TotalAmtThisSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[Show],[Performance],[Memo], [PNRef]) VALUES ('" & Srv & "'," & ctlImage(aPos).PrModel & "," & HoldType & ", " & Val(HoldKitCode) & ", False,'SOLD_EXCHG', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & theCharts(z) & "',?," & glbCustomerID & ",'" & AmountTendered & "','" & aPerf & "'," & "" & amts(z) & ",'" & DiscountValue & "|" & discCoupon & "','" & HoldDiscountAmt & "','" & TheChartNames(z) & "','" & TheSNames(z) & "'," & Memo & ",'" & PNRef & "')"
+                    thisCmd.CommandText = "INSERT INTO [Financials] ([ServiceCharge], [PriceModel], [PurchCategory], [PriceCode], [Internet], [TransactionType], [timestamp],[FullShowName],[Seat],[CustomerID],[TotalForSale],[TotalAmtThisSale],[AmountThisSeat],[DiscountAmt],[OriginalAmt],[Show],[Performance],[Memo], [PNRef]) VALUES ('" & Srv & "'," & ctlImage(CustomerID).PrModel & "," & HoldType & ", " & Val(HoldKitCode) & ", False,'SOLD_EXCHG', '" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "','" & theCharts(z) & "',?," & glbCustomerID & ",'" & AmountTendered & "','" & aPerf & "'," & "" & amts(z) & ",'" & DiscountValue & "|" & discCoupon & "','" & HoldDiscountAmt & "','" & TheChartNames(z) & "','" & TheSNames(z) & "','" & SqlLiteralText(Memo) & "','" & PNRef & "')"
                     thisCmd.Parameters.Clear()
                     thisCmd.Parameters.AddWithValue("@Seat", SqlTextValue(HoldPKGID))
                     Try
@@ -486,12 +486,12 @@ Partial Public Class frmSellPKG
                 If Not (dsx Is Nothing) Then
                     If (dsx.Tables(0).Rows.Count <> 0) Then
                         objCC.setStreet = ""
-                        If Not (IsNumeric(dsx.Tables(0).Rows(0)("AddLine1").ToString.Substring(0, 1))) Then
+                        If Not (IsNumeric(Microsoft.VisualBasic.Left(dsx.Tables(0).Rows(0)("AddLine1").ToString, 1))) Then
                             If (dsx.Tables(0).Rows(0)("AddLine1").ToString.ToUpper.IndexOf("PO") = -1 And _
                             dsx.Tables(0).Rows(0)("AddLine1").ToString.ToUpper.IndexOf("P O") = -1 And _
                             dsx.Tables(0).Rows(0)("AddLine1").ToString.ToUpper.IndexOf("P.O.") = -1) Then
                                 If Not (IsDBNull(dsx.Tables(0).Rows(0)("AddLine2"))) AndAlso (dsx.Tables(0).Rows(0)("AddLine2").ToString <> "") Then
-                                    If Not (IsNumeric(dsx.Tables(0).Rows(0)("AddLine2").ToString.Substring(0, dsx.Tables(0).Rows(0)("AddLine2").ToString.IndexOf(" ")))) Then
+                                    If Not (IsNumeric(dsx.Tables(0).Rows(0)("AddLine2").ToString.Split(" "c)(0))) Then
                                         If (dsx.Tables(0).Rows(0)("AddLine2").ToString.ToUpper.IndexOf("PO") = -1 And _
                                         dsx.Tables(0).Rows(0)("AddLine2").ToString.ToUpper.IndexOf("P O") = -1 And _
                                         dsx.Tables(0).Rows(0)("AddLine2").ToString.ToUpper.IndexOf("P.O.") = -1) Then
@@ -509,6 +509,8 @@ Partial Public Class frmSellPKG
                                     Exit Sub
                                 End If
                             End If
+                        Else
+                            objCC.setStreet = dsx.Tables(0).Rows(0)("AddLine1").ToString
                         End If
                         objCC.setZip = dsx.Tables(0).Rows(0)("Zip").ToString
                         dsx.Clear()
@@ -518,6 +520,7 @@ Partial Public Class frmSellPKG
                 End If
             Else
                 MsgBox("Packages may not be sold as FAST SALEs.", MsgBoxStyle.Critical, "Sorry")
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -539,7 +542,7 @@ Partial Public Class frmSellPKG
 
             If (CreditAuthDetail.ErrNumber <> 0) Then
                 Try
-                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'CREDIT DENIED', '" & glbLoginName & "', '" & objCC.theAmount & "', " & glbCustomerID & ",'','','', " & "'" & "ERROR RETURNED FROM AUTHORIZATION WAS: " & CreditAuthDetail.ErrDescr & "');")
+                    theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" & Format(Now, "MM/dd/yy hh:mm:ss tt") & "', 'CREDIT DENIED', '" & glbLoginName & "', '" & objCC.theAmount & "', " & glbCustomerID & ",'','','', " & "'" & "ERROR RETURNED FROM AUTHORIZATION WAS: " & SqlLiteralText(CreditAuthDetail.ErrDescr) & "');")
                 Catch ex1cvq As Exception
                 End Try
                 MsgBox("Credit Card Authority Returned This Error: " & CreditAuthDetail.ErrDescr & vbCrLf & vbCrLf & "You may Try Again, " & vbCrLf & vbCrLf & _
@@ -807,18 +810,18 @@ Partial Public Class frmSellPKG
 
                         End If
 
+                        Try
+                            thisCmd.ExecuteNonQuery()
+                        Catch ex3 As Exception
+                            MsgBox("Error UPDATING GiftCardTable...Error was: " & ex3.Message, MsgBoxStyle.Exclamation, "Sorry")
+                        End Try
+
                         dsx.Clear()
                         dsx.Dispose()
                         dsx = Nothing
 
                     End If
                 End If
-
-                Try
-                    thisCmd.ExecuteNonQuery()
-                Catch ex3 As Exception
-                    MsgBox("Error UPDATING GiftCardTable...Error was: " & ex3.Message, MsgBoxStyle.Exclamation, "Sorry")
-                End Try
 
                 gCAmt = GCardAmounts(Imx)
                 Try

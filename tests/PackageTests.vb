@@ -114,6 +114,7 @@ Public Class PackageTests
         Next
         Assert.Equal(2, DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$PKG$A4' AND [TransactionType]='SOLD/EXCHANGE'").Count)
         Assert.Equal(2, DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$PKG$B4' AND [TransactionType]='SOLD_EXCHG' AND [CustomerID]=1").Count)
+        Assert.Equal(2, DbRows(1, "SELECT * FROM [Financials] WHERE [Seat]='$PKG$B4' AND [TransactionType]='SOLD_EXCHG' AND [PriceModel]=1").Count)
         Assert.Equal(4, DbRows(2, "SELECT * FROM [Transactions] WHERE [TransType]='EXCHANGE'").Count)
     End Sub
 
