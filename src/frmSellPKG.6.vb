@@ -615,6 +615,8 @@ Partial Public Class frmSellPKG
                     otherdata.Clear()
                     otherdata.Dispose()
                     otherdata = Nothing
+                Else
+                    Continue For
                 End If
                 Dim theCategory = theCharts(x)
                 ' The text after the first "_" in a chart name picks its PriceModels_ table.
