@@ -233,6 +233,7 @@ Partial Public Class frmSellPKG
 
             ' Package prices are summed across all charts of the package, one chart at a time.
             For a = 1 To theChartMAX
+                PM = 0
                 dsPricing = New DataSet
 
                 dsPricing = theDBClass.getDatasetSubset(1, "SELECT * FROM [" & theCharts(a) & "] WHERE [Seats]='" & Replace(ctlImage(whichSeat).RC, "'", "''") & "'", "")
@@ -240,8 +241,7 @@ Partial Public Class frmSellPKG
                     MsgBox("There was an error retrieving the theCHARTS(): " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Exit Sub
                 End If
-                ' When a chart has no row for this seat, PM keeps the model of the previous chart,
-                ' or 0 on the first.
+                ' When a chart has no row for this seat, PM stays 0.
                 If dsPricing IsNot Nothing AndAlso dsPricing.Tables(0).Rows.Count <> 0 Then
                     PM = dsPricing.Tables(0).Rows(0)("PriceModel")
                     currentPrModel = PM
@@ -289,7 +289,7 @@ Partial Public Class frmSellPKG
 
         'do NOT allow HOLDCHANGE if not running project THEATERS license
         If canSellHRC = True Then PRList.Items.Add("R - Reserved" & Space(100) & "|" & -97)
-        PRList.SelectedIndex = 0
+        If PRList.Items.Count > 0 Then PRList.SelectedIndex = 0
         PRList.Focus()
 
     End Sub
@@ -381,6 +381,13 @@ Partial Public Class frmSellPKG
                     Return TheOriginalCat
                 End If
                 If ds IsNot Nothing AndAlso ds.Tables(0).Rows.Count > 0 AndAlso ds.Tables(0).Rows(0)("PurchCategory") <> "0" Then
+                    For a = 1 To b - 1
+                        dCmd.CommandText = "UPDATE [" & theCharts(a) & "] SET [PurchCategory]=0 WHERE [KnownAs]=?"
+                        Try
+                            dCmd.ExecuteNonQuery()
+                        Catch ex As Exception
+                        End Try
+                    Next a
                     Return TheOriginalCat
                 End If
             End If
@@ -472,6 +479,7 @@ Partial Public Class frmSellPKG
         Next b
 
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
 #Region "Compatibility with THEATERS that did NOT upgrade"
