@@ -225,6 +225,7 @@ Partial Public Class frmSellPKG
                             ctlImage(whichSeat).Tag = "N" & "0"
                             clearTemporaryHold(whichSeat, 0)
                             numberOfTargets = numberOfTargets + 1
+                            ExchangeButn.Enabled = False
                             TheBigList.Items.RemoveAt(x)
                             endPaint()
                             Me.Refresh()
@@ -315,6 +316,7 @@ Partial Public Class frmSellPKG
                             If arreceived(3) = whichSeat Then
                                 'SOLLERA 34 - Change Pricing Model ID
                                 PaintSeat(whichSeat, lSoldIMG(Val(arreceived(2))))
+                                k = 1
                             End If
                         Next x
 
@@ -410,7 +412,7 @@ Partial Public Class frmSellPKG
                             LNameText.Text = "(Fast Sale)"
                             FNameText.Text = ""
                             SubscrChk.Checked = False
-                        Else
+                        ElseIf ctlImage(whichSeat).CustomerID <> 0 Then
                             LNameText.Text = thisDataSet.Tables(0).Rows(0).Item("LastName")
                             FNameText.Text = thisDataSet.Tables(0).Rows(0).Item("FirstName")
                             SubscrChk.Checked = thisDataSet.Tables(0).Rows(0).Item("Subscriber")
@@ -631,7 +633,7 @@ Partial Public Class frmSellPKG
                             ' it is not checked again.
                             If i <> lastSelected Then
                                 'SOLLERA 22 - changes for Temporary Hold system, for multi-pickup seats
-                                If Not CheckSetTemporaryHold(i) Then
+                                If messedFlag = 0 AndAlso Not CheckSetTemporaryHold(i) Then
                                     ' After the first hold is refused, messedFlag stays 1 and no
                                     ' later seat in the block is painted or added.
                                     If messedFlag = 0 And i <> lastSelected Then
