@@ -130,6 +130,7 @@ Partial Public Class frmSellPKG
                     Dim tmpTotal As Decimal = New Decimal(Val(List1.Items(i).ToString)) 'look at this price entry
                     TheAmountDue = Decimal.Subtract(TheAmountDue, tmpTotal)
                     AmountDueLbl.Text = "Amount Due: " & Format(TheAmountDue, "currency")
+                    List1.Items.RemoveAt(i)
                 End If
             Next
             Me.Refresh()
@@ -227,7 +228,8 @@ Partial Public Class frmSellPKG
                         Try
                             tixCommand.ExecuteNonQuery()
                         Catch ex As Exception
-
+                            MsgBox("There was an error updating the chart: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+                            Exit Sub
                         End Try
                         'Use the financials back date to find the original sale date of this ticket...
                         'we are matching a SOLD ticket
@@ -253,7 +255,8 @@ Partial Public Class frmSellPKG
                             Try
                                 tixCommand.ExecuteNonQuery()
                             Catch ex As Exception
-
+                                MsgBox("There was an error updating the FINANCIALs: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+                                Exit Sub
                             End Try
                             theFinds.Clear()
                             theFinds.Dispose()
