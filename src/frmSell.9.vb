@@ -162,6 +162,7 @@ Partial Public Class frmSell
                             End If
                         Else
                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                 customerAddressMerge = oneTransactionDT.Tables(0).Rows(0).Item("MCity") & ", " & oneTransactionDT.Tables(0).Rows(0).Item("MState")
                                 customerZip = IIf(IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MZip")), "", oneTransactionDT.Tables(0).Rows(0).Item("MZip"))
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -304,6 +305,7 @@ Partial Public Class frmSell
                                     End If
                                 Else
                                     If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                        customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                         customerAddressMerge = oneTransactionDT.Tables(0).Rows(0).Item("MCity") & ", " & oneTransactionDT.Tables(0).Rows(0).Item("MState")
                                         customerZip = IIf(IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MZip")), "", oneTransactionDT.Tables(0).Rows(0).Item("MZip"))
                                         If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -395,6 +397,7 @@ Partial Public Class frmSell
                                             End If
                                         Else
                                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                                customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                                 customerAddressMerge = oneTransactionDT.Tables(0).Rows(0).Item("MCity") & ", " & oneTransactionDT.Tables(0).Rows(0).Item("MState")
                                                 customerZip = IIf(IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MZip")), "", oneTransactionDT.Tables(0).Rows(0).Item("MZip"))
                                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -772,7 +775,7 @@ Partial Public Class frmSell
                                         ' giving row "AA" and seat "12".
                                         seatLoc = SCName.Length - 1
 
-                                        While IsNumeric(SCName.Substring(seatLoc, 1))
+                                        While seatLoc >= 0 AndAlso IsNumeric(SCName.Substring(seatLoc, 1))
                                             seatLoc = seatLoc - 1
                                         End While
                                         seatLoc = seatLoc + 1
@@ -845,7 +848,7 @@ Partial Public Class frmSell
                                     If SCName.Length > 17 Then
                                         obsIDX = SCName.Trim.LastIndexOf(" ")
                                         If obsIDX > 16 Then
-                                            SCName = SCName.Substring(17) & " " & SCName.Substring(SCName.Length - 2)
+                                            SCName = SCName.Substring(0, 17) & " " & SCName.Substring(SCName.Length - 2)
                                         End If
                                     End If
                                 Case 11 ' "Zip"
@@ -1094,6 +1097,7 @@ Partial Public Class frmSell
                                 End If
                             Else
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                    customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                     customerAddressMerge = oneTransactionDT.Tables(0).Rows(0).Item("MCity") & ", " & oneTransactionDT.Tables(0).Rows(0).Item("MState")
                                     customerZip = oneTransactionDT.Tables(0).Rows(0).Item("MZip")
                                     If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -1181,6 +1185,7 @@ Partial Public Class frmSell
                                 End If
                             Else
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
+                                    customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                     customerAddressMerge = oneTransactionDT.Tables(0).Rows(0).Item("MCity") & ", " & oneTransactionDT.Tables(0).Rows(0).Item("MState")
                                     customerZip = oneTransactionDT.Tables(0).Rows(0).Item("MZip")
                                     If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine2")) Then
@@ -1264,7 +1269,7 @@ Partial Public Class frmSell
                                     If Len(SCName) > 17 Then
                                         obsIDX = SCName.Trim.LastIndexOf(" ")
                                         If obsIDX > 16 Then
-                                            SCName = SCName.Substring(17) & " " & SCName.Substring(SCName.Length - 2)
+                                            SCName = SCName.Substring(0, 17) & " " & SCName.Substring(SCName.Length - 2)
                                         End If
                                     End If
                                 Case 11 ' "Zip"
