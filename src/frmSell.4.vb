@@ -252,6 +252,7 @@ Partial Public Class frmSell
     End Sub
 
     Public Sub startPaint()
+        If lGraphics IsNot Nothing Then lGraphics.Dispose()
         Try
             ' On the first call lBitmap is Nothing and the exception is swallowed. Each call
             ' starts a blank canvas, so callers must redraw every seat they want shown.
@@ -266,6 +267,7 @@ Partial Public Class frmSell
 
     Public Sub AddToImage()
         ' Draws onto the image already shown instead of a fresh canvas.
+        If lGraphics IsNot Nothing Then lGraphics.Dispose()
         lGraphics = Graphics.FromImage(mainPicture.Image)
     End Sub
 
