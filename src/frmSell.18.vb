@@ -153,9 +153,10 @@ Partial Public Class frmSell
                             End If
                             theArr = theDS2.Tables(0).Rows(b).Item("TotalForSale").ToString.Split("|")
                             theDS = New DataSet()
-                            ' The show name plus the suffix _1 must match a TheShows row, since
-                            ' row 0 of the result is read below without a count check.
+                            ' The show name plus the suffix _1 must match a TheShows row; a row
+                            ' with no match is skipped.
                             theDS = theDBClass.getDatasetSubset(1, "Select ShowID from [TheShows] where [TheShows] = '" & theDS2.Tables(0).Rows(b).Item("Show").ToString.Replace("'", "''") & "_" & "1'", "")
+                            If theDS Is Nothing OrElse theDS.Tables.Count = 0 OrElse theDS.Tables(0).Rows.Count = 0 Then Continue For
                             ' Ticket entry, twelve pipe-separated fields: ServiceCharge,
                             ' FullShowName, Show, Performance, Seat, AmountThisSeat, PriceCode,
                             ' CustomerID, the TotalForSale field, timestamp with seconds forced to
@@ -175,14 +176,17 @@ Partial Public Class frmSell
             whereStr = whereStr & " ORDER BY [CustomerID]"
             Try
                 ' Starting from a fresh copy of the template means rows from an earlier run never
-                ' reach this print. Delete and copy failures are ignored; a missing file shows up
-                ' at the connect step.
+                ' reach this print. A delete error is ignored, and a copy error stops the print
+                ' with a message.
                 File.Delete(Application.StartupPath & "\Reports\Report.mdb")
             Catch ex As Exception
             End Try
             Try
                 File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
             Catch ex As Exception
+                MsgBox("There was an error creating the REPORT MDB: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+                Me.Cursor = Cursors.Default
+                Exit Sub
             End Try
             ' One command object is reused for every insert, with its text and connection set each
             ' time.
@@ -332,6 +336,7 @@ Partial Public Class frmSell
                             lastFund = theDS2.Tables(0).Rows(b).Item("FullShowName").ToString.Substring(3)
                             lastFund = lastFund.Substring(0, lastFund.LastIndexOf("_"))
                             theDS = theDBClass.getDatasetSubset(1, "Select ShowID from [TheShows] where [TheShows] = '" & lastFund.Replace("'", "''") & "_" & "1'", "")
+                            If theDS Is Nothing OrElse theDS.Tables.Count = 0 OrElse theDS.Tables(0).Rows.Count = 0 Then Continue For
                             ' Same entry layout as the direct ticket list, stored in Field3 with
                             ' the customer name in Field1.
                             sqlStr = "INSERT INTO [Fields] ([Field1],  [Field3]) VALUES ('" & thisName.Replace("'", "''") & "', '"
