@@ -613,11 +613,10 @@ Partial Public Class frmSellPKG
                                         ' everything before it is the row. For example,
                                         ' "$PKG$AA12" leaves "AA12", so GSectionID ends at 2,
                                         ' giving row "AA" and seat "12". An empty label, or one
-                                        ' made only of digits, drives the index below zero and
-                                        ' Substring throws.
+                                        ' made only of digits, gives an empty row.
                                         GSectionID = Len(GFieldString) - 1
 
-                                        Do While IsNumeric(GFieldString.Substring(GSectionID, 1))
+                                        Do While GSectionID >= 0 AndAlso IsNumeric(GFieldString.Substring(GSectionID, 1))
                                             GSectionID = GSectionID - 1
                                         Loop
                                         GSectionID = GSectionID + 1
@@ -704,7 +703,7 @@ Partial Public Class frmSellPKG
                                     If GFieldString.Length > 17 Then
                                         gFoundPos = GFieldString.Trim.LastIndexOf(" ")
                                         If gFoundPos > 16 Then
-                                            GFieldString = GFieldString.Substring(17) & " " & GFieldString.Substring(GFieldString.Length - 2)
+                                            GFieldString = GFieldString.Substring(0, 17) & " " & GFieldString.Substring(GFieldString.Length - 2)
                                         End If
                                     End If
 
@@ -954,7 +953,7 @@ NextPerf:
                                 If GFieldString.Length > 17 Then
                                     gFoundPos = GFieldString.Trim.LastIndexOf(" ")
                                     If gFoundPos > 16 Then
-                                        GFieldString = GFieldString.Substring(17) & " " & GFieldString.Substring(GFieldString.Length - 2)
+                                        GFieldString = GFieldString.Substring(0, 17) & " " & GFieldString.Substring(GFieldString.Length - 2)
                                     End If
                                 End If
 
