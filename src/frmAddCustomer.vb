@@ -33,32 +33,32 @@ Public Class frmAddCustomer
         End If
         If (Not MyDataset Is Nothing) Then
             If (MyDataset.Tables(0).Rows.Count <> 0) Then
-                If (MyDataset.Tables(0).Rows(0)("Group1Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group1Text").ToString <> "") Then
                     Me.GrpChk1.Text = CStr(MyDataset.Tables(0).Rows(0)("Group1Text"))
                     Me.GrpChk1.Visible = True
                     Me.GrpChk1.Checked = False
                 End If
-                If (MyDataset.Tables(0).Rows(0)("Group2Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group2Text").ToString <> "") Then
                     Me.GrpChk2.Text = CStr(MyDataset.Tables(0).Rows(0)("Group2Text"))
                     Me.GrpChk2.Visible = True
                     Me.GrpChk2.Checked = False
                 End If
-                If (MyDataset.Tables(0).Rows(0)("Group3Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group3Text").ToString <> "") Then
                     Me.GrpChk3.Text = CStr(MyDataset.Tables(0).Rows(0)("Group3Text"))
                     Me.GrpChk3.Visible = True
                     Me.GrpChk3.Checked = False
                 End If
-                If (MyDataset.Tables(0).Rows(0)("Group4Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group4Text").ToString <> "") Then
                     Me.GrpChk4.Text = CStr(MyDataset.Tables(0).Rows(0)("Group4Text"))
                     Me.GrpChk4.Visible = True
                     Me.GrpChk4.Checked = False
                 End If
-                If (MyDataset.Tables(0).Rows(0)("Group5Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group5Text").ToString <> "") Then
                     Me.GrpChk5.Text = CStr(MyDataset.Tables(0).Rows(0)("Group5Text"))
                     Me.GrpChk5.Visible = True
                     Me.GrpChk5.Checked = False
                 End If
-                If (MyDataset.Tables(0).Rows(0)("Group6Text") <> "") Then
+                If (MyDataset.Tables(0).Rows(0)("Group6Text").ToString <> "") Then
                     Me.GrpChk6.Text = CStr(MyDataset.Tables(0).Rows(0)("Group6Text"))
                     Me.GrpChk6.Visible = True
                     Me.GrpChk6.Checked = False
