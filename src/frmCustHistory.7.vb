@@ -84,9 +84,8 @@ Partial Public Class frmCustHistory
         End If
 
         ' Find out if this Manager Level requires a password to do refunds...
-        If LoginLevel = 0 Then
+        If LoginLevel <> 1 Then
             gAdminPword = ""
-            LoginLevel = 0
             interveningPW = New frmPassword
             interveningPW.ShowDialog()
             If gAdminPword = "USER" Then
@@ -246,7 +245,7 @@ Partial Public Class frmCustHistory
             Crdt.setFName = Infotext1.Text
             If (Not IsNumeric(Infotext2.Text.Substring(0, 1))) AndAlso ((Infotext2.Text.ToUpper.IndexOf("PO") = -1) And (Infotext2.Text.ToUpper.IndexOf("P O") = -1) And (Infotext2.Text.ToUpper.IndexOf("P.O.") = -1)) Then
                 If Infotext3.Text <> "" Then
-                    If (Not IsNumeric(Infotext3.Text.Substring(0, Infotext3.Text.IndexOf(" ")))) AndAlso ((Infotext3.Text.ToUpper.IndexOf("PO") = -1) And (Infotext3.Text.ToUpper.IndexOf("P O") = -1) And (Infotext3.Text.ToUpper.IndexOf("P.O.") = -1)) Then
+                    If (Not IsNumeric(Infotext3.Text.Split(" "c)(0))) AndAlso ((Infotext3.Text.ToUpper.IndexOf("PO") = -1) And (Infotext3.Text.ToUpper.IndexOf("P O") = -1) And (Infotext3.Text.ToUpper.IndexOf("P.O.") = -1)) Then
                         MsgBox("The Address Line seems improperly entered (no street number or PO Box?)", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Sorry")
                         Infotext3.Focus()
                         Exit Sub
