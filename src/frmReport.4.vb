@@ -84,7 +84,7 @@ Partial Public Class frmReport
                 If UseAllCheck.Checked = True Then
                     ds = theDBClass.getDatasetSubset(1, "SELECT Internet, TimeStamp FROM [Financials] where ([TransactionType]= " & "'" & "SALEWIDE" & "'" & ") order by [Timestamp]", "")
                 Else
-                    ds = theDBClass.getDatasetSubset(1, "SELECT  Internet, TimeStamp FROM [Financials] where ([TransactionType]= " & "'" & "SALEWIDE" & "'" & " and [Timestamp]  between #" & gStartDate & "# and #" & gEndDate & "#) order by [Timestamp]", "")
+                    ds = theDBClass.getDatasetSubset(1, "SELECT  Internet, TimeStamp FROM [Financials] where ([TransactionType]= " & "'" & "SALEWIDE" & "'" & " and [Timestamp]  between #" & JetDate(gStartDate) & "# and #" & JetDate(gEndDate) & "#) order by [Timestamp]", "")
                 End If
                 ' A single database error stops the whole report, and counts already gathered from
                 ' earlier projects are dropped.
@@ -183,7 +183,7 @@ Partial Public Class frmReport
             Else
                 ' In range mode a NULL LastSaleDate fails the NOT BETWEEN test, so customers who
                 ' never bought appear only when UseAllCheck is checked.
-                ds = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] where ([Deleted]=False and [LastSaleDate]  not between #" & gStartDate & "# and #" & gEndDate & "#)", "")
+                ds = theDBClass.getDatasetSubset(0, "SELECT * FROM [theCustomers] where ([Deleted]=False and [LastSaleDate]  not between #" & JetDate(gStartDate) & "# and #" & JetDate(gEndDate) & "#)", "")
             End If
 
             If theDBClass.DBErrorString <> "" Then
