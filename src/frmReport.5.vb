@@ -104,7 +104,7 @@ Partial Public Class frmReport
                 theData = New DataSet
                 ' Only package sales count here: PurchCategory 9, KnownAs containing "$PKG$",
                 ' within the date range and for this package.
-                theData = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & theSl & "_" & theID & "] WHERE ([DateSold]>= #" & Me.gStartDate & "# and [DateSold]<= #" & Me.gEndDate & "#) and [PkgID]=" & thePackageID & " and [PurchCategory]=9 and [KnownAs] LIKE '%$PKG$%'", "")
+                theData = theDBClass.getDatasetSubset(1, "SELECT * FROM [SC_" & theSl & "_" & theID & "] WHERE ([DateSold]>= #" & JetDate(Me.gStartDate) & "# and [DateSold]<= #" & JetDate(Me.gEndDate) & "#) and [PkgID]=" & thePackageID & " and [PurchCategory]=9 and [KnownAs] LIKE '%$PKG$%'", "")
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the SC_SHOWs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                     Cursor = Cursors.Default
@@ -138,7 +138,7 @@ Partial Public Class frmReport
             Next
 
             theData = New DataSet
-            theData = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] Where ([Timestamp]>= #" & Me.gStartDate & "# and [Timestamp]<= #" & Me.gEndDate & "#) and Seat like '%$OTF$%'", "")
+            theData = theDBClass.getDatasetSubset(1, "SELECT * FROM [Financials] Where ([Timestamp]>= #" & JetDate(Me.gStartDate) & "# and [Timestamp]<= #" & JetDate(Me.gEndDate) & "#) and Seat like '%$OTF$%'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the OTF PACKAGE Seats: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Cursor = Cursors.Default
