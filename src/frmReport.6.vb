@@ -33,7 +33,7 @@ Partial Public Class frmReport
         Try
             ' The report database is rebuilt from the template on every run so the Fields table
             ' starts empty. A failed delete is ignored because the copy below overwrites the file
-            ' anyway.
+            ' anyway, and a failed copy stops the report.
             System.IO.File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch ex As Exception
 
@@ -42,7 +42,9 @@ Partial Public Class frmReport
         Try
             System.IO.File.Copy(driveMap & "\MT_DBases" & "\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch ex As Exception
-
+            MsgBox("There was an error preparing the REPORT database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Exit Sub
         End Try
 
         Dim tCommand As New OleDbCommand
@@ -63,8 +65,8 @@ Partial Public Class frmReport
         ' Both ends of the date range are inclusive. Sales whose amounts are all zero are
         ' excluded.
         theDS = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [AmountThisSeat], [Timestamp], [PurchCategory], [CustomerID], [CheckNumber], [CreditCardNumber] " & _
-                                         " FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & _
-                                         "# and [Timestamp]<= #" & gEndDate & "#) " & _
+                                         " FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & _
+                                         "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) " & _
                                          " and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
@@ -180,9 +182,9 @@ Partial Public Class frmReport
                 tCommand.Parameters.Clear()
                 tCommand.Parameters.AddWithValue("@Field1", OutStr)
                 tCommand.Parameters.AddWithValue("@Field3", OtherInfo)
-                ' Field10 is text in month-first form. Ordering by it sorts by month and day
-                ' before year, and Field1 breaks ties by buyer name.
-                tCommand.Parameters.AddWithValue("@Field10", Format(tempTime, "MM/dd/yyyy HH:mm:ss"))
+                ' Field10 is text in year-first form. Ordering by it sorts by date and time,
+                ' and Field1 breaks ties by buyer name.
+                tCommand.Parameters.AddWithValue("@Field10", Format(tempTime, "yyyy/MM/dd HH:mm:ss"))
                 ' If an insert fails, that sale is left out of the listing but is still included
                 ' in the grand totals.
                 Try
