@@ -39,7 +39,7 @@ Partial Public Class frmReport
         '*****************************************************
         Try
             ' Report.mdb is replaced by a fresh copy of the template, so each run starts with an
-            ' empty [Fields] table. Errors from the delete and the copy are ignored.
+            ' empty [Fields] table. A failed delete is ignored, and a failed copy stops the report.
             File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch ex As Exception
         End Try
@@ -47,6 +47,9 @@ Partial Public Class frmReport
         Try
             File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch ex As Exception
+            MsgBox("There was an error preparing the REPORT database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
         FieldCmd = New OleDbCommand
@@ -252,10 +255,11 @@ Partial Public Class frmReport
                             End If
                         Next
                     End If
-                    ' Report.mdb is emptied again by recopying the template. The connection is
+                    ' Report.mdb is emptied again by recopying the template. The connections are
                     ' closed first, and FieldCmd is rebound to the new connection, because the old
-                    ' one is closed.
+                    ' one is closed. A failed copy stops the report.
                     theDBClass.CloseGlbDB()
+                    theDBClass.CloseRPTDB()
                     Try
                         File.Delete(Application.StartupPath & "\Reports\Report.mdb")
                     Catch ex As Exception
@@ -264,6 +268,9 @@ Partial Public Class frmReport
                     Try
                         File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
                     Catch ex As Exception
+                        MsgBox("There was an error preparing the REPORT database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
                     End Try
 
                     theDBClass.ArchDBConnect(Application.StartupPath & "\Reports\Report.mdb")
