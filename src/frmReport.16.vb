@@ -70,14 +70,17 @@ Partial Public Class frmReport
         Dim theTableName As String
         Try
             ' Each run starts from a fresh copy of MT_Report.mdb, so rows from the previous run
-            ' are not carried over. A missing file on delete is ignored, and the copy overwrites
-            ' any leftover file.
+            ' are not carried over. A missing file on delete is ignored, the copy overwrites any
+            ' leftover file, and a failed copy stops the report.
             IO.File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch excError As Exception
         End Try
         Try
             IO.File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
         Catch excError As Exception
+            MsgBox("There was an error preparing the REPORT database: " & excError.Message, MsgBoxStyle.Information, "Sorry")
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
         strForSale = ""
         If isInternet Then
@@ -93,7 +96,7 @@ Partial Public Class frmReport
         Dim transType As String = ""
 
         'Start with Credit card receipts:
-        thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [theID], [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType] <> 'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]<>'0|0|0' and [CreditCardNumber]<>''" & strForSale & " ORDER BY CustomerID", "")
+        thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [theID], [Internet], [Memo], [TotalForSale], [CustomerID] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType] LIKE 'SOLD%' and [TransactionType] <> 'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]<>'0|0|0' and [CreditCardNumber]<>''" & strForSale & " ORDER BY CustomerID", "")
         ' Any query error ends the report at this point with only a message, and no preview is
         ' shown.
         If theDBClass.DBErrorString <> "" Then
@@ -121,7 +124,7 @@ Partial Public Class frmReport
                         thisDataset = New DataSet
                         ' Jet SQL needs dates between # marks and single quotes doubled inside
                         ' string literals. Both date bounds are inclusive.
-                        thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [TransactionType] FROM [Financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                        thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Timestamp], [TransactionType] FROM [Financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                             Me.Cursor = Cursors.Default
@@ -217,7 +220,7 @@ Partial Public Class frmReport
                             thisDataset = New DataSet
                             ' SOLD/REFUND is also excluded here, unlike the batch queries above.
                             ' The card number and PNRef come from the first seat row only.
-                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [Show], [Performance], [Seat], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD/REFUND') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Performance], [Seat]", "")
+                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [Show], [Performance], [Seat], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType] LIKE 'SOLD%' and [TransactionType]<>'SOLD_EXCHG' and [TransactionType]<>'SOLD/EXCHG2' and [TransactionType]<>'SOLD/REFUND') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "' ORDER BY [Show], [Performance], [Seat]", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                                 Me.Cursor = Cursors.Default
@@ -317,7 +320,7 @@ Partial Public Class frmReport
                                     ' The final read orders by Field10 and then Field1, so this
                                     ' formatted string decides where the row appears in the
                                     ' printout.
-                                    cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "MM/dd/yyyy HH:mm:ss"))
+                                    cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "yyyy/MM/dd HH:mm:ss"))
                                     Try
                                         ' Insert errors are ignored. totalNet and totalByCard were
                                         ' already updated before this point.
@@ -342,7 +345,7 @@ Partial Public Class frmReport
             '====================
             'GIFT CERT section:
             thisDataset = New DataSet
-            thisDataset = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [CustomerID], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and [TransactionType]='SOLD_GC'", "")
+            thisDataset = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [CustomerID], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and [TransactionType]='SOLD_GC'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -466,7 +469,7 @@ Partial Public Class frmReport
                             cmdSQL.CommandText = strAddr
                             cmdSQL.Parameters.AddWithValue("@Field1", strTemp)
                             cmdSQL.Parameters.AddWithValue("@Field3", Cust)
-                            cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "MM/dd/yyyy HH:mm:ss"))
+                            cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "yyyy/MM/dd HH:mm:ss"))
                             Try
                                 cmdSQL.ExecuteNonQuery()
                             Catch excError As Exception
@@ -480,7 +483,7 @@ Partial Public Class frmReport
             'Refunded GC sales -- 56:
             totGrossGCsales = 0
             thisDataset = New DataSet
-            thisDataset = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [CustomerID], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='REFUND' and [PurchCategory]=56", "")
+            thisDataset = theDBClass.getDatasetSubset(0, "SELECT distinct [TotalForSale], [CustomerID], [Timestamp], [memo], [CreditCardNumber] FROM [GCfinancials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='REFUND' and [PurchCategory]=56", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the GC_FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -570,7 +573,7 @@ Partial Public Class frmReport
                             cmdSQL.CommandText = strAddr
                             cmdSQL.Parameters.AddWithValue("@Field1", strTemp)
                             cmdSQL.Parameters.AddWithValue("@Field3", Cust)
-                            cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "MM/dd/yyyy HH:mm:ss"))
+                            cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "yyyy/MM/dd HH:mm:ss"))
                             Try
                                 cmdSQL.ExecuteNonQuery()
                             Catch excError As Exception
@@ -582,7 +585,7 @@ Partial Public Class frmReport
 
             'Merchandise:
             thisDataset = New DataSet
-            thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [Timestamp], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
+            thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Memo], [TotalForSale], [Timestamp], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='MERCH' and [TotalForSale]<>'0|0|0'", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the MERCHANDISE SALES: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -684,7 +687,7 @@ Partial Public Class frmReport
                         cmdSQL.Parameters.AddWithValue("@Field1", strTemp)
                         cmdSQL.Parameters.AddWithValue("@Field3", Cust)
                         cmdSQL.Parameters.AddWithValue("@Field4", sTemp)
-                        cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "MM/dd/yyyy HH:mm:ss"))
+                        cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CDate(strCardNumber), "yyyy/MM/dd HH:mm:ss"))
                         Try
                             cmdSQL.ExecuteNonQuery()
 
@@ -702,7 +705,7 @@ MakeSkateAnother:
 
             'REFUNDs And negative credits
             thisDataset = New DataSet
-            thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Seat], [show], [Performance], [Memo], [CustomerID], [AmountThisSeat], [TotalForSale], [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]<>'0|0|0' and [CreditCardNumber]<>''", "")
+            thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Seat], [show], [Performance], [Memo], [CustomerID], [AmountThisSeat], [TotalForSale], [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]<>'0|0|0' and [CreditCardNumber]<>''", "")
             If theDBClass.DBErrorString <> "" Then
                 MsgBox("There was an error retrieving the REFUNDS: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                 Me.Cursor = Cursors.Default
@@ -720,7 +723,7 @@ MakeSkateAnother:
                         ' Takes the Timestamp of the first REFUND or CREDIT row with the same
                         ' TotalForSale and Memo. It becomes the Sale Date cell and the Field10
                         ' sort key.
-                        thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Timestamp] FROM [Financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#) and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                        thisDataset = theDBClass.getDatasetSubset(1, "SELECT [Timestamp] FROM [Financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#) and ([TransactionType]='REFUND' or [TransactionType]='CREDIT') and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the FINANCIALs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                             Me.Cursor = Cursors.Default
@@ -830,7 +833,7 @@ MakeSkateAnother:
                         ' decides the detail text.
                         If tempDataSet.Tables(0).Rows(intRecords).Item("TransactionType") = "REFUND" Then
                             'Get all seats in this multi-seat (multiple refunds or sold & refunded) refund:
-                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [Seat], [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='REFUND' and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "' and [Seat]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Seat").ToString.Replace("'", "''") & "'", "")
+                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [Seat], [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='REFUND' and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "' and [Seat]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Seat").ToString.Replace("'", "''") & "'", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALS: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                                 Me.Cursor = Cursors.Default
@@ -839,7 +842,7 @@ MakeSkateAnother:
                             End If
                         Else
                             'Get all seats in this multi-seat credit:
-                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & gStartDate & "# and [Timestamp]<= #" & gEndDate & "#)  and [TransactionType]='CREDIT' and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
+                            thisDataset = theDBClass.getDatasetSubset(1, "SELECT distinct [TransactionType], [CreditCardNumber], [PNRef] FROM [financials] WHERE ([Timestamp]>= #" & JetDate(gStartDate) & "# and [Timestamp]<= #" & JetDate(gEndDate) & "#)  and [TransactionType]='CREDIT' and [TotalForSale]='" & tempDataSet.Tables(0).Rows(intRecords).Item("TotalForSale").ToString.Replace("'", "''") & "' and [Memo]='" & tempDataSet.Tables(0).Rows(intRecords).Item("Memo").ToString.Replace("'", "''") & "'", "")
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the FINANCIALS: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                                 Me.Cursor = Cursors.Default
@@ -872,7 +875,7 @@ MakeSkateAnother:
                         cmdSQL.Parameters.AddWithValue("@Field1", strTemp)
                         cmdSQL.Parameters.AddWithValue("@Field3", Cust)
                         cmdSQL.Parameters.AddWithValue("@Field4", sTemp)
-                        cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CType(strCardNumber, Date), "MM/dd/yyyy HH:mm:ss"))
+                        cmdSQL.Parameters.AddWithValue("@Field10", Microsoft.VisualBasic.Format(CType(strCardNumber, Date), "yyyy/MM/dd HH:mm:ss"))
                         Try
                             cmdSQL.ExecuteNonQuery()
                         Catch excError As Exception
