@@ -27,7 +27,7 @@ Partial Public Class frmReport
 
         ' The report file is replaced by a copy of MT_Report.mdb on each run instead of having
         ' Fields cleared, so rows from an earlier run are not carried over. A failed delete is
-        ' ignored, and Copy overwrites in any case.
+        ' ignored, Copy overwrites in any case, and a failed copy stops the report.
         Try
             System.IO.File.Delete(Application.StartupPath & "\Reports\Report.mdb")
         Catch ex As Exception
@@ -37,6 +37,8 @@ Partial Public Class frmReport
             System.IO.File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
 
         Catch ex As Exception
+            MsgBox("There was an error preparing the REPORT database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+            Exit Sub
         End Try
 
         cmd = New OleDbCommand
@@ -424,12 +426,14 @@ Partial Public Class frmReport
                             tperf = ArchDSSC_SHOW.Tables(0).Rows(dsi)("Performances")
 
                             ' The report file is rebuilt for every performance so that Fields
-                            ' holds only this performance's customers. The connection is closed
+                            ' holds only this performance's customers. The connections are closed
                             ' first so the file is not held open while it is deleted and copied.
                             ' The close is wrapped because on later passes the connection was
-                            ' already closed before the previous pass read its rows.
+                            ' already closed before the previous pass read its rows. A failed
+                            ' copy stops the report.
                             Try
                                 CloseGlbDB()
+                                CloseRPTDB()
                             Catch ex As Exception
                             End Try
 
@@ -441,6 +445,9 @@ Partial Public Class frmReport
                             Try
                                 System.IO.File.Copy(driveMap & "\MT_DBases\MT_Report.mdb", Application.StartupPath & "\Reports\Report.mdb", True)
                             Catch ex As Exception
+                                MsgBox("There was an error preparing the REPORT database: " & ex.Message, MsgBoxStyle.Information, "Sorry")
+                                Me.Cursor = Cursors.Default
+                                Exit Sub
                             End Try
 
                             ArchDBConnect(Application.StartupPath & "\Reports\Report.mdb")
