@@ -65,7 +65,7 @@ Partial Public Class frmCustHistory
         Command.Connection = theDBClass.CustomerDBConn
         ' The balance and transaction type are written as the literal '0'. MemoField joins date
         ' and time parts without padding, so its length varies.
-        Command.CommandText = "INSERT INTO [GiftCardsTbl] ([CustomerID], [GiftCardID], [GiftCardAmount], [LastTransactionDate], [LastTransactionType], [SoldInProject], [MemoField]) VALUES (?, ?, '" & "0', #" & CDate(Now) & "#, '" & 0 & "', ?, '" & Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now) & "')"
+        Command.CommandText = "INSERT INTO [GiftCardsTbl] ([CustomerID], [GiftCardID], [GiftCardAmount], [LastTransactionDate], [LastTransactionType], [SoldInProject], [MemoField]) VALUES (?, ?, '" & "0', #" & JetDate(Now) & "#, '" & 0 & "', ?, '" & Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now) & "')"
         ' OleDb binds parameters by position, so these three must be added in the same order as
         ' the ? marks.
         Command.Parameters.AddWithValue("@CustomerID", glbCustomerID & "_" & NewID)
