@@ -11,10 +11,10 @@ Partial Public Class frmCustHistory
     Private Const AmountOffset As Integer = 157
 
     ''' <summary>
-    ''' Selecting every row first means Button2_Click sees all rows as selected. Afterwards every
+    ''' Selecting every row first means ReprintButn_Click sees all rows as selected. Afterwards every
     ''' row is deselected, so the user's earlier selection is lost, not restored.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintAllButn.Click
+    Private Sub PrintAllButn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintAllButn.Click
 
         Dim intRes As DialogResult
 
@@ -27,13 +27,13 @@ Partial Public Class frmCustHistory
             List1.SetSelected(I, True)
         Next
 
-        Call Button2_Click(sender, e)
+        Call ReprintButn_Click(sender, e)
 
         For I = 0 To List1.Items.Count - 1
             List1.SetSelected(I, False)
         Next
     End Sub
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReprintGiftCard.Click
+    Private Sub ReprintGiftCard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReprintGiftCard.Click
 
         For I As Integer = 0 To List1.SelectedItems.Count - 1
 

@@ -10,7 +10,7 @@ Partial Public Class frmCustHistory
     ''' and its own log row, receipts follow for rbRCPT0 or rbRCPT2, and finally the selection is
     ''' cleared.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReprintButn.Click
+    Private Sub ReprintButn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReprintButn.Click
         Dim cRS, rsPP, aRS As DataSet
         Dim FName, LName, FAddr, FAddr2, TCity, TZip, SeatRow, SeatNum, SoldFor, barCode As String
         Dim SectionName, priceCatName As String

@@ -1192,7 +1192,7 @@ Outahere:
     ''' <summary>
     ''' Toggling the mailing fee waiver recomputes Amount Due.
     ''' </summary>
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MailFeeCheck.CheckedChanged
+    Private Sub MailFeeCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MailFeeCheck.CheckedChanged
         NewAmountText_TextChanged(sender, e)
     End Sub
 

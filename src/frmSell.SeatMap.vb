@@ -392,7 +392,7 @@ Partial Public Class frmSell
         PRList.Focus()
     End Sub
 
-    Private Sub RefreshViewButn_Click(sender As Object, e As EventArgs) Handles RefreshButn.Click
+    Private Sub RefreshButn_Click(sender As Object, e As EventArgs) Handles RefreshButn.Click
         LoadShowSeats()
     End Sub
 
