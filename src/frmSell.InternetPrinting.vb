@@ -270,11 +270,10 @@ skpThis:
                                     If ds.Tables(0).Rows.Count = 0 Then
                                         custName = "{Unknown}"
                                     Else
-                                        ' Receipt keys carry "2" straight after the last name,
-                                        ' unlike ticket keys below, so a customer's receipt and
-                                        ' tickets never share a Field1 value; their relative order
-                                        ' comes only from the ORDER BY [Field1] query at the end.
-                                        custName = ds.Tables(0).Rows(0).Item("LastName") & "2, " & ds.Tables(0).Rows(0).Item("FirstName")
+                                        ' Receipt keys take the same "Last, First" form as the
+                                        ' ticket keys below, so the ORDER BY [Field1] query at the
+                                        ' end keeps a customer's receipt with their tickets.
+                                        custName = ds.Tables(0).Rows(0).Item("LastName") & ", " & ds.Tables(0).Rows(0).Item("FirstName")
                                         ds.Clear()
                                         ds.Dispose()
                                         ds = Nothing

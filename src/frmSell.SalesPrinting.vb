@@ -250,7 +250,7 @@ Partial Public Class frmSell
                                 If theDS Is Nothing OrElse theDS.Tables(0).Rows.Count = 0 Then
                                     thisName = "{Unknown}"
                                 Else
-                                    thisName = theDS.Tables(0).Rows(0).Item("LastName") & "2, " & theDS.Tables(0).Rows(0).Item("FirstName")
+                                    thisName = theDS.Tables(0).Rows(0).Item("LastName") & ", " & theDS.Tables(0).Rows(0).Item("FirstName")
                                     theDS.Clear()
                                     theDS.Dispose()
                                     theDS = Nothing
