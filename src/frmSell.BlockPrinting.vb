@@ -487,8 +487,9 @@ Partial Public Class frmSell
                         oneTransactionDT = New DataSet
                         ' A show's row is keyed by its page name followed by "_1". Its
                         ' ShowTicketTemplateID replaces rptIDX, so seat pages use the show's
-                        ' own layout rather than the envelope template.
-                        oneTransactionDT = theDBClass.getDatasetSubset(1, "SELECT [theShows], [ShowTicketName], [ShowTicketTemplateID] FROM [" & "theShows" & "] WHERE [theShows]='" & Replace(perfPageNbr, "'", "''") & "_1'", "")
+                        ' own layout rather than the envelope template, and its ShowID goes
+                        ' to showIDX for the barcode and the show fields.
+                        oneTransactionDT = theDBClass.getDatasetSubset(1, "SELECT [theShows], [ShowTicketName], [ShowTicketTemplateID], [ShowID] FROM [" & "theShows" & "] WHERE [theShows]='" & Replace(perfPageNbr, "'", "''") & "_1'", "")
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the Show Info: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
                             Exit Sub
@@ -498,6 +499,7 @@ Partial Public Class frmSell
                             If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
 
                                 rptIDX = CInt(oneTransactionDT.Tables(0).Rows(0).Item("ShowTicketTemplateID"))
+                                showIDX = CInt(oneTransactionDT.Tables(0).Rows(0).Item("ShowID"))
 
                                 ShowName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("ShowTicketName"))
 
