@@ -798,6 +798,8 @@ Partial Public Class frmSell
                                             Else
                                                 If poText.IndexOf("Row") = -1 Then
                                                     SCName = poText & SCName
+                                                Else
+                                                    SCName = poText
                                                 End If
                                             End If
                                         Else

@@ -561,6 +561,8 @@ Partial Public Class frmSell
                                                     TheToken = IIf(otfIndex > 0, "*", "") & TheToken.Substring(0, seatIndex) & "            " & TheToken.Substring(seatIndex)
                                                 ElseIf zText.IndexOf("Row") = -1 Then
                                                     TheToken = zText & TheToken
+                                                Else
+                                                    TheToken = zText
                                                 End If
                                             Else
                                                 If useROW_SEAT_Words Then

@@ -634,11 +634,11 @@ Partial Public Class frmSellPKG
                                             Else
                                                 ' GROWCHAR is prepended only when it contains no
                                                 ' "Row". With useROW_SEAT_Words set, the Row/Seat
-                                                ' text built at 534 is not printed and the label
-                                                ' stays as it was; otherwise only "PO: " can be
-                                                ' added.
+                                                ' text built above replaces the label.
                                                 If GROWCHAR.IndexOf("Row") = -1 Then
                                                     GFieldString = GROWCHAR & GFieldString
+                                                Else
+                                                    GFieldString = GROWCHAR
                                                 End If
                                             End If
                                         Else
