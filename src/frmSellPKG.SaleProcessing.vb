@@ -675,7 +675,7 @@ Partial Public Class frmSellPKG
                         End If
                         If Not (dsx Is Nothing) Then
                             If (dsx.Tables(0).Rows.Count <> 0) Then
-                                amts(0) = dsx.Tables(0).Rows(0)("AllocAmount1")
+                                amts(0) = dsx.Tables(0).Rows(0)("AllocAmount" & IIf(HoldAmountPaid2 = 0, 1, HoldAmountPaid2))
                                 dsx.Clear()
                                 dsx.Dispose()
                                 dsx = Nothing

@@ -174,7 +174,7 @@ Partial Public Class frmSellPKG
 
                 If Not (scrTMP Is Nothing) Then
                     If scrTMP.Tables(0).Rows.Count <> 0 Then
-                        gAllocAmount = scrTMP.Tables(0).Rows(0).Item("AllocAmount1")
+                        gAllocAmount = scrTMP.Tables(0).Rows(0).Item("AllocAmount" & IIf(gQty = 0, 1, gQty))
 
                         scrTMP.Clear()
                         scrTMP.Dispose()
