@@ -1515,7 +1515,7 @@ try_to_print_a_mailing_laberl:
 
                                 ' A trailing dash on a ZIP longer than 5 characters is
                                 ' dropped, so "12345-" prints as "12345".
-                                customerZip = oneTransactionDT.Tables(0).Rows(0).Item("MZip")
+                                customerZip = IIf(IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MZip")), "", oneTransactionDT.Tables(0).Rows(0).Item("MZip"))
 
                                 If customerZip.Length > 5 Then
                                     If customerZip.Substring(customerZip.Length - 1, 1) = "-" Then

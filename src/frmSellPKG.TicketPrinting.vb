@@ -1147,14 +1147,14 @@ NextPerf:
                         ' Address lines are spaced 150 twips apart, starting at MFLOffset and
                         ' MFTOffset.
                         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 150
-                        AxViewPro1.Text = scrTMP.Tables(0).Rows(0).Item("MAddLine1")
+                        AxViewPro1.Text = IIf(IsDBNull(scrTMP.Tables(0).Rows(0).Item("MAddLine1")), "", scrTMP.Tables(0).Rows(0).Item("MAddLine1"))
 
                         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 150
                         AxViewPro1.Text = IIf(IsDBNull(scrTMP.Tables(0).Rows(0).Item("MAddLine2")), "", scrTMP.Tables(0).Rows(0).Item("MAddLine2"))
                         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 150
                         AxViewPro1.Text = scrTMP.Tables(0).Rows(0).Item("MCity") & ", " & scrTMP.Tables(0).Rows(0).Item("MState")
                         AxViewPro1.CurrentY = AxViewPro1.CurrentY + 150
-                        GZIP = scrTMP.Tables(0).Rows(0).Item("MZip")
+                        GZIP = IIf(IsDBNull(scrTMP.Tables(0).Rows(0).Item("MZip")), "", scrTMP.Tables(0).Rows(0).Item("MZip"))
                         ' *** drop a trailing dash from the GZIP
                         If GZIP.Length > 5 Then
                             If GZIP.Substring(GZIP.Length - 1, 1) = "-" Then
