@@ -42,8 +42,8 @@ Partial Public Class frmSell
 
     ''' <summary>
     ''' Places a temporary hold by setting PurchCategory to -9. Returns True only when the seat's
-    ''' row exists, its PurchCategory is "0" and the UPDATE succeeds. Any error or missing row
-    ''' returns False.
+    ''' row exists, its PurchCategory is "0" and the UPDATE still finds it free. Any error or
+    ''' missing row returns False.
     ''' </summary>
     Function CheckSetTemporaryHold(ByVal theObjectIndex As Int32) As Boolean
         Dim rs As DataSet
@@ -75,11 +75,20 @@ Partial Public Class frmSell
         If rs.Tables(0).Rows(0).Item("PurchCategory") <> CStr("0") Then
             CheckSetTemporaryHold = False
         Else
-            If theDBClass.doProjectExecute("UPDATE [" & theYear & "] SET [PurchCategory]=" & -9 & " WHERE [Seats]='" & Replace(ctlImage(theObjectIndex).RC, "'", "''") & "'") Then
-                CheckSetTemporaryHold = True
-            Else
+            ' The UPDATE takes the seat only if it is still free, so when another station held it
+            ' since the read no row changes and the seat is refused as held.
+            Dim holdCmd As New OleDb.OleDbCommand("UPDATE [" & theYear & "] SET [PurchCategory]=-9 WHERE [Seats]=? AND [PurchCategory]=0", theDBClass.ProjectDBConn)
+            holdCmd.Parameters.AddWithValue("@Seats", ctlImage(theObjectIndex).RC)
+            Try
+                If holdCmd.ExecuteNonQuery() > 0 Then
+                    CheckSetTemporaryHold = True
+                Else
+                    CheckSetTemporaryHold = False
+                End If
+            Catch ex As Exception
+                theDBClass.DBErrorString = ex.Message
                 CheckSetTemporaryHold = False
-            End If
+            End Try
         End If
         rs.Clear()
         rs.Dispose()

@@ -354,10 +354,17 @@ Partial Public Class frmSellPKG
                     Return TheOriginalCat
                 End If
                 ' -9 marks a temporary hold; clearTemporaryHold later swaps it for the real
-                ' category.
-                dCmd.CommandText = "UPDATE [" & theCharts(b) & "] SET [PurchCategory]=" & -9 & " WHERE [KnownAs]=?"
+                ' category. It is set only if the seat is still free; when another station took it
+                ' since the read, no row changes and the seat is refused as above.
+                dCmd.CommandText = "UPDATE [" & theCharts(b) & "] SET [PurchCategory]=" & -9 & " WHERE [KnownAs]=? AND [PurchCategory]=0"
                 Try
-                    dCmd.ExecuteNonQuery()
+                    If dCmd.ExecuteNonQuery() = 0 Then
+                        For a = 1 To b - 1
+                            dCmd.CommandText = "UPDATE [" & theCharts(a) & "] SET [PurchCategory]=0 WHERE [KnownAs]=?"
+                            dCmd.ExecuteNonQuery()
+                        Next a
+                        Return TheOriginalCat
+                    End If
                 Catch ex As Exception
                 End Try
                 ds.Clear()
