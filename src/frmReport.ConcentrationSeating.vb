@@ -391,7 +391,7 @@ Partial Public Class frmReport
 
                     End If
                 Next c
-                If a <> theResArrayList.Count - 1 Then
+                If .CurrentY > 13680 Then
                     PScroll.Visible = True
                     PScroll.Maximum = PScroll.Maximum + 1
                     .NewPage()
