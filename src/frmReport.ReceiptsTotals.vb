@@ -85,6 +85,8 @@ Partial Public Class frmReport
                     Me.AxViewPro1.NewPage()
                     Me.TopOfPage("Customer Receipts Totals - ALL PROJECTS")
                     Me.AxViewPro1.CurrentY = Me.AxViewPro1.CurrentY + 350
+                    PScroll.Maximum = PScroll.Maximum + 1
+                    PScroll.Visible = True
                 End If
 
                 ' Starting from an empty DataSet means rsFin is not Nothing when the sales query
