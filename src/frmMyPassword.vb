@@ -18,6 +18,11 @@ Public Class frmMyPassword
             newPWordAgain.Focus()
             Exit Sub
         End If
+        If Not theDBClass.decodePassword(glbLoginName, oldPWord.Text, 0, Nothing) Then
+            MsgBox(My.Resources.myMessages.PassErr, MsgBoxStyle.Exclamation, "sorry")
+            oldPWord.Focus()
+            Exit Sub
+        End If
         theDBClass.doCustomerExecute("UPDATE ZALVINIA_USERS SET [password]='" & Replace(newPWord.Text, "'", "''") & "' WHERE [userName]='" & Replace(glbLoginName, "'", "''") & "' and [password]='" & Replace(oldPWord.Text, "'", "''") & "'")
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error updating the password: " & theDBClass.DBErrorString, MsgBoxStyle.Critical, "sorry")

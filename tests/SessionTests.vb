@@ -227,7 +227,7 @@ Public Class SessionTests
             Pump()
             Assert.Equal(entries(3), Users("admin")("password"))
         Next
-        Assert.Equal({"sorry: The new passwords do not match."}, Shown.ToArray())
+        Assert.Equal({"sorry: The new passwords do not match.", "sorry: The password is incorrect."}, Shown.ToArray())
     End Sub
 
     <Fact>
