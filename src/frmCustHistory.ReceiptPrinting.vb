@@ -138,9 +138,13 @@ Partial Public Class frmCustHistory
 
         'get receipt info
         ds = New DataSet
-        ' Requires a template row for glbEnvTicketID; Rows(0) throws if there is none. TopMargin
-        ' and LeftMargin are in inches and are scaled by 1440 to twips below.
+        ' TopMargin and LeftMargin are in inches and are scaled by 1440 to twips below.
         ds = theDBClass.getGlbDataset("MT_DBases\Tickets.mdb", "SELECT * FROM [ttemplateIDs] WHERE [anID]=" & glbEnvTicketID)
+        If theDBClass.DBErrorString <> "" OrElse ds.Tables(0).Rows.Count = 0 Then
+            MsgBox("There was an error retrieving TICKET INFO: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
+            Me.Enabled = True
+            Exit Sub
+        End If
 
         Dim TopOffset As Decimal = ds.Tables(0).Rows(0).Item("TopMargin")
         Dim LeftOffset As Decimal = ds.Tables(0).Rows(0).Item("LeftMargin")
@@ -300,7 +304,7 @@ Partial Public Class frmCustHistory
                             AxViewPro1.CurrentY += 150
                             ' The label always uses the mailing-address columns, unlike the
                             ' ticket's address choice above.
-                            AxViewPro1.Text = ds.Tables(0).Rows(0).Item("MAddLine1")
+                            AxViewPro1.Text = IIf(ds.Tables(0).Rows(0).Item("MAddLine1") Is DBNull.Value, "", ds.Tables(0).Rows(0).Item("MAddLine1"))
                             AxViewPro1.CurrentY += 150
                             AxViewPro1.Text = IIf(ds.Tables(0).Rows(0).Item("MAddLine2") Is DBNull.Value, "", ds.Tables(0).Rows(0).Item("MAddLine2"))
                             AxViewPro1.CurrentY += 150
@@ -311,7 +315,7 @@ Partial Public Class frmCustHistory
                             If ((ds.Tables(0).Rows(0).Item("MZip").ToString.Length > 5) AndAlso (ds.Tables(0).Rows(0).Item("MZip").ToString.Substring(ds.Tables(0).Rows(0).Item("MZip").ToString.Length - 1, 1) = "-")) Then
                                 AxViewPro1.Text = ds.Tables(0).Rows(0).Item("MZip").ToString.Substring(0, ds.Tables(0).Rows(0).Item("MZip").ToString.Length - 1)
                             Else
-                                AxViewPro1.Text = ds.Tables(0).Rows(0).Item("MZip")
+                                AxViewPro1.Text = IIf(ds.Tables(0).Rows(0).Item("MZip") Is DBNull.Value, "", ds.Tables(0).Rows(0).Item("MZip"))
                             End If
                             AxViewPro1.EndDoc()
                             AxViewPro1.CurrentPage = 1

@@ -116,7 +116,7 @@ Partial Public Class frmCustHistory
             End If
         End If
         If RadioButton1.Checked Then
-            If CardNumText.Text.Substring(0, 4) <> "XXXX" Then
+            If Not CardNumText.Text.StartsWith("XXXX") Then
                 If CardNumText.Text.Length <> 19 And CardNumText.Text.Length <> 18 Then
                     dataresult = MsgBox("The credit card number appears malformed...", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "Continue as a Cash Refund?")
                     If dataresult = DialogResult.Yes Then
@@ -243,7 +243,7 @@ Partial Public Class frmCustHistory
             Crdt.setStreet = Infotext2.Text
             Crdt.setLName = Infotext0.Text
             Crdt.setFName = Infotext1.Text
-            If (Not IsNumeric(Infotext2.Text.Substring(0, 1))) AndAlso ((Infotext2.Text.ToUpper.IndexOf("PO") = -1) And (Infotext2.Text.ToUpper.IndexOf("P O") = -1) And (Infotext2.Text.ToUpper.IndexOf("P.O.") = -1)) Then
+            If (Not IsNumeric(Microsoft.VisualBasic.Left(Infotext2.Text, 1))) AndAlso ((Infotext2.Text.ToUpper.IndexOf("PO") = -1) And (Infotext2.Text.ToUpper.IndexOf("P O") = -1) And (Infotext2.Text.ToUpper.IndexOf("P.O.") = -1)) Then
                 If Infotext3.Text <> "" Then
                     If (Not IsNumeric(Infotext3.Text.Split(" "c)(0))) AndAlso ((Infotext3.Text.ToUpper.IndexOf("PO") = -1) And (Infotext3.Text.ToUpper.IndexOf("P O") = -1) And (Infotext3.Text.ToUpper.IndexOf("P.O.") = -1)) Then
                         MsgBox("The Address Line seems improperly entered (no street number or PO Box?)", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Sorry")
@@ -338,6 +338,8 @@ Partial Public Class frmCustHistory
             Try
                 AdminCmd.ExecuteNonQuery()
             Catch ex As Exception
+                MsgBox("There was an error returning the seat: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
+                GoTo ExitTheSub
             End Try
 
             InToken = List1.SelectedItems(x).ToString.Split("|")

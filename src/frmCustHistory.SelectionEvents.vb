@@ -74,6 +74,8 @@ Partial Public Class frmCustHistory
         Try
             Command.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("There was an error adding the Gift Card: " & ex.Message, vbInformation, "Sorry")
+            Return checkIDStr
         End Try
         MsgBox("Gift Card: " & GCNumber.Text.Trim & " was added.", vbInformation, "Card Added")
 
@@ -308,6 +310,8 @@ Partial Public Class frmCustHistory
         Try
             eraseCommand.ExecuteNonQuery()
         Catch ex As Exception
+            MsgBox("There was an error removing the Credit Card number: " & ex.Message, vbInformation, "Sorry")
+            Exit Sub
         End Try
         CardNumText.Text = ""
         ExpText.Text = ""

@@ -164,11 +164,18 @@ Public Class CustomerTests
         Dim shown As New List(Of String)
         History(main, "SMITH", Sub(f)
                                    shown.AddRange({f.CardNumText.Text, f.ExpText.Text})
+                                   'a failed erase says so and keeps the number
+                                   Assert.True(theDBClass.doCustomerExecute("CREATE TRIGGER [locked] BEFORE UPDATE ON [theCustomers] BEGIN SELECT RAISE(ABORT, 'locked'); END"))
+                                   Answer("permanently remove", "OK")
+                                   f.EraseButn.PerformClick()
+                                   shown.Add(f.CardNumText.Text)
+                                   Assert.True(theDBClass.doCustomerExecute("DROP TRIGGER [locked]"))
                                    Answer("permanently remove", "OK")
                                    f.EraseButn.PerformClick()
                                    shown.Add(f.CardNumText.Text)
                                End Sub)
-        Assert.Equal({"XXXX-XXXX-XXXX-1111", "12/2030", ""}, shown)
+        Assert.Equal({"XXXX-XXXX-XXXX-1111", "12/2030", "XXXX-XXXX-XXXX-1111", ""}, shown)
+        Assert.Contains(Harness.Shown, Function(m) m.StartsWith("Sorry: There was an error removing the Credit Card number: ") AndAlso m.Contains("locked"))
         Assert.Equal({"", ""}, {Customer(1)("CreditCardNumber"), Customer(1)("CardExpires")})
         Assert.Contains("OK: The Credit Card number has been removed...", Harness.Shown)
     End Sub
@@ -221,6 +228,21 @@ Public Class CustomerTests
                                End Sub)
         Assert.Superset(New HashSet(Of String)({"This Is Your Receipt", "John Smith", "12 Main St", "Springfield, IL", "$25.00"}), New HashSet(Of String)(receipts(0)))
         Assert.Contains("$12.00", receipts(1))
+        'with mailing labels on, a customer with no mailing address still gets the label; a missing receipt template stops with a message
+        Assert.True(theDBClass.doCustomerExecute("UPDATE [theCustomers] SET [MAddLine1]=NULL, [MCity]=NULL, [MState]=NULL, [MZip]=NULL WHERE [CustomerID]=1"))
+        main.MenuItem7.Checked = True
+        Dim enabled As Boolean = False
+        History(main, "SMITH", Sub(f)
+                                   Pick(f.List1, "Orig Sale")
+                                   f.ReprintGiftCard.PerformClick()
+                                   receipts.Add(Drawn(f.AxViewPro1))
+                                   glbEnvTicketID = 999
+                                   f.ReprintGiftCard.PerformClick()
+                                   enabled = f.Enabled
+                               End Sub)
+        Assert.Equal({"John Smith", "", "", ", ", ""}, receipts(2))
+        Assert.Contains("Sorry: There was an error retrieving TICKET INFO: ", Shown)
+        Assert.True(enabled)
     End Sub
 
     <Fact>

@@ -3,6 +3,7 @@ Public Class RefundTests
     <Fact>
     Public Sub CustomerRefundWithoutACardGoesOnInCashAndRecordsTheExtra()
         Dim main As frmMain = OpenProject()
+        Assert.True(theDBClass.doCustomerExecute("UPDATE [theCustomers] SET [CreditCardNumber]='" & New cypher().EncryptString("4111111111111111", "", "") & "', [CardExpires]='12/30' WHERE [CustomerID]=1"))
         UseDialog(Of frmCustomerInfo)(
             Sub(c)
                 c.SearchText.Text = "SMITH"
@@ -11,6 +12,20 @@ Public Class RefundTests
                         Assert.Equal("Customer Refund", h.Text)
                         h.List1.SelectedIndex = 0
                         h.RefText.Text = "5"
+                        'to the stored card with no first address line: the address is refused
+                        h.Infotext2.Text = ""
+                        Answer("You are about to REFUND: $35.00", "Yes")
+                        ClickIdle(h.GOButn)
+                        h.CardNumText.Text = ""
+                        'a seat that cannot be returned stops the refund with the error
+                        Assert.True(theDBClass.doProjectExecute("CREATE TRIGGER [locked] BEFORE UPDATE ON [SC_Tempest_2] BEGIN SELECT RAISE(ABORT, 'locked'); END"))
+                        Answer("No credit card number was found", "Yes")
+                        Answer("You are about to REFUND: $35.00", "Yes")
+                        Answer("REFUND RECEIPT?", "No")
+                        ClickIdle(h.GOButn)
+                        Assert.True(theDBClass.doProjectExecute("DROP TRIGGER [locked]"))
+                        Assert.DoesNotContain("Thanks: The REFUND operation is complete.", Shown)
+                        h.RadioButton1.Checked = True
                         Answer("No credit card number was found", "Yes")
                         Answer("You are about to REFUND: $35.00", "Yes")
                         Answer("REFUND RECEIPT?", "No")
@@ -22,6 +37,8 @@ Public Class RefundTests
             End Sub)
         OpenMenu(main.MenuItem34)
         Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND: $35.00 (and return seats to 'Available'.)" & vbCrLf & vbCrLf & "as 'CASH'."))
+        Assert.Contains("Sorry: The Address Line seems improperly entered (no street number or PO Box?)", Shown)
+        Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error returning the seat: ") AndAlso m.Contains("locked"))
         Assert.Contains("Thanks: The REFUND operation is complete.", Shown)
         Dim seat As DataRow = DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A1'")(0)
         Assert.Equal(0L, CLng(seat("Owner")))
@@ -50,9 +67,13 @@ Public Class RefundTests
                         h.RadioButton3.Checked = True
                         h.GCNumber.Text = "3001"
                         h.GCAmount.Text = "30"
+                        'the new card is not written: that is said, and the next try creates it
+                        Assert.True(theDBClass.doCustomerExecute("CREATE TRIGGER [locked] BEFORE INSERT ON [GiftCardsTbl] BEGIN SELECT RAISE(ABORT, 'locked'); END"))
                         Answer("CREATE A NEW CARD?", "Yes")
                         AdminPassword("admin", "wrong")
                         ClickIdle(h.GOButn)
+                        Assert.True(theDBClass.doCustomerExecute("DROP TRIGGER [locked]"))
+                        Answer("CREATE A NEW CARD?", "Yes")
                         AdminPassword("admin", "admin")
                         Answer("REFUND RECEIPT?", "No")
                         ClickIdle(h.GOButn)
@@ -62,7 +83,8 @@ Public Class RefundTests
                 ClickIdle(c.ExitButn)
             End Sub)
         OpenMenu(main.MenuItem34)
-        Assert.Contains("Card Added: Gift Card: 3001 was added.", Shown)
+        Assert.Single(Shown, "Card Added: Gift Card: 3001 was added.")
+        Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error adding the Gift Card: ") AndAlso m.Contains("locked"))
         Assert.Contains("Sorry: The password is incorrect.", Shown)
         Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND and return seats to 'Available'."))
         Dim card As DataRow = DbRows(0, "SELECT * FROM [GiftCardsTbl] WHERE [GiftCardID]='3001'")(0)
