@@ -34,6 +34,7 @@ Partial Public Class frmSell
         ' query.
         If theDBClass.DBErrorString <> "" Then
             Cursor = Cursors.Default
+            endPaint()
             MsgBox("There was an error retrieving the PERFORMANCEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Exit Sub
         End If
@@ -63,6 +64,7 @@ Partial Public Class frmSell
         ds = theDBClass.getDatasetSubset(1, "SELECT * FROM [" & scName.Replace("]", "]]") & "] ORDER BY [Seats]", "")
         If theDBClass.DBErrorString <> "" Then
             Cursor = Cursors.Default
+            endPaint()
             MsgBox("There was an error retrieving the SC_CHART: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
             Exit Sub
         End If
@@ -147,10 +149,10 @@ Partial Public Class frmSell
                                         For j = 0 To TheBigList.Items.Count - 1
                                             scName = "SC_" & secArr(0).Trim & "_" & perfArr(1)
                                             tempArr = TheBigList.Items(j).ToString.Split("|"c)
-                                            ' The last field of a TheBigList entry must hold the
-                                            ' ctlImage slot number, not the database row, for the
-                                            ' seat to match.
-                                            If tempArr(0).Trim = scName And tempArr(UBound(tempArr)) = whichSeat Then
+                                            ' The next-to-last field of a TheBigList entry holds
+                                            ' the ctlImage slot number, not the database row (the
+                                            ' last holds the show ID).
+                                            If tempArr(0).Trim = scName And tempArr(UBound(tempArr) - 1) = whichSeat Then
                                                 imgCtl = Me.SelectedImg
                                                 Exit For
                                             End If
@@ -194,7 +196,7 @@ Partial Public Class frmSell
                                     If Me.SeatList.Items.Count > 0 Then ' if the user is selecting new ones
                                         ' Both markers are five characters long, so Substring(5)
                                         ' drops a marker only when it starts the name.
-                                        scName = IIf(ds.Tables(0).Rows(i)("KnownAs").ToString.IndexOf("$ADA$") <> -1 Or ds.Tables(0).Rows(i)("KnownAs").ToString.IndexOf("$OBS$") <> -1, ds.Tables(0).Rows(i)("KnownAs").ToString.Substring(5), ds.Tables(0).Rows(i)("KnownAs"))
+                                        scName = If(ds.Tables(0).Rows(i)("KnownAs").ToString.IndexOf("$ADA$") <> -1 Or ds.Tables(0).Rows(i)("KnownAs").ToString.IndexOf("$OBS$") <> -1, ds.Tables(0).Rows(i)("KnownAs").ToString.Substring(5), ds.Tables(0).Rows(i)("KnownAs"))
                                         For j = 0 To SeatList.Items.Count - 1
                                             ' SeatList entries are matched on their leading
                                             ' characters; an entry shorter than the seat name

@@ -125,6 +125,11 @@ Public Class SaleTests
         Assert.Contains("There are seats currently being 'held'", String.Join(vbLf, Shown))
         Click(f.RetAllButn)
         Assert.Equal(0, Held())
+        'another station takes A6 between the read and the hold: the seat is refused
+        Assert.True(theDBClass.doProjectExecute("CREATE TRIGGER [taken] BEFORE UPDATE OF [PurchCategory] ON [SC_Tempest_1] WHEN NEW.[PurchCategory]=-9 BEGIN SELECT RAISE(IGNORE); END"))
+        ClickSeat(f, "A6")
+        Assert.Contains("Sorry: This seat is being held by another user...", Shown)
+        Assert.Equal("N0", ctlImage(Array.FindIndex(ctlImage, Function(c) c.KnownAs = "A6")).Tag)
         Click(f.ExitButn)
         Assert.True(f.IsDisposed)
         Assert.True(frmMain.Form.MenuItem14.Enabled)
@@ -140,6 +145,11 @@ Public Class SaleTests
         Pay(f, f.paymentButn0, Sub(p) p.OKButn.PerformClick())
         Assert.Equal("SOLD|9|2|30", String.Join(vbLf, Rows("SELECT [TransactionType], [PurchCategory], [CustomerID], [AmountThisSeat] FROM [Financials] WHERE [Seat]='A3'").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray))))
         Assert.Equal("1|2", String.Join("|", Rows("SELECT [PriceNumQuoted], [Owner] FROM [SC_Tempest_2] WHERE [KnownAs]='A3'").Rows(0).ItemArray))
+        'with a seat picked, the chart reloads with a seat that another station holds
+        ClickSeat(f, "B1")
+        Assert.True(theDBClass.doProjectExecute("UPDATE [SC_Tempest_2] SET [PurchCategory]=-9 WHERE [KnownAs]='A6'"))
+        Click(f.RefreshButn)
+        Assert.Equal("N4", ctlImage(Array.FindIndex(ctlImage, Function(c) c.KnownAs = "A6")).Tag)
     End Sub
 
     <Fact>
@@ -157,6 +167,9 @@ Public Class SaleTests
         Dim f As frmSell = OpenSell(1, Function(m) m.MenuItem17)
         ClickSeat(f, "A1")
         Assert.Equal("Smith|A1", f.LNameText.Text & "|" & f.XCHGSeatsList.Text)
+        Click(f.RefreshButn)
+        Dim a1 As Integer = Array.FindIndex(ctlImage, Function(c) c.KnownAs = "A1")
+        Assert.Equal(CType(f.SelectedImg.Image, System.Drawing.Bitmap).GetPixel(4, 4), CType(f.mainPicture.Image, System.Drawing.Bitmap).GetPixel(ctlImage(a1).Left + 4, ctlImage(a1).Top + 4))
         ClickSeat(f, "C1")
         Assert.Contains("You can not mix 'Price Models' when Exchanging seats", String.Join(vbLf, Shown))
         ClickSeat(f, "A4")
@@ -186,6 +199,11 @@ Public Class SaleTests
                                       End Sub)
         Click(f.FindAllSeatsButn)
         Assert.Equal({"A3" & Space(16) & "R", "B1" & Space(16) & "C", "COUNTS... PriceCode 'R': 1, PriceCode 'C': 1,"}, seats)
+        'a chart that cannot be read is reported and leaves a picture that can still be drawn
+        Assert.True(theDBClass.doProjectExecute("DROP TABLE [SC_Tempest_2]"))
+        Click(f.RefreshButn)
+        Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error retrieving the SC_CHART: "))
+        Assert.Equal(f.mainPicture.Width, f.mainPicture.Image.Width)
     End Sub
 
     <Fact>
