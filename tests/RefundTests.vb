@@ -12,6 +12,12 @@ Public Class RefundTests
                         Assert.Equal("Customer Refund", h.Text)
                         h.List1.SelectedIndex = 0
                         h.RefText.Text = "5"
+                        'a card number typed too short is called malformed
+                        Dim stored As String = h.CardNumText.Text
+                        h.CardNumText.Text = "411"
+                        Answer("appears malformed", "No")
+                        ClickIdle(h.GOButn)
+                        h.CardNumText.Text = stored
                         'to the stored card with no first address line: the address is refused
                         h.Infotext2.Text = ""
                         Answer("You are about to REFUND: $35.00", "Yes")
@@ -37,6 +43,7 @@ Public Class RefundTests
             End Sub)
         OpenMenu(main.MenuItem34)
         Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND: $35.00 (and return seats to 'Available'.)" & vbCrLf & vbCrLf & "as 'CASH'."))
+        Assert.Contains("Continue as a Cash Refund?: The credit card number appears malformed...", Shown)
         Assert.Contains("Sorry: The Address Line seems improperly entered (no street number or PO Box?)", Shown)
         Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error returning the seat: ") AndAlso m.Contains("locked"))
         Assert.Contains("Thanks: The REFUND operation is complete.", Shown)

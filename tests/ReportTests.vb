@@ -97,6 +97,8 @@ Public Class ReportTests
         f.cboxPerformances.SelectedIndex = 1
         f.GOButn.PerformClick()
         Dim rows As List(Of String) = Texts(f, 1)
+        'the performance's few seats make one page, with no page of only its heading after it
+        Assert.Equal(1, f.PScroll.Maximum)
         Assert.Contains("Performance: " & Format(perf2, "ddd MMM dd, yyyy hh:mmtt"), rows)
         Assert.Equal({"Jones, Mary A3", "Jones, Mary B1", "Smith, John A1"}, rows.SkipWhile(Function(s) s <> "Last, First name Seat").Skip(1).Where(Function(s) s <> "").Take(3))
         Assert.DoesNotContain(rows, Function(s) s.EndsWith(" A2"))
