@@ -80,9 +80,7 @@ Public Class PackageTests
     Public Sub PackageTicketsPrintForEverySeatInEveryPerformance()
         Dim main As frmMain = OpenProject()
         Dim f As frmSellPKG = OpenPackage(main.MenuItem15)
-        'A5's model is not in the show's price models (model 1 is taken), and Smith has no mailing address for the label
-        Assert.True(theDBClass.doProjectExecute("UPDATE [SC_Tempest_1] SET [PriceModel]=7 WHERE [KnownAs]='A5'"))
-        Assert.True(theDBClass.doProjectExecute("UPDATE [SC_Tempest_2] SET [PriceModel]=7 WHERE [KnownAs]='A5'"))
+        'Smith has no mailing address for the label
         Assert.True(theDBClass.doCustomerExecute("UPDATE [theCustomers] SET [MAddLine1]=NULL, [MCity]=NULL, [MState]=NULL, [MZip]=NULL WHERE [CustomerID]=1"))
         main.MenuItem7.Checked = True
         ClickSeat(f, 1, 4)

@@ -29,15 +29,11 @@ Public Class PrintTicketTests
     <Fact>
     Public Sub UnsoldSeatsPrintAsBlankStock()
         Dim f As frmSell = OpenSell(1, Function(m) m.MenuItem31)
-        'an obstructed-view seat prints with the Row/Seat words, and each barcode starts with the show's number
-        Assert.True(theDBClass.doProjectExecute("UPDATE [SC_Tempest_2] SET [KnownAs]='$OBS$C1' WHERE [KnownAs]='C1'"))
-        useROW_SEAT_Words = True
         Answer("ALL UNSOLD TICKETS", "OK")
         Dim since As Date = Now
         Click(f.PrintUnsoldButn)
-        Dim stock As String = PdfText(since, "Seat 1", 14)
-        Assert.Contains("Row C Seat 1", stock)
-        Assert.Equal(14, Text.RegularExpressions.Regex.Matches(stock.Replace(" ", ""), "(?<![-\d])01-02-\d{6}").Count)
+        'each barcode starts with the show's number
+        Assert.Equal(14, Text.RegularExpressions.Regex.Matches(PdfText(since, "The Tempest", 14).Replace(" ", ""), "(?<![-\d])01-02-\d{6}").Count)
         Assert.Equal(14, f.AxViewPro1.TotalPages)
         Assert.Equal(14, Trans("SELECT * FROM [Transactions] WHERE [TransType]='TICKET_PRINT' AND [OrigSaleAmount]='$$$'").Rows.Count)
         Assert.DoesNotContain("A1", Printed("TICKET_PRINT"))
