@@ -80,11 +80,7 @@ Partial Public Class frmSell
             Dim holdCmd As New OleDb.OleDbCommand("UPDATE [" & theYear & "] SET [PurchCategory]=-9 WHERE [Seats]=? AND [PurchCategory]=0", theDBClass.ProjectDBConn)
             holdCmd.Parameters.AddWithValue("@Seats", ctlImage(theObjectIndex).RC)
             Try
-                If holdCmd.ExecuteNonQuery() > 0 Then
-                    CheckSetTemporaryHold = True
-                Else
-                    CheckSetTemporaryHold = False
-                End If
+                CheckSetTemporaryHold = holdCmd.ExecuteNonQuery() > 0
             Catch ex As Exception
                 theDBClass.DBErrorString = ex.Message
                 CheckSetTemporaryHold = False
