@@ -38,6 +38,8 @@ Partial Public Class frmCustHistory
         Dim interveningPW As frmPassword
         Dim GiftCardAmount As Decimal
         Dim SaleAmt As Decimal
+        Dim GCLeft As Decimal
+        Dim GCThisSeat As Decimal
 
         AdminCmd = New OleDbCommand
 
@@ -300,6 +302,8 @@ Partial Public Class frmCustHistory
         'Initial values that are equivalent to SELECT CASE MyField (case-statement "default: " )...
         TickID = -1
         ActualRefund = 0
+        ' The gift card part is taken from the seats in turn until it is used up.
+        GCLeft = Val(GCAmount.Text)
 
         For x = List1.SelectedItems.Count - 1 To 0 Step -1
             szSold = List1.SelectedItems(x).ToString.Substring(34, 15).Trim
@@ -350,17 +354,19 @@ Partial Public Class frmCustHistory
             Catch ex2 As Exception
             End Try
             theresults = Year(Now) & Month(Now) & Microsoft.VisualBasic.Day(Now) & Hour(Now) & Minute(Now) & Second(Now)
+            GCThisSeat = Math.Min(theRefund, GCLeft)
+            GCLeft -= GCThisSeat
             szSold = "REFUND"
             szcmdstr = ""
             If RadioButton1.Checked Then
                 'Cash On Day Of Show Credit RefundCard Type?
-                szIssueCard = "0|0|" & theRefund - Val(GCAmount.Text)
+                szIssueCard = "0|0|" & theRefund - GCThisSeat
             ElseIf RadioButton3.Checked Then
                 'CASH On Day Of Show Refund?
-                szIssueCard = theRefund - Val(GCAmount.Text) & "|0|0"
+                szIssueCard = theRefund - GCThisSeat & "|0|0"
             ElseIf RadioButton2.Checked Then
                 'CHECK?
-                szIssueCard = "0|" & theRefund - Val(GCAmount.Text) & "|0"
+                szIssueCard = "0|" & theRefund - GCThisSeat & "|0"
                 szcmdstr = txtCheckNumber.Text.Replace("'", "''")
             Else
                 szIssueCard = "0|0|0"
@@ -374,6 +380,8 @@ Partial Public Class frmCustHistory
             Try
                 AdminCmd.ExecuteNonQuery()
             Catch ex As Exception
+                MsgBox("There was an error recording the REFUND in the FINANCIALS: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
+                GoTo ExitTheSub
             End Try
 
             theDBClass.doTransaction("INSERT INTO [Transactions] ([Timestamp],[TransType], [LoginName], [Amount], [CustomerID], [Seats], [Show], [Performance], [MEMO] ) VALUES ('" + Format(Now, "MM/dd/yy hh:mm:ss tt") + "', '" + szSold + "', '" + glbLoginName + "', '" + AmountTendered + "', " + CStr(glbCustomerID) + ",'" + strPurchDetailID + "','" + tableID + "','" + tickets + "', 'Seat REFUNDed');")
@@ -393,6 +401,7 @@ Partial Public Class frmCustHistory
                 Try
                     AdminCmd.ExecuteNonQuery()
                 Catch ex As Exception
+                    MsgBox("There was an error recording the extra REFUND in the FINANCIALS: " & ex.Message, MsgBoxStyle.Critical, "Sorry")
                 End Try
                 AdminCmd.Parameters.Clear()
 
@@ -407,6 +416,7 @@ Partial Public Class frmCustHistory
                 Try
                     AdminCmd.ExecuteNonQuery()
                 Catch ex2 As Exception
+                    MsgBox("There was an error recording the extra REFUND in the FINANCIALS: " & ex2.Message, MsgBoxStyle.Critical, "Sorry")
                 End Try
                 AdminCmd.Parameters.Clear()
 
@@ -429,6 +439,8 @@ Partial Public Class frmCustHistory
             Try
                 AdminCmd.ExecuteNonQuery()
             Catch ex4 As Exception
+                MsgBox("There was an error updating the Gift Card: " & ex4.Message, MsgBoxStyle.Critical, "Sorry")
+                GoTo ExitTheSub
             End Try
 
             szSold = "ADD_GC"

@@ -434,9 +434,8 @@ Partial Public Class frmReport
         tcredits = 0
         tempDS = New DataSet()
         ' Single quotes in the show name are doubled to keep the SQL string literal intact, and #
-        ' delimits the date literals. DISTINCT collapses rows that are equal in all three columns,
-        ' so each such duplicate adds to tcredits only once.
-        tempDS = theDBClass.getDatasetSubset(1, "SELECT DISTINCT [TotalForSale], [Memo], [AmountThisSeat] FROM [Financials] WHERE ([show]='" & showNP(0).Replace("'", "''") & "' and " & _
+        ' delimits the date literals.
+        tempDS = theDBClass.getDatasetSubset(1, "SELECT [TotalForSale], [Memo], [AmountThisSeat] FROM [Financials] WHERE ([show]='" & showNP(0).Replace("'", "''") & "' and " & _
                                             "[Timestamp]>= #" & JetDate(gStartDate) & "# and " & _
                                             "[Timestamp]<= #" & JetDate(gEndDate) & "#) and [TransactionType]='CREDIT'", "")
         If theDBClass.DBErrorString <> "" Then

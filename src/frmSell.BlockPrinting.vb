@@ -125,7 +125,7 @@ Partial Public Class frmSell
 
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                        Exit Sub
+                        GoTo ExitTheSub
                     End If
 
                     If Not oneTransactionDT Is Nothing AndAlso oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -135,6 +135,7 @@ Partial Public Class frmSell
                         customerLastName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("LastName"))
                         firstName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("FirstName"))
 
+                        customerAddress2 = ""
                         If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("AddLine1")) Then
                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                 If oneTransactionDT.Tables(0).Rows(0).Item("AddLine1") <> oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1") Then
@@ -219,7 +220,7 @@ Partial Public Class frmSell
 
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the TICKET_TEMPLATEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                        Exit Sub
+                        GoTo ExitTheSub
                     End If
 
                     ' These resets make the next seat line differ from perfPageNbr and
@@ -268,7 +269,7 @@ Partial Public Class frmSell
 
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                Exit Sub
+                                GoTo ExitTheSub
                             End If
 
                             If Not oneTransactionDT Is Nothing AndAlso oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -278,6 +279,7 @@ Partial Public Class frmSell
                                 customerLastName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("LastName"))
                                 firstName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("FirstName"))
 
+                                customerAddress2 = ""
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("AddLine1")) Then
                                     If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                         If oneTransactionDT.Tables(0).Rows(0).Item("AddLine1") <> oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1") Then
@@ -362,7 +364,7 @@ Partial Public Class frmSell
 
                                     If theDBClass.DBErrorString <> "" Then
                                         MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                        Exit Sub
+                                        GoTo ExitTheSub
                                     End If
 
                                     If Not oneTransactionDT Is Nothing AndAlso oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -370,6 +372,7 @@ Partial Public Class frmSell
                                         customerName = oneTransactionDT.Tables(0).Rows(0).Item("FirstName") & " " & oneTransactionDT.Tables(0).Rows(0).Item("LastName")
                                         customerLastName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("LastName"))
 
+                                        customerAddress2 = ""
                                         If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("AddLine1")) Then
                                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                                 If oneTransactionDT.Tables(0).Rows(0).Item("AddLine1") <> oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1") Then
@@ -492,7 +495,7 @@ Partial Public Class frmSell
                         oneTransactionDT = theDBClass.getDatasetSubset(1, "SELECT [theShows], [ShowTicketName], [ShowTicketTemplateID], [ShowID] FROM [" & "theShows" & "] WHERE [theShows]='" & Replace(perfPageNbr, "'", "''") & "_1'", "")
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the Show Info: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                            Exit Sub
+                            GoTo ExitTheSub
                         End If
 
                         If Not oneTransactionDT Is Nothing Then
@@ -515,7 +518,7 @@ Partial Public Class frmSell
 
                                 If theDBClass.DBErrorString <> "" Then
                                     MsgBox("There was an error retrieving the TICKET_TEMPLATEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                    Exit Sub
+                                    GoTo ExitTheSub
                                 End If
 
                                 ' Margins are in inches. Val on the ToString text gives 0 for
@@ -537,7 +540,7 @@ Partial Public Class frmSell
 
                             If theDBClass.DBErrorString <> "" Then
                                 MsgBox("There was an error retrieving the GENERAL_ADMIN: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                Exit Sub
+                                GoTo ExitTheSub
                             End If
 
                             If Not oneTransactionDT Is Nothing Then
@@ -561,7 +564,7 @@ Partial Public Class frmSell
 
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the PRICE_MODELs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                        Exit Sub
+                        GoTo ExitTheSub
                     End If
 
                     If Not oneTransactionDT Is Nothing Then
@@ -583,7 +586,7 @@ Partial Public Class frmSell
 
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the PRICE_CATs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                        Exit Sub
+                        GoTo ExitTheSub
                     End If
 
                     If Not oneTransactionDT Is Nothing Then
@@ -660,7 +663,7 @@ Partial Public Class frmSell
 
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the TICKETs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                    Exit Sub
+                    GoTo ExitTheSub
                 End If
 
                 If Not currentTransactionDT Is Nothing Then
@@ -879,7 +882,7 @@ Partial Public Class frmSell
 
                                         If theDBClass.DBErrorString <> "" Then
                                             MsgBox("There was an error retrieving the SHOW_TICKET_FIELD: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                            Exit Sub
+                                            GoTo ExitTheSub
                                         End If
                                         If Not oneTransactionDT Is Nothing Then
                                             If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1005,7 +1008,7 @@ Partial Public Class frmSell
 
         If theDBClass.DBErrorString <> "" Then
             MsgBox("There was an error retrieving the TICKET_TEMPLATEs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-            Exit Sub
+            GoTo ExitTheSub
         End If
 
         CCNumber = ""
@@ -1064,7 +1067,7 @@ Partial Public Class frmSell
 
                     If theDBClass.DBErrorString <> "" Then
                         MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                        Exit Sub
+                        GoTo ExitTheSub
                     End If
 
                     If Not oneTransactionDT Is Nothing Then
@@ -1074,6 +1077,7 @@ Partial Public Class frmSell
 
                             customerLastName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("LastName"))
 
+                            customerAddress2 = ""
                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("AddLine1")) Then
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                     If oneTransactionDT.Tables(0).Rows(0).Item("AddLine1") <> oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1") Then
@@ -1149,7 +1153,7 @@ Partial Public Class frmSell
 
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                            Exit Sub
+                            GoTo ExitTheSub
                         End If
 
                         If Not oneTransactionDT Is Nothing AndAlso oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1162,6 +1166,7 @@ Partial Public Class frmSell
                             customerAddressMerge = ""
                             customerZip = ""
 
+                            customerAddress2 = ""
                             If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("AddLine1")) Then
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                     If oneTransactionDT.Tables(0).Rows(0).Item("AddLine1") <> oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1") Then
@@ -1238,7 +1243,7 @@ Partial Public Class frmSell
 
                 If theDBClass.DBErrorString <> "" Then
                     MsgBox("There was an error retrieving the TICKETs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                    Exit Sub
+                    GoTo ExitTheSub
                 End If
 
                 If Not oneTransactionDT Is Nothing Then
@@ -1290,7 +1295,7 @@ Partial Public Class frmSell
 
                                     If theDBClass.DBErrorString <> "" Then
                                         MsgBox("There was an error retrieving the SHOW_TICKET_FIELD: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                        Exit Sub
+                                        GoTo ExitTheSub
                                     End If
                                     If Not oneTransactionDT Is Nothing Then
                                         If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1307,7 +1312,7 @@ Partial Public Class frmSell
 
                                     If theDBClass.DBErrorString <> "" Then
                                         MsgBox("There was an error retrieving the SHOW_TICKET_FIELD: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                        Exit Sub
+                                        GoTo ExitTheSub
                                     End If
                                     If Not oneTransactionDT Is Nothing Then
                                         If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1324,7 +1329,7 @@ Partial Public Class frmSell
 
                                     If theDBClass.DBErrorString <> "" Then
                                         MsgBox("There was an error retrieving the SHOW_TICKET_FIELD: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                        Exit Sub
+                                        GoTo ExitTheSub
                                     End If
                                     If Not oneTransactionDT Is Nothing Then
                                         If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1341,7 +1346,7 @@ Partial Public Class frmSell
 
                                     If theDBClass.DBErrorString <> "" Then
                                         MsgBox("There was an error retrieving the SHOW_TICKET_FIELD: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                                        Exit Sub
+                                        GoTo ExitTheSub
                                     End If
                                     If Not oneTransactionDT Is Nothing Then
                                         If oneTransactionDT.Tables(0).Rows.Count <> 0 Then
@@ -1466,7 +1471,7 @@ try_to_print_a_mailing_laberl:
 
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the TRANSACTIONs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                            Exit Sub
+                            GoTo ExitTheSub
                         End If
 
                         If Not oneTransactionDT Is Nothing Then
@@ -1489,7 +1494,7 @@ try_to_print_a_mailing_laberl:
 
                         If theDBClass.DBErrorString <> "" Then
                             MsgBox("There was an error retrieving the CUSTOMERs: " & theDBClass.DBErrorString, MsgBoxStyle.Information, "Sorry")
-                            Exit Sub
+                            GoTo ExitTheSub
                         End If
 
                         If Not oneTransactionDT Is Nothing Then
@@ -1499,6 +1504,9 @@ try_to_print_a_mailing_laberl:
 
                                 customerLastName = CStr(oneTransactionDT.Tables(0).Rows(0).Item("LastName"))
 
+                                customerAddress = ""
+                                customerAddress2 = ""
+                                customerAddressMerge = ""
                                 If Not IsDBNull(oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")) Then
                                     customerAddress = oneTransactionDT.Tables(0).Rows(0).Item("MAddLine1")
                                 End If
@@ -1559,6 +1567,7 @@ try_to_print_a_mailing_laberl:
             AxViewPro1.PrintDialog = VIEWPR32Lib.enumPrintDialog.vpPDDefault
             AxViewPro1.PrintPages(1, AxViewPro1.TotalPages - 1)
         End If
+ExitTheSub:
         Enabled = True
 
     End Sub

@@ -222,9 +222,9 @@ Partial Public Class frmSell
                                 If IconRow = 0 Then IconRow = 36
                                 ctlImage(whichSeat).Left = startingLeftOffset + (repeatseat * iconWidth)
                                 ctlImage(whichSeat).Top = 0 + (IconRow * iconHeight)
-                                ' During a load only first-quadrant seats are drawn; the other
-                                ' quadrants are drawn by the quadrant buttons.
-                                If thisQuad = 0 Then PaintSeat(whichSeat, imgCtl)
+                                ' During a load only the seats of the quadrant shown are drawn;
+                                ' the other quadrants are drawn by the quadrant buttons.
+                                If InThisQuad(thisQuad, whichSeat) Then PaintSeat(whichSeat, imgCtl)
                                 whichSeat += 1
                                 ' Holds one past the last filled slot until the decrement after
                                 ' the loop.

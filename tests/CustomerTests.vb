@@ -356,7 +356,7 @@ Public MustInherit Class FormDriver
     End Function
 
     'The texts drawn on a page of the print-preview stand-in (the strings its drawing steps keep).
-    Protected Shared Function Drawn(ByVal ax As AxVIEWPR32Lib.AxViewPro, Optional ByVal page As Integer = 1) As List(Of String)
+    Public Shared Function Drawn(ByVal ax As AxVIEWPR32Lib.AxViewPro, Optional ByVal page As Integer = 1) As List(Of String)
         Const all As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
         Dim pages As IList = CType(GetType(AxVIEWPR32Lib.AxViewPro).GetField("pages", all).GetValue(ax), IList)
         Dim texts As New List(Of String)

@@ -69,6 +69,15 @@ Public Class PrintTicketTests
         Answer("ALL PURCHASES", "OK")
         Click(f.Button4)
         Assert.Equal({"A1"}, Printed("TICKET_PRINT(I)"))
+        'with mailing labels, John Smith's label, with a line 2, comes before that of Mary Jones, who has no mailing line 2
+        Assert.True(theDBClass.doProjectExecute("UPDATE [Financials] SET [PurchCategory]=9 WHERE [Seat]='B1'"))
+        Assert.True(theDBClass.doCustomerExecute("UPDATE [theCustomers] SET [MAddLine2]=IIF([CustomerID]=1, 'Suite 5', NULL)"))
+        frmMain.Form.MenuItem7.Checked = True
+        Answer("ALL PURCHASES", "OK")
+        Answer("Mailing Label", "Yes")
+        Click(f.Button4)
+        Assert.Equal({"John Smith", "12 Main St", "Suite 5", "Springfield, IL", "62701"}, FormDriver.Drawn(f.AxViewPro1, 1))
+        Assert.Equal({"Mary Jones", "45 Oak Ave", "", "Springfield, IL", "62702"}, FormDriver.Drawn(f.AxViewPro1, 2))
     End Sub
 
     <Fact>

@@ -30,6 +30,12 @@ Public Class RefundTests
                         Answer("REFUND RECEIPT?", "No")
                         ClickIdle(h.GOButn)
                         Assert.True(theDBClass.doProjectExecute("DROP TRIGGER [locked]"))
+                        'a refund whose record cannot be written says so and stops; the next try refunds the seat
+                        Assert.True(theDBClass.doProjectExecute("CREATE TRIGGER [locked] BEFORE INSERT ON [Financials] WHEN NEW.[TransactionType]='REFUND' BEGIN SELECT RAISE(ABORT, 'locked'); END"))
+                        Answer("You are about to REFUND: $35.00", "Yes")
+                        Answer("REFUND RECEIPT?", "No")
+                        ClickIdle(h.GOButn)
+                        Assert.True(theDBClass.doProjectExecute("DROP TRIGGER [locked]"))
                         Assert.DoesNotContain("Thanks: The REFUND operation is complete.", Shown)
                         h.RadioButton1.Checked = True
                         Answer("No credit card number was found", "Yes")
@@ -46,6 +52,7 @@ Public Class RefundTests
         Assert.Contains("Continue as a Cash Refund?: The credit card number appears malformed...", Shown)
         Assert.Contains("Sorry: The Address Line seems improperly entered (no street number or PO Box?)", Shown)
         Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error returning the seat: ") AndAlso m.Contains("locked"))
+        Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error recording the REFUND in the FINANCIALS: ") AndAlso m.Contains("locked"))
         Assert.Contains("Thanks: The REFUND operation is complete.", Shown)
         Dim seat As DataRow = DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A1'")(0)
         Assert.Equal(0L, CLng(seat("Owner")))
@@ -65,22 +72,38 @@ Public Class RefundTests
         LogIn(main, "user", "user")
         Answer("leave the current project", "Yes")
         main.mnuProjects.PerformClick()
+        'Smith also holds the fast-sale seat A2 ($25) and the comp seat B1
+        Assert.True(theDBClass.doProjectExecute("UPDATE [Financials] SET [CustomerID]=1 WHERE [Seat] IN ('A2', 'B1')"))
         UseDialog(Of frmCustomerInfo)(
             Sub(c)
                 c.SearchText.Text = "SMITH"
                 UseDialog(Of frmCustHistory)(
                     Sub(h)
-                        h.List1.SelectedIndex = 0
+                        Dim pick As Action(Of String()) = Sub(seats)
+                                                              For i As Integer = 0 To h.List1.Items.Count - 1
+                                                                  h.List1.SetSelected(i, seats.Contains(h.List1.Items(i).ToString.Substring(34, 3).Trim))
+                                                              Next
+                                                          End Sub
+                        pick({"A2"})
                         h.RadioButton3.Checked = True
                         h.GCNumber.Text = "3001"
-                        h.GCAmount.Text = "30"
+                        h.GCAmount.Text = "25"
                         'the new card is not written: that is said, and the next try creates it
                         Assert.True(theDBClass.doCustomerExecute("CREATE TRIGGER [locked] BEFORE INSERT ON [GiftCardsTbl] BEGIN SELECT RAISE(ABORT, 'locked'); END"))
                         Answer("CREATE A NEW CARD?", "Yes")
                         AdminPassword("admin", "wrong")
                         ClickIdle(h.GOButn)
                         Assert.True(theDBClass.doCustomerExecute("DROP TRIGGER [locked]"))
+                        'the card is made but its balance is not set: that is said, and the refund is not called complete
+                        Assert.True(theDBClass.doCustomerExecute("CREATE TRIGGER [locked] BEFORE UPDATE ON [GiftCardsTbl] BEGIN SELECT RAISE(ABORT, 'locked'); END"))
                         Answer("CREATE A NEW CARD?", "Yes")
+                        AdminPassword("admin", "admin")
+                        Answer("REFUND RECEIPT?", "No")
+                        ClickIdle(h.GOButn)
+                        Assert.True(theDBClass.doCustomerExecute("DROP TRIGGER [locked]"))
+                        'two seats, one a comp, go to the card whole: neither is left with a negative cash part
+                        pick({"A1", "B1"})
+                        h.GCAmount.Text = "30"
                         AdminPassword("admin", "admin")
                         Answer("REFUND RECEIPT?", "No")
                         ClickIdle(h.GOButn)
@@ -93,13 +116,16 @@ Public Class RefundTests
         Assert.Single(Shown, "Card Added: Gift Card: 3001 was added.")
         Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error adding the Gift Card: ") AndAlso m.Contains("locked"))
         Assert.Contains("Sorry: The password is incorrect.", Shown)
+        Assert.Contains(Shown, Function(m) m.StartsWith("Sorry: There was an error updating the Gift Card: ") AndAlso m.Contains("locked"))
+        Assert.Single(Shown, "Thanks: The REFUND operation is complete.")
         Assert.Contains(Shown, Function(m) m.StartsWith("Are You Sure?: You are about to REFUND and return seats to 'Available'."))
         Dim card As DataRow = DbRows(0, "SELECT * FROM [GiftCardsTbl] WHERE [GiftCardID]='3001'")(0)
         Assert.Equal("1_2", card("CustomerID"))
         Assert.Equal(30D, card("GiftCardAmount"))
         Assert.Equal(58, CInt(card("LastTransactionType")))
-        Dim refund As DataRow = DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]='REFUND'")(0)
-        Assert.Equal("0|0|0", refund("TotalForSale"))
+        Dim refunds As DataRowCollection = DbRows(1, "SELECT * FROM [Financials] WHERE [TransactionType]='REFUND'")
+        Assert.Equal(3, refunds.Count)
+        Assert.All(refunds.Cast(Of DataRow), Sub(r) Assert.Equal("0|0|0", r("TotalForSale")))
         Assert.Equal(0L, CLng(DbRows(1, "SELECT * FROM [SC_Tempest_2] WHERE [KnownAs]='A1'")(0)("Owner")))
     End Sub
 

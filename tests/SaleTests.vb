@@ -196,6 +196,18 @@ Public Class SaleTests
                                       End Sub)
         Click(f.FindAllSeatsButn)
         Assert.Equal({"A3" & Space(16) & "R", "B1" & Space(16) & "C", "COUNTS... PriceCode 'R': 1, PriceCode 'C': 1,"}, seats)
+        'row C moved to row 39 is drawn in the second quadrant only, and again when that quadrant is refreshed
+        Assert.True(theDBClass.doProjectExecute("UPDATE [SC_Tempest_2] SET [Seats]='R039' || substr([Seats], 5) WHERE [Seats] LIKE 'R003%'"))
+        Dim drawn As Func(Of Integer) = Function()
+                                            Dim c1 As Integer = Array.FindIndex(ctlImage, Function(c) c.KnownAs = "C1")
+                                            Return CType(f.mainPicture.Image, Drawing.Bitmap).GetPixel(ctlImage(c1).Left + 2, ctlImage(c1).Top + 2).ToArgb()
+                                        End Function
+        Click(f.RefreshButn)
+        Assert.Equal(0, drawn())
+        Click(f.QuadButn2)
+        Assert.NotEqual(0, drawn())
+        Click(f.RefreshButn)
+        Assert.NotEqual(0, drawn())
         'a chart that cannot be read is reported and leaves a picture that can still be drawn
         Assert.True(theDBClass.doProjectExecute("DROP TABLE [SC_Tempest_2]"))
         Click(f.RefreshButn)
